@@ -1,0 +1,17 @@
+Imports System.Drawing
+
+Partial Public Class ImagingVariables
+
+    ''' <summary>
+    ''' Returns Nothing instead of throwing when the bytes are null or are not a readable image. The
+    ''' stream is left open because GDI+ reads from it for as long as the Image lives.
+    ''' </summary>
+    Public Function StringImage(ByVal ImgByte() As Byte) As Image
+        Try
+            Return Image.FromStream(New System.IO.MemoryStream(ImgByte))
+        Catch ex As Exception
+            Return Nothing
+        End Try
+    End Function
+
+End Class

@@ -1,0 +1,37 @@
+Partial Public Class NumericBox
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Public WithEvents box As NumericTextBox
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        box = New NumericTextBox
+        box.BorderStyle = BorderStyle.None
+        Controls.AddRange(New Control() {box})
+        Me.SuspendLayout()
+        '
+        'box
+        '
+        box.Dock = System.Windows.Forms.DockStyle.Fill
+        box.Visible = True
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

@@ -1,0 +1,24 @@
+Public Class RSLabel
+    Inherits Label
+    Public PreProcessKey As Integer
+
+    ''' <summary>
+    ''' Weak references let the list name labels without keeping them alive.
+    ''' </summary>
+    Shared MustDispose As New ArrayList
+
+    Public Sub New()
+        'Track this object for disposal
+        MustDispose.Add(New WeakReference(Me))
+        PreProcessKey = 0
+    End Sub
+
+    Protected Overrides Function ProcessKeyMessage(ByRef m As System.Windows.Forms.Message) As Boolean
+
+        ' Keeps the WParam of the key message. There is no Return, so the result is False and the
+        ' base handling is not called.
+        PreProcessKey = m.WParam.ToInt32
+
+    End Function
+
+End Class

@@ -1,0 +1,19 @@
+''' <summary>
+''' Borderless topmost window; callers must set Location, as StartPosition is Manual.
+''' </summary>
+Public Class TipTextMark
+    Inherits System.Windows.Forms.Form
+
+#Region " Windows Form Designer generated code "
+
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+    End Sub
+
+#End Region
+
+End Class

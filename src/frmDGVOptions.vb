@@ -1,0 +1,204 @@
+Public Class frmDGVOptions
+
+    ''' <summary>
+    ''' In this class the instance is used only for colour and string conversion.
+    ''' </summary>
+    Private _frmMain As New frmMain
+
+    ' Changed=true if need update UI
+    Public Changed As Boolean = False
+
+    Private Sub frmDGVOptions_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Try
+            btnAltBackColor.BackColor = _frmMain.StringToColor(AlternatingBackColor, False)
+            chbAlter.Checked = UseAlternatingRowBackColor
+            btnAltBackColor.Enabled = UseAlternatingRowBackColor
+
+            ' Check Edit Mode
+            Dim enumEdit As DataGridViewEditMode() = [Enum].GetValues(GetType(DataGridViewEditMode))
+            For Each ed As DataGridViewEditMode In enumEdit
+                cbx1.Items.Add(ed.ToString)
+            Next
+            ' Enum values come in ascending order, so this removes the last one,
+            ' EditProgrammatically, from the list offered.
+            cbx1.Items.RemoveAt(cbx1.Items.Count - 1)
+            cbx1.Text = EditMode
+
+            ' Check Chek Mode Row
+            cbx2.DataSource = [Enum].GetValues(GetType(DataGridViewAutoSizeRowsMode))
+            cbx2.Text = AutoSizeRowsMode
+
+            ' Check Cell Border Style
+            Dim enumBord As DataGridViewCellBorderStyle() = [Enum].GetValues(GetType(DataGridViewCellBorderStyle))
+            For Each bord As DataGridViewCellBorderStyle In enumBord
+                cbx3.Items.Add(bord.ToString)
+            Next
+            cbx3.Items.RemoveAt(0) 'delete "Custom"
+            cbx3.Text = CellBorderStyle
+
+            ' Check Selection Mode
+            cbx5.DataSource = [Enum].GetValues(GetType(DataGridViewSelectionMode))
+            cbx5.Text = SelectionMode
+
+            ' Check Columns Mode
+            cbx6.DataSource = [Enum].GetValues(GetType(DataGridViewAutoSizeColumnsMode))
+            cbx6.Text = AutoSizeColumnsMode
+
+            ' Check Wrap Text in Row Cells
+            chb1.Checked = TextWithWordBreak
+
+            ' Check Allow to resize column
+            chb2.Checked = AllowToResizeColumn
+
+            ' Check Allow to resize row
+            chb3.Checked = AllowToResizeRow
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        Me.Close()
+    End Sub
+
+    Private Sub btnOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOk.Click
+        Try
+            AlternatingBackColor = _frmMain.ColorToString(btnAltBackColor.BackColor)
+            UseAlternatingRowBackColor = chbAlter.Checked
+            btnAltBackColor.Enabled = UseAlternatingRowBackColor
+
+            EditMode = cbx1.Text
+            AutoSizeRowsMode = cbx2.Text
+            CellBorderStyle = cbx3.Text
+            SelectionMode = cbx5.Text
+            AutoSizeColumnsMode = cbx6.Text
+            TextWithWordBreak = chb1.Checked
+            AllowToResizeColumn = chb2.Checked
+            AllowToResizeRow = chb3.Checked
+            ' This is set only after every value is stored. If a step throws, it stays False.
+            Changed = True
+        Catch ex As Exception
+        End Try
+        ' The dialog closes even when saving fails part way.
+        Me.Close()
+    End Sub
+
+    Private Sub btnHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHelp.Click
+        Dim obj As New HelpSystem
+        obj.Activate(0)
+    End Sub
+
+    ' Enable/Disable alternating row color & back color setting
+    Private Sub chbAlter_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chbAlter.CheckedChanged
+        btnAltBackColor.Enabled = chbAlter.Checked
+    End Sub
+
+    Private Sub btnReset_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnReset.Click
+        Try
+
+            ' Reser Color
+            btnAltBackColor.BackColor = _frmMain.StringToColor("-2894893", False)
+            chbAlter.Checked = True
+
+            ' Reset Font
+            FontName = "Tahoma"
+            FontStyle = "Regular"
+            FontSize = "8"
+
+            EditMode = "EditOnEnter"
+            AutoSizeRowsMode = "DisplayedCellsExceptHeaders"
+            CellBorderStyle = "SunkenVertical"
+            AllowToResizeRow = True
+            SelectionMode = "FullRowSelect"
+            TextWithWordBreak = True
+            AutoSizeColumnsMode = "AllCellsExceptHeader"
+            AllowToResizeColumn = True
+
+            ' Controls are reloaded from the settings just written, so they show what was saved.
+            btnAltBackColor.BackColor = _frmMain.StringToColor(AlternatingBackColor, False)
+            chbAlter.Checked = UseAlternatingRowBackColor
+            btnAltBackColor.Enabled = UseAlternatingRowBackColor
+
+            cbx1.DataSource = [Enum].GetValues(GetType(DataGridViewEditMode))
+            cbx1.Text = EditMode
+
+            cbx2.DataSource = [Enum].GetValues(GetType(DataGridViewAutoSizeRowsMode))
+            cbx2.Text = AutoSizeRowsMode
+
+            cbx3.DataSource = [Enum].GetValues(GetType(DataGridViewCellBorderStyle))
+            cbx3.Text = CellBorderStyle
+
+            cbx5.DataSource = [Enum].GetValues(GetType(DataGridViewSelectionMode))
+            cbx5.Text = SelectionMode
+
+            cbx6.DataSource = [Enum].GetValues(GetType(DataGridViewAutoSizeColumnsMode))
+            cbx6.Text = AutoSizeColumnsMode
+
+            chb1.Checked = TextWithWordBreak
+            chb2.Checked = AllowToResizeColumn
+            chb3.Checked = AllowToResizeRow
+
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub btnAltBackColor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAltBackColor.Click
+        Try
+            ' sender is the colour button. BackColor is read late-bound, and only OK replaces it.
+            ColorDialog1.Color = sender.BackColor
+            If ColorDialog1.ShowDialog() = DialogResult.OK Then
+                sender.BackColor = ColorDialog1.Color
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub btnFont_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFont.Click
+        Try
+            Dim tv As New DBTreeView
+            With FontDialog1
+                .Font = New Font(FontName, CInt(FontSize), tv.FontValue(FontStyle))
+
+                ' The dialog result is ignored. Cancel still rewrites the font settings, but with
+                ' the values just loaded.
+                .ShowDialog()
+                FontName = .Font.Name
+                FontStyle = .Font.Style.ToString
+                ' The size is saved as a whole number, so 8.25 becomes 8 and 10.5 becomes 10.
+                FontSize = CInt(.Font.Size)
+            End With
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub cbx2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbx2.SelectedIndexChanged
+        Try
+            ' Index 0 is None. Any other row auto-size mode turns off row resizing and saves that
+            ' choice straight away.
+            If cbx2.SelectedIndex > 0 Then
+                chb3.Checked = False
+                chb3.Enabled = False
+                AllowToResizeRow = False
+            Else
+                chb3.Enabled = True
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub cbx6_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbx6.SelectedIndexChanged
+        Try
+            ' Setting DataSource lists the enum values in ascending order, so indices 1 to 5 are
+            ' ColumnHeader through DisplayedCells. Those modes turn off column resizing. None (0)
+            ' and Fill (6) leave it enabled.
+            If cbx6.SelectedIndex > 0 And cbx6.SelectedIndex < 6 Then
+                chb2.Checked = False
+                chb2.Enabled = False
+                AllowToResizeColumn = False
+            Else
+                chb2.Enabled = True
+            End If
+        Catch ex As Exception
+
+        End Try
+    End Sub
+End Class
