@@ -1,0 +1,12 @@
+Module ᙂ
+    Public kh As String
+    Public ឨ As Integer
+    Public jz As Boolean
+    Public ᙀ As Boolean = True
+    Public ᙖ As Boolean
+    Public ip As String
+    Public ឪ As Integer
+    Public ka As Integer
+    Public ᙒ() As String
+    Public jm, jn, jo, jp, jq, jr, js, jt, ju, jv, jw, jx, jy, ᠾ As String
+End Module
