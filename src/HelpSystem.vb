@@ -1,5 +1,9 @@
 Public Class HelpSystem
 
+    ''' <summary>Help pages named by the dialogs that open them.</summary>
+    Public Enum HelpTopic
+        Options = 3
+    End Enum
 
     Public Sub Activate(ByVal htm As Integer)
         Try
@@ -7,6 +11,16 @@ Public Class HelpSystem
             ' This assumes strAssemblyPath ends with a separator. For htm = 12 the viewer opens
             ' page 12.htm inside PDFConverterHelp.chm.
             Process.Start("hh.exe", gbl.strAssemblyPath & "PDFConverterHelp.chm::" & htm & ".htm")
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    ''' <summary>Opens the help page named by topic, e.g. "FilterRecords" opens FilterRecords.htm.</summary>
+    Public Sub Activate(ByVal topic As String)
+        Try
+            Me.Close()
+            Process.Start("hh.exe", gbl.strAssemblyPath & "PDFConverterHelp.chm::" & topic & ".htm")
         Catch ex As Exception
 
         End Try
@@ -30,3 +44,8 @@ Public Class HelpSystem
     End Sub
 
 End Class
+
+''' <summary>Help pages of the dialogs that name their page by where they stand.</summary>
+Public Enum LocationHelp
+    XLSConvertMode = 4
+End Enum

@@ -23,6 +23,8 @@ Partial Public Class frmRegister
         ' 90000 ms is 90 seconds.
         Timer1.Interval = 90000
         Timer1.Enabled = True
+        ' The secure code row shows only when the caller leaves room for it.
+        btnSecureCode.Visible = (frmHeight <> 1024)
 
         ' Converts the client extent to a window height by adding border and caption sizes. When
         ' frmHeight is 1024 the form ends at the top of btnSecureCode, cutting that row off;
@@ -68,6 +70,12 @@ Partial Public Class frmRegister
             ' A form shown with ShowDialog is not disposed when it closes, so it is disposed here.
             .Dispose()
         End With
+    End Sub
+
+    ''' <summary>The nag closes itself when its 90 seconds are up.</summary>
+    Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        Timer1.Enabled = False
+        Me.Close()
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click

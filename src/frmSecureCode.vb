@@ -3,6 +3,7 @@ Public Class frmSecureCode
 
     Public curAppName As String
     Public frmNumber As String
+    Private strString As String
 
     Public Sub New()
         MyBase.New()
