@@ -55,7 +55,7 @@ Public Class frmFilterDate
 
     Private Sub Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFilter.Click, btnClose.Click, btnClear.Click
         Try
-            Dim objBtn As Button = CType(sender, Button)
+            Dim objBtn As System.Windows.Forms.Button = CType(sender, System.Windows.Forms.Button)
             ' Buttons are dispatched by Name, so renaming a button breaks this.
             Select Case objBtn.Name
                 Case "btnClose"

@@ -28,7 +28,7 @@ Public Class frmFilterString
 	Private Sub btnClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClose.click, btnClear.click, btnFilter.click
 		Try
 			Dim aux_str As String
-			Dim b As Button
+			Dim b As System.Windows.Forms.Button
 
 
 			b = sender

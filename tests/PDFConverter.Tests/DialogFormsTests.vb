@@ -54,4 +54,67 @@ Public Class DialogFormsTests
         Assert.True(f.IsDisposed)
     End Sub
 
+    Private Shared Sub Click(ByVal f As Form, ByVal name As String)
+        CType(Find(f, name), System.Windows.Forms.Button).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub HelpRunsTheHelpViewerWithTheTopic()
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "hhtest" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(dir)
+        IO.File.WriteAllText(IO.Path.Combine(dir, "hh.exe"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & dir & "/topics""" & vbLf)
+        Process.Start("chmod", "+x " & dir & "/hh.exe").WaitForExit()
+        Dim path As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", dir & ":" & path)
+        Try
+            Call New HelpSystem().Activate(HelpSystem.HelpTopic.Options)
+            Threading.Thread.Sleep(500)
+            Call New HelpSystem().Activate("FilterRecords")
+            Dim until As Date = Now.AddSeconds(5)
+            While Now < until AndAlso (Not IO.File.Exists(dir & "/topics") OrElse IO.File.ReadAllLines(dir & "/topics").Length < 2)
+                Threading.Thread.Sleep(50)
+            End While
+            Assert.Equal({AppDomain.CurrentDomain.BaseDirectory & "PDFConverterHelp.chm::3.htm", AppDomain.CurrentDomain.BaseDirectory & "PDFConverterHelp.chm::FilterRecords.htm"}, IO.File.ReadAllLines(dir & "/topics"))
+        Finally
+            Environment.SetEnvironmentVariable("PATH", path)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NewTableScriptIsReturnedAndOfferedAgain()
+        Dim f As New frmNewTable
+        f.Show()
+        Assert.Contains("Oracle", Find(f, "Label1").Text)
+        Find(f, "rtxBox").Text = "CREATE TABLE T1 (ID INT)"
+        Click(f, "btnOk")
+        Assert.True(f.frmReturn)
+        Assert.Equal("CREATE TABLE T1 (ID INT)", f.NewTableScript)
+        Dim again As New frmNewTable
+        again.Show()
+        Assert.Equal("CREATE TABLE T1 (ID INT)", Find(again, "rtxBox").Text)
+        again.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FilterDialogsBuildTheirExpressionFromTheFilterButton()
+        Dim s As New frmFilterString
+        s.Show()
+        Find(s, "ComboBox1").Text = "contains"
+        Find(s, "TextBox1").Text = "abc"
+        Click(s, "btnFilter")
+        Assert.Equal("# contains^|^'abc'", s.Xpresn)
+        Assert.False(s.Visible)
+
+        Dim d As New frmFilterDate
+        d.Show()
+        Find(d, "ComboBox1").Text = ">="
+        Find(d, "TextBox1").Text = "01/02/2024"
+        Click(d, "btnClear")
+        Assert.Equal("", Find(d, "ComboBox1").Text)
+        Find(d, "ComboBox1").Text = ">="
+        Find(d, "TextBox1").Text = "01/02/2024"
+        Click(d, "btnFilter")
+        Assert.Equal(">=^|^'01/02/2024'", d.Xpresn)
+    End Sub
+
 End Class
