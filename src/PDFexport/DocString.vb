@@ -10,6 +10,11 @@ Public Class DocString
     Inherits DocObj
     Public ReadOnly ColorStat As ColorStat, sText As String
 
+    Public Sub New(ByVal ColorStat As ColorStat, ByVal sText As String)
+        Me.ColorStat = ColorStat
+        Me.sText = sText
+    End Sub
+
     Public Overrides Property aH As Double
         Get
             ' This needs the object to sit under a page, because PdfDoc is reached through the
