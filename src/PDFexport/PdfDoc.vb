@@ -41,9 +41,10 @@ Public Class PdfDoc
         Return FontProp
     End Function
 
-    ''' <summary>Gives the text as the PDF can show it: characters outside WinAnsi become "?".</summary>
+    ''' <summary>Gives the text as the PDF can show it on one line: characters outside WinAnsi become
+    ''' "?", line breaks and other control characters a space.</summary>
     Public Shared Function ToWinAnsi(ByVal s As String) As String
-        Return WinAnsi.GetString(WinAnsi.GetBytes(s))
+        Return RegularExpressions.Regex.Replace(WinAnsi.GetString(WinAnsi.GetBytes(s)), "[\x00-\x1F]", " ")
     End Function
 
     Public Sub Save(ByVal aFname As String)

@@ -15,7 +15,7 @@ Public Class PdfExportTests
         grid.Columns("Hidden").Visible = False
         grid.Columns("Name").DisplayIndex = 3
         For i As Integer = 1 To 120
-            grid.Rows.Add("Row " & i, "Zürich (" & i & ")", "secret", i * 10)
+            grid.Rows.Add("Row " & i, "Zürich" & vbLf & "(" & i & ")", "secret", i * 10)
         Next
         Dim aFname As String = Path.GetTempFileName()
         With New PDFexport.GridToPdf
