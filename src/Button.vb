@@ -99,6 +99,7 @@ Public Class Button : Inherits Control
         Catch ex As Exception
             MyBase.Dispose()
         End Try
+        AlphaButtonRoca()
 
     End Sub
 
@@ -461,6 +462,7 @@ End Property
     Protected Overrides Sub OnResize(ByVal e As EventArgs)
         Me.Bounds = New Rectangle(Me.Left, Me.Top, Me.Width, Me.Height)
         OnParentChanged(e)
+        AlphaButtonRoca()
         ' The whole face is repainted because every edge and gradient position depends on Width
         ' and Height.
         Invalidate(Bounds)
@@ -534,6 +536,20 @@ End Property
         _penAzul18 = ci.Pen21
         _penAzul19 = ci.Pen22
 
+        ' The rim that the default and hover states paint inside the left and right borders.
+        m_aMarq(0) = New Rectangle(2, 4, 2, h - 8)
+        m_aMarq(1) = New Rectangle(w - 4, 4, 2, h - 8)
+        m_aMarq(2) = New Rectangle(2, 2, w - 4, 2)
+        ' The pixels outside the rounded corners, then the four outer edges.
+        m_aBorde(0) = New Rectangle(0, 0, 2, 2)
+        m_aBorde(1) = New Rectangle(w - 2, 0, 2, 2)
+        m_aBorde(2) = New Rectangle(0, h - 2, 2, 2)
+        m_aBorde(3) = New Rectangle(w - 2, h - 2, 2, 2)
+        m_aBorde(4) = New Rectangle(0, 0, w, 1)
+        m_aBorde(5) = New Rectangle(0, h - 1, w, 1)
+        m_aBorde(6) = New Rectangle(0, 0, 1, h)
+        m_aBorde(7) = New Rectangle(w - 1, 0, 1, h)
+        m_aBorde(8) = New Rectangle(1, 1, 1, 1)
     End Sub
 
     Public Property DialogResult() As DialogResult Implements IButtonControl.DialogResult

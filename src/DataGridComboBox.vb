@@ -128,7 +128,7 @@ Public Class DataGridComboBox
 
 #Region " EVENTS "
 
-    Private Sub DataGridComboBoxGotFocus(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub DataGridComboBoxGotFocus(ByVal sender As Object, ByVal e As EventArgs) Handles Me.GotFocus
 
         Dim combo As ComboBox = sender
 
@@ -144,7 +144,7 @@ Public Class DataGridComboBox
 
     End Sub
 
-    Private Sub DataGridComboBoxTextChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub DataGridComboBoxTextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.TextChanged
         ' is the text changed must the combo look in the list ?
 
         Try
@@ -345,7 +345,7 @@ Public Class DataGridComboBox
 
     End Sub
 
-    Private Sub DataGridComboBoxKeyUP(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub DataGridComboBoxKeyUP(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyUp
         Try
 
             ' Also matches a HotKey that includes Alt: for Keys.Alt Or Keys.F4, releasing F4 while

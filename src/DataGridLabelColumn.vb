@@ -22,10 +22,10 @@ Public Class DataGridLabelColumn
 
 
     ''' <summary>
-    ''' Must be assigned before the column joins a grid, since Edit, Paint and SetDataGridInColumn
-    ''' all dereference it. Assigning a new label moves the Handles wiring below onto it.
+    ''' Created with the column, since Edit, Paint and SetDataGridInColumn all dereference it.
+    ''' Assigning another label moves the Handles wiring below onto it.
     ''' </summary>
-    Public WithEvents Label As RSLabel
+    Public WithEvents Label As New RSLabel
     Private ColorBack As System.Drawing.Color
     Private ColorFore As System.Drawing.Color
 

@@ -42,7 +42,6 @@ Partial Public Class DateTimeBox
 
                 Select Case m.WParam.ToInt32()
                     Case Keys.Enter
-                        MyBase.Finalize()
                         Dim grid As DataGrid = CType(Me.Parent, DataGrid)
                         Dim cell As DataGridCell = grid.CurrentCell
                         ' On the last visible column Enter goes down instead of right. With 5
@@ -54,16 +53,13 @@ Partial Public Class DateTimeBox
                             moveDirection = "DOWN"
                         End If
                     Case Keys.Escape
-                        MyBase.Finalize()
                         moveDirection = ""
                     Case Keys.PageUp 'handles PAGE UP
                         Dim grid As DataGrid = CType(Me.Parent, DataGrid)
                         If grid.CurrentRowIndex > 0 Then 'make sure we're not at the top row
-                            MyBase.Finalize()
                             moveDirection = "PGUP"
                         End If
                     Case Keys.PageDown 'handles PAGE DOWN
-                        MyBase.Finalize()
                         moveDirection = "PGDN"
                     Case Keys.End ' handles END
                         If readyToMove = True Then 'this handles when the textbox is selected for editing
@@ -74,7 +70,6 @@ Partial Public Class DateTimeBox
                             '   if we are let the textbox handle this normally
                             '   else make the next column have focus
                             If cell.ColumnNumber + 1 <> grid.VisibleColumnCount And box.SelectionStart >= box.TextLength Then
-                                MyBase.Finalize()
                                 moveDirection = "END"
                             End If
                         ElseIf CType(box, DateTimeTextBox).SelectionStart = 0 Then
@@ -86,7 +81,6 @@ Partial Public Class DateTimeBox
                             Dim grid As DataGrid = CType(Me.Parent, DataGrid)
                             Dim cell As DataGridCell = grid.CurrentCell
                             If cell.ColumnNumber > 0 And box.SelectionStart = 0 Then
-                                MyBase.Finalize()
                                 moveDirection = "HOME"
                             End If
                         ElseIf CType(box, DateTimeTextBox).SelectionStart = 0 Then
@@ -97,7 +91,6 @@ Partial Public Class DateTimeBox
                             Dim grid As DataGrid = CType(Me.Parent, DataGrid)
                             Dim cell As DataGridCell = grid.CurrentCell
                             If cell.ColumnNumber > 0 And box.SelectionStart = 0 Then
-                                MyBase.Finalize()
                                 moveDirection = "LEFT"
                             End If
                             ' The flag is cleared after the second press whether or not a move
@@ -109,7 +102,6 @@ Partial Public Class DateTimeBox
                     Case Keys.Up  ' handles up arrow
                         Dim grid As DataGrid = CType(Me.Parent, DataGrid)
                         If grid.CurrentRowIndex > 0 Then 'make sure we're not at the top row
-                            MyBase.Finalize()
                             moveDirection = "UP"
                         End If
 
@@ -117,7 +109,6 @@ Partial Public Class DateTimeBox
                         If readyToMove = True Then
                             ' Moves only when the caret is at or past the end of the text.
                             If box.SelectionStart >= box.TextLength Then
-                                MyBase.Finalize()
                                 moveDirection = "RIGHT"
                             End If
                             readyToMove = False
@@ -128,7 +119,6 @@ Partial Public Class DateTimeBox
                         End If
 
                     Case Keys.Down ' handles down arrow
-                        MyBase.Finalize()
                         moveDirection = "DOWN"
                 End Select
 

@@ -164,7 +164,7 @@ Public Class DateTimeTextBox
     ''' The second Select overrides the first for time stencils, so times end at 8 or 5 characters,
     ''' not 10 or 8.
     ''' </summary>
-    Private Sub DateTimeTextBox_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DateTimeTextBox_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Enter
         Try
 
             Select Case Stencil
@@ -357,6 +357,10 @@ Public Class DateTimeTextBox
             End If
         End If
         MyBase.Dispose(disposing)
+    End Sub
+
+    Public Sub New()
+        InitializeComponent()
     End Sub
 
     Private Sub InitializeComponent()

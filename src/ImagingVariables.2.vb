@@ -3,6 +3,12 @@ Imports System.Drawing
 Partial Public Class ImagingVariables
 
     ''' <summary>
+    ''' Flags that Button reads when it is created and when it paints.
+    ''' </summary>
+    Public Shared Active2 As Boolean
+    Public Shared Active3 As Boolean
+
+    ''' <summary>
     ''' Returns Nothing instead of throwing when the bytes are null or are not a readable image. The
     ''' stream is left open because GDI+ reads from it for as long as the Image lives.
     ''' </summary>

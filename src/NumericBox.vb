@@ -40,7 +40,6 @@ Public Class NumericBox
             If (box.forNavigation = True) Then
                 Select Case m.WParam.ToInt32()
                     Case Keys.Enter
-                        Finalize()
                         Dim dgrevent As DataGrid = CType(Parent, DataGrid)
                         Dim cell As DataGridCell = dgrevent.CurrentCell
                         ' Enter goes right, except in the last visible column, where it goes
@@ -51,17 +50,14 @@ Public Class NumericBox
                             _ars = "DOWN"
                         End If
                     Case Keys.Escape
-                        Finalize()
                         _ars = ""
                     Case Keys.PageUp
                         Dim dgrevent As DataGrid = CType(Parent, DataGrid)
                         ' Page Up and Up are ignored on row 0.
                         If (dgrevent.CurrentRowIndex > 0) Then
-                            Finalize()
                             _ars = "PGUP"
                         End If
                     Case Keys.PageDown
-                        Finalize()
                         _ars = "PGDN"
                     Case Keys.End
                         If (firstForKeyboardNav = True) Then
@@ -70,7 +66,6 @@ Public Class NumericBox
                             ' End leaves only when the caret is past the last character and
                             ' the cell is not in the last visible column.
                             If (cell.ColumnNumber + 1 <> dgrevent.VisibleColumnCount And box.SelectionStart >= box.TextLength) Then
-                                Finalize()
                                 _ars = "END"
                             End If
                         Else
@@ -85,7 +80,6 @@ Public Class NumericBox
                             ' Home leaves only from caret position 0 and a column after the
                             ' first.
                             If (cell.ColumnNumber > 0 And box.SelectionStart = 0) Then
-                                Finalize()
                                 _ars = "HOME"
                             End If
                         Else
@@ -98,7 +92,6 @@ Public Class NumericBox
                             Dim dgrevent As DataGrid = CType(Parent, DataGrid)
                             Dim cell As DataGridCell = dgrevent.CurrentCell
                             If (cell.ColumnNumber > 0 And box.SelectionStart = 0) Then
-                                Finalize()
                                 _ars = "LEFT"
                             End If
                             ' The flag is cleared after the second Left even when no move was
@@ -112,13 +105,11 @@ Public Class NumericBox
                     Case Keys.Up
                         Dim dgrevent As DataGrid = CType(Parent, DataGrid)
                         If (dgrevent.CurrentRowIndex > 0) Then
-                            Finalize()
                             _ars = "UP"
                         End If
                     Case Keys.Right
                         If (firstForKeyboardNav = True) Then
                             If (box.SelectionStart >= box.TextLength) Then
-                                Finalize()
                                 _ars = "RIGHT"
                             End If
                             firstForKeyboardNav = False
@@ -128,7 +119,6 @@ Public Class NumericBox
                             End If
                         End If
                     Case Keys.Down
-                        Finalize()
                         _ars = "DOWN"
                 End Select
             End If

@@ -53,21 +53,21 @@ Public Class frmDG
     Public DGAlternatingBackColor As Color
     Public DGRowHeaderWidth As Integer
     Private Shared arControlsList As New ArrayList
-    Private GridStyle As DataGridTableStyle
+    Private GridStyle As New DataGridTableStyle
     Private ds As DataSet
     Private DRColumnsList As String
     Private FristColumnAdded As String
     Private SecondColumnAdded As String
     Private LastColumnAdded As String
-    Private CancelImageString As String
-    Private CancelGoImageString As String
-    Private OKImageString As String
-    Private OKGoImageString As String
+    Private CancelImageString As String = ImageString(False, False)
+    Private CancelGoImageString As String = ImageString(False, True)
+    Private OKImageString As String = ImageString(True, False)
+    Private OKGoImageString As String = ImageString(True, True)
     Private lblBoxLX As lblBox
     Private dGridLX As dGridDT
     Private rcCurrent As DataGridCell
 
-    Private Sub frmSelectDG_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmSelectDG_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             btnCancel.Image = StringImage(CancelImageString)
             btnOk.Image = StringImage(OKImageString)
@@ -353,7 +353,7 @@ Public Class frmDG
 
     End Sub
 
-    Private Sub keypressed(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub keypressed(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.Escape Then
             ' Escape returns the starting row, so the caller sees no change.
             ReturnRow = StartRow
@@ -414,12 +414,41 @@ Public Class frmDG
         btnCancel.Image = StringImage(CancelImageString)
     End Sub
 
+    ''' <summary>
+    ''' Returns Nothing instead of throwing when the string is Nothing or no readable image.
+    ''' </summary>
     Private Function StringImage(ByVal ImgStr As String) As Image
-        Dim ChrArray As Byte() = New Byte(ImgStr.Length - 1) {}
-        ' Code page 1252 turns each character into one byte, so the string must hold the image
-        ' file's bytes one per character for Image.FromStream to read it.
-        ChrArray = System.Text.Encoding.GetEncoding(1252).GetBytes(ImgStr.ToCharArray)
-        StringImage = Image.FromStream(New IO.MemoryStream(ChrArray))
+        Try
+            Dim ChrArray As Byte() = New Byte(ImgStr.Length - 1) {}
+            ' Code page 1252 turns each character into one byte, so the string must hold the image
+            ' file's bytes one per character for Image.FromStream to read it.
+            ChrArray = System.Text.Encoding.GetEncoding(1252).GetBytes(ImgStr.ToCharArray)
+            StringImage = Image.FromStream(New IO.MemoryStream(ChrArray))
+        Catch ex As Exception
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The faces of the OK (a tick) and Cancel (a cross) boxes, 32 x 16, as image file bytes one
+    ''' per character, the form StringImage reads. The Go faces are the ones under the mouse.
+    ''' </summary>
+    Private Shared Function ImageString(ByVal ok As Boolean, ByVal go As Boolean) As String
+        Dim bmp As New Bitmap(32, 16)
+        Dim g As Graphics = Graphics.FromImage(bmp)
+        g.Clear(IIf(go, Color.Lavender, SystemColors.Control))
+        g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+        Dim p As New Pen(CType(IIf(ok, Color.SeaGreen, Color.Firebrick), Color), IIf(go, 3, 2))
+        If ok Then
+            g.DrawLines(p, New Point() {New Point(10, 8), New Point(14, 12), New Point(22, 3)})
+        Else
+            g.DrawLine(p, 11, 3, 21, 13)
+            g.DrawLine(p, 21, 3, 11, 13)
+        End If
+        g.Dispose()
+        Dim ms As New IO.MemoryStream
+        bmp.Save(ms, Imaging.ImageFormat.Png)
+        Return System.Text.Encoding.GetEncoding(1252).GetString(ms.ToArray)
     End Function
     Private Structure cStruct
         Dim Text As Integer
