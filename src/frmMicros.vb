@@ -4,6 +4,11 @@ Partial Public Class frmMicros
 
 #Region " Windows Form Designer generated code "
 
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
     'Form overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
@@ -218,7 +223,7 @@ Partial Public Class frmMicros
 #End Region
 
 
-    Private Sub frmMFOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmMFOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'size the form according to the screen resolution and the windows form border sizes
         Me.Height = Me.ProgressBar4.Top + IIf(g_bShowTutorialLinks = True, Me.Label6.Height, 5) + (SystemInformation.FrameBorderSize.Height * 2) + (SystemInformation.Border3DSize.Height * 2) + SystemInformation.CaptionHeight + 5

@@ -55,30 +55,67 @@ Public Class DialogFormsTests
     End Sub
 
     Private Shared Sub Click(ByVal f As Form, ByVal name As String)
-        CType(Find(f, name), System.Windows.Forms.Button).PerformClick()
+        Dim b As Object = Find(f, name)
+        b.PerformClick()
     End Sub
 
-    <Fact>
-    Public Sub HelpRunsTheHelpViewerWithTheTopic()
+    ''' <summary>Runs act with a recording hh.exe first on the PATH; returns the arguments it got.</summary>
+    Private Shared Function HelpTopicsShownBy(ByVal count As Integer, ByVal act As Action) As String()
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "hhtest" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(dir)
-        IO.File.WriteAllText(IO.Path.Combine(dir, "hh.exe"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & dir & "/topics""" & vbLf)
+        IO.File.WriteAllText(dir & "/hh.exe", "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & dir & "/topics""" & vbLf)
         Process.Start("chmod", "+x " & dir & "/hh.exe").WaitForExit()
         Dim path As String = Environment.GetEnvironmentVariable("PATH")
         Environment.SetEnvironmentVariable("PATH", dir & ":" & path)
         Try
-            Call New HelpSystem().Activate(HelpSystem.HelpTopic.Options)
-            Threading.Thread.Sleep(500)
-            Call New HelpSystem().Activate("FilterRecords")
+            act()
             Dim until As Date = Now.AddSeconds(5)
-            While Now < until AndAlso (Not IO.File.Exists(dir & "/topics") OrElse IO.File.ReadAllLines(dir & "/topics").Length < 2)
+            While Now < until AndAlso (Not IO.File.Exists(dir & "/topics") OrElse IO.File.ReadAllLines(dir & "/topics").Length < count)
                 Threading.Thread.Sleep(50)
             End While
-            Assert.Equal({AppDomain.CurrentDomain.BaseDirectory & "PDFConverterHelp.chm::3.htm", AppDomain.CurrentDomain.BaseDirectory & "PDFConverterHelp.chm::FilterRecords.htm"}, IO.File.ReadAllLines(dir & "/topics"))
+            Return If(IO.File.Exists(dir & "/topics"), IO.File.ReadAllLines(dir & "/topics"), New String() {})
         Finally
             Environment.SetEnvironmentVariable("PATH", path)
         End Try
+    End Function
+
+    <Fact>
+    Public Sub HelpRunsTheHelpViewerWithTheTopic()
+        Dim chm As String = AppDomain.CurrentDomain.BaseDirectory & "PDFConverterHelp.chm::"
+        Assert.Equal({chm & "3.htm", chm & "FilterRecords.htm"}, HelpTopicsShownBy(2, Sub()
+                                                                                        Call New HelpSystem().Activate(HelpSystem.HelpTopic.Options)
+                                                                                        Threading.Thread.Sleep(500)
+                                                                                        Call New HelpSystem().Activate("FilterRecords")
+                                                                                    End Sub))
     End Sub
+
+    <Fact>
+    Public Sub MicrosListIsSavedWithOneTickAndReadBack()
+        Dim f As New frmMicros
+        f.Show()
+        Dim list = CType(Find(f, "chListBox"), CheckedListBox)
+        list.Items.Add("a.exe | /opt/a.exe")
+        list.Items.Add("b c.exe | /opt/b c.exe")
+        list.SetItemChecked(0, True)
+        list.SelectedIndex = 1
+        list.SetItemChecked(1, True)
+        Assert.Equal({chmTopic(22)}, HelpTopicsShownBy(1, Sub() Click(f, "Button2")))
+        Click(f, "btnRun")
+        Try
+            Dim again As New frmMicros
+            again.Show()
+            list = CType(Find(again, "chListBox"), CheckedListBox)
+            Assert.Equal({"a.exe | /opt/a.exe", "b c.exe | /opt/b c.exe"}, list.Items.Cast(Of String).ToArray())
+            Assert.Equal({1}, list.CheckedIndices.Cast(Of Integer).ToArray())
+            again.Close()
+        Finally
+            DeleteSetting("PDFConverter", "Micros")
+        End Try
+    End Sub
+
+    Private Shared Function chmTopic(ByVal n As Integer) As String
+        Return AppDomain.CurrentDomain.BaseDirectory & "PDFConverterHelp.chm::" & n & ".htm"
+    End Function
 
     <Fact>
     Public Sub NewTableScriptIsReturnedAndOfferedAgain()
