@@ -17,4 +17,6 @@ Module gbl
     Public NotEnoughMemory As Boolean
     ''' <summary>frmMicros shows its tutorial line.</summary>
     Public g_bShowTutorialLinks As Boolean
+    ''' <summary>frmTransXSetTbl's table: the folder of TableSet.mdb (ending in a separator), and the source file and table its rows belong to. Set before the dialog is created.</summary>
+    Public strPgPath, strFileName, strTableName As String
 End Module
