@@ -152,6 +152,72 @@ Public Class DialogFormsTests
         Find(d, "TextBox1").Text = "01/02/2024"
         Click(d, "btnFilter")
         Assert.Equal(">=^|^'01/02/2024'", d.Xpresn)
+
+        Dim n As New frmFilterNumeric
+        n.Show()
+        Find(n, "ComboBox1").Text = ">"
+        Find(n, "TextBox1").Text = "5"
+        Find(n, "ComboBox2").Text = "<"
+        Find(n, "TextBox2").Text = "9"
+        Click(n, "btnFilter")
+        Assert.Equal(">^|^5^and^<^|^9", n.Xpresn)
+    End Sub
+
+    ''' <summary>A program-wide value of module gbl.</summary>
+    Private Shared Property Gbl(ByVal name As String) As Object
+        Get
+            Return GetType(frmMicros).Assembly.GetType("PDFConverter.gbl").GetField(name).GetValue(Nothing)
+        End Get
+        Set(ByVal value As Object)
+            GetType(frmMicros).Assembly.GetType("PDFConverter.gbl").GetField(name).SetValue(Nothing, value)
+        End Set
+    End Property
+
+    <Fact>
+    Public Sub XlsConvertModeSetsFastModeAndWhetherToAskAgain()
+        Gbl("fastMode") = False
+        Gbl("showDialogOnXlsConvert") = True
+        Dim f As New frmXlsConvertMode
+        f.Show()
+        CType(Find(f, "rbFastXls1"), RadioButton).Checked = True
+        Assert.StartsWith("Fast conversion mode", Find(f, "lbl").Text)
+        CType(Find(f, "chbDont"), CheckBox).Checked = True
+        Click(f, "btnOk")
+        Assert.True(Gbl("fastMode"))
+        Assert.False(Gbl("showDialogOnXlsConvert"))
+    End Sub
+
+    ''' <summary>Closes the first modal window that opens; returns a function giving its caption.</summary>
+    Private Shared Function CloseDialogWhenItOpens() As Func(Of String)
+        Dim seen As String = Nothing
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each w As Form In Application.OpenForms
+                                   If w.Modal Then t.Stop() : seen = w.Text : w.Close() : Return
+                               Next
+                           End Sub
+        t.Start()
+        Return Function() seen
+    End Function
+
+    <Fact>
+    Public Sub OpenDatabaseWithAWrongConnectionShowsTheErrorAndKeepsTheLastValues()
+        Gbl("SaveConn") = True
+        Gbl("DatabaseType") = 0
+        Gbl("LastUsername") = "SCOTT"
+        Dim f As New frmOpenDB
+        f.Show()
+        Assert.Equal("SCOTT", Find(f, "txbxUserName").Text)
+        CType(Find(f, "rbSQLServer"), RadioButton).Checked = True
+        Assert.Equal(1, Gbl("DatabaseType"))
+        Find(f, "txbxUserName").Text = "sa"
+        Find(f, "txbxConnStr").Text = "no-such-server"
+        Dim shown = CloseDialogWhenItOpens()
+        Click(f, "btnOk")
+        Assert.Equal("Connection Error", shown())
+        Assert.False(f.ReturnCode)
+        Assert.Equal("SCOTT", Find(f, "txbxUserName").Text)
+        f.Close()
     End Sub
 
 End Class
