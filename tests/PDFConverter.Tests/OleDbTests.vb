@@ -1,0 +1,145 @@
+Imports System.IO
+
+' The OleDb stand-in (stubs/OleDb) with the SQL the program sends. Its classes share their names with
+' System.Data's, so the tests reach them by name and call them late-bound.
+Public Class OleDbTests
+
+    Private Shared Function OleDb(ByVal name As String, ByVal ParamArray args As Object()) As Object
+        Return Activator.CreateInstance(GetType(PDFConverter.DataTableDistinct).Assembly.GetType("System.Data.OleDb." & name), args)
+    End Function
+
+    ' A copy of the blank database the program ships as AccessXML.dll.
+    Private Shared Function BlankDatabase(ByVal fileName As String) As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "oledbtests")
+        Directory.CreateDirectory(folder)
+        Dim target As String = Path.Combine(folder, fileName)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AccessXML.dll"), target, True)
+        Return target
+    End Function
+
+    Private Shared Function Query(ByVal connection As Object, ByVal sql As String, ByVal ParamArray values As Object()) As DataTable
+        Dim command As Object = OleDb("OleDbCommand", sql, connection)
+        For Each value As Object In values
+            command.Parameters.AddWithValue("?", value)
+        Next
+        Dim adapter As Object = OleDb("OleDbDataAdapter")
+        adapter.TableMappings.Add("Table", "Result")
+        adapter.SelectCommand = command
+        Dim data As New DataSet
+        adapter.Fill(data)
+        Return data.Tables("Result")
+    End Function
+
+    <Fact>
+    Public Sub JetDatabaseTakesTheTablesAndRowsThatTheConversionsWrite()
+        Dim connection As Object = OleDb("OleDbConnection", "Provider=Microsoft.JET.OLEDB.4.0;Data Source = " & BlankDatabase("TEMP_XLS.mdb"))
+        connection.Open()
+        OleDb("OleDbCommand", "Create table [Sheet 1] (Name Text(10), Notes Memo, Qty Double, Born Date)", connection).ExecuteNonQuery()
+        Dim insert As Object = OleDb("OleDbCommand", "Insert into [Sheet 1] values (?, ?, ?, ?)", connection)
+        For Each value As Object In {"pear", "0012", "3.5", "12/15/2020"}
+            insert.Parameters.Add("p", 202).Value = value
+        Next
+        Assert.Equal(1, insert.ExecuteNonQuery())
+
+        Dim tables As DataTable = connection.GetOleDbSchemaTable(OleDb("OleDbSchemaGuid").GetType().GetField("Tables").GetValue(Nothing), New Object() {Nothing, Nothing, Nothing, "TABLE"})
+        Assert.Equal("Sheet 1", tables.Rows(0)("TABLE_NAME"))
+        Dim reader As Object = OleDb("OleDbCommand", "SELECT * FROM [Sheet 1]", connection).ExecuteReader()
+        Assert.True(reader.Read())
+        Assert.Equal("0012", reader.GetValue(1))
+        Assert.Equal("DBTYPE_WLONGVARCHAR", reader.GetDataTypeName(1))
+        Assert.Equal(3.5, reader.GetDouble(2))
+        Assert.Equal(New Date(2020, 12, 15), reader.GetDateTime(3))
+        Assert.Equal("System.Double", reader.GetSchemaTable().Rows(2)("DataType").ToString())
+        connection.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ExcelWorkbookReadsThroughJetExcel8()
+        Dim book As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "small.xls")
+        Dim connection As Object = OleDb("OleDbConnection", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & book & ";Extended Properties=""Excel 8.0;""")
+        connection.Open()
+        Dim sheets As DataTable = connection.GetOleDbSchemaTable(Guid.Empty, New Object() {Nothing, Nothing, Nothing, "TABLE"})
+        Assert.Equal({"'My Notes$'", "Sheet1$"}, sheets.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("TABLE_NAME"))).ToArray())
+        Dim rows As DataTable = Query(connection, "SELECT * FROM [Sheet1$]")
+        Assert.Equal({"Name", "Qty", "When"}, rows.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray())
+        Assert.Equal(5.5, rows.Rows(1)("Qty"))
+        Assert.Equal(New Date(2021, 3, 4), rows.Rows(1)("When"))
+        connection.Close()
+
+        ' The conversion reads one row at a time with no header: [Sheet1$A2:IV2].
+        connection = OleDb("OleDbConnection", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & book & ";Extended Properties=""Excel 8.0;hdr=no""")
+        connection.Open()
+        Dim reader As Object = OleDb("OleDbCommand", "SELECT * FROM [Sheet1$A2:IV2]", connection).ExecuteReader()
+        Assert.True(reader.Read())
+        Assert.Equal(3, reader.FieldCount)
+        Assert.Equal("F1", reader.GetName(0))
+        Assert.Equal("apple", reader.GetValue(0))
+        Assert.Equal("DBTYPE_R8", reader.GetDataTypeName(1))
+        Assert.False(reader.Read())
+    End Sub
+
+    Private Shared Function Server(ByVal connectionString As String, ByVal database As String) As Object
+        Environment.SetEnvironmentVariable("PDFCONVERTER_DATABASES", Path.GetDirectoryName(BlankDatabase(database & ".db")))
+        Dim connection As Object = OleDb("OleDbConnection", connectionString)
+        connection.Open()
+        For Each sql As String In {"create table dept (id integer primary key, name varchar2(30) not null unique)",
+                                   "create table emp (id integer primary key, dept_id integer references dept(id), ename varchar2(20), notes long, hired date)",
+                                   "create index emp_name on emp (ename desc)", "insert into dept values (10, 'SALES')", "insert into dept values (20, 'RESEARCH')"}
+            OleDb("OleDbCommand", sql, connection).ExecuteNonQuery()
+        Next
+        Return connection
+    End Function
+
+    <Fact>
+    Public Sub OracleCatalogAnswersFromTheDatabaseSchema()
+        Dim connection As Object = Server("Provider=MSDAORA; Data Source=ORCL; User ID=scott; Password=tiger;", "ORCL")
+        Assert.Equal({"dept", "emp"}, Query(connection, "select table_name from all_tables where owner=? order by table_name", "SCOTT").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray())
+        Assert.Equal("LONG", Query(connection, "select DATA_TYPE,COLUMN_NAME from user_tab_columns where table_name=? and COLUMN_NAME=?", "EMP", "NOTES").Rows(0)(0))
+        Dim constraints As DataTable = Query(connection, "select a.CONSTRAINT_NAME, a.CONSTRAINT_TYPE, b.COLUMN_NAME, a.SEARCH_CONDITION, a.R_CONSTRAINT_NAME, a.DELETE_RULE , a.Status, a.DEFERRABLE, a.LAST_CHANGE from USER_CONSTRAINTS a, USER_CONS_COLUMNS b where a.TABLE_NAME = ? and a.OWNER=? and a.TABLE_NAME = b.TABLE_NAME and a.CONSTRAINT_NAME = b.CONSTRAINT_NAME order by a.CONSTRAINT_TYPE, a.CONSTRAINT_NAME, b.POSITION", "DEPT", "SCOTT")
+        Assert.Equal({"C name", "P id", "U name"}, constraints.Rows.Cast(Of DataRow).Select(Function(r) r(1) & " " & r(2)).ToArray())
+        Dim referenced As String = Query(connection, "select R_CONSTRAINT_NAME from USER_CONSTRAINTS where TABLE_NAME=? and CONSTRAINT_TYPE='R'", "EMP").Rows(0)(0)
+        Assert.Equal("dept", Query(connection, "select table_name from USER_CONSTRAINTS where CONSTRAINT_NAME=?", referenced).Rows(0)(0))
+        Dim indexes As DataTable = Query(connection, "select a.index_name, b.COLUMN_POSITION, b.column_name, b.DESCEND, a.index_type, a.uniqueness, a.compression, a.status from user_indexes a, USER_IND_COLUMNS b where a.table_name=b.table_name and a.index_name=b.index_name and a.table_name=? and a.table_owner=? order by a.index_name, b.COLUMN_POSITION", "EMP", "SCOTT")
+        Assert.Equal("emp_name ename DESC NONUNIQUE", String.Join(" ", indexes.Rows(0)(0), indexes.Rows(0)(2), indexes.Rows(0)(3), indexes.Rows(0)(5)))
+
+        ' The grid's write-back: an update by ROWID with to_date, then COMMIT; and a view replaced.
+        Dim update As Object = OleDb("OleDbCommand", "UPDATE emp SET hired=to_date(?,'mm/dd/yyyy HH24:MI:SS') where ROWID=?", connection)
+        OleDb("OleDbCommand", "insert into emp (id, dept_id, ename) values (1, 10, 'KING')", connection).ExecuteNonQuery()
+        Dim rowId As Object = Query(connection, "SELECT t.*, ROWID FROM emp t").Rows(0)("ROWID")
+        update.Parameters.AddWithValue("p", "11/17/1981 00:00:00")
+        update.Parameters.AddWithValue("ROWID", rowId)
+        Assert.Equal(1, update.ExecuteNonQuery())
+        OleDb("OleDbCommand", "COMMIT", connection).ExecuteNonQuery()
+        Assert.Equal(New Date(1981, 11, 17), Query(connection, "select hired from emp").Rows(0)(0))
+        For Each body As String In {"select ename from emp", "select ename, hired from emp"}
+            OleDb("OleDbCommand", "Create or replace View staff as " & body, connection).ExecuteNonQuery()
+        Next
+        Assert.Equal("select ename, hired from emp", Query(connection, "select * from all_views where owner=? order by view_name", "SCOTT").Rows(0)("TEXT"))
+        connection.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SqlServerCatalogAndTopAnswerFromTheDatabase()
+        Dim connection As Object = Server("Provider=SQLOLEDB.1;Password=x;Persist Security Info=True;User ID=sa;Initial Catalog=pubs;Data Source=localhost;Extended Properties='';", "pubs")
+        Dim tables As DataTable = Query(connection, "select name,id from sysobjects where type='U'")
+        Assert.Equal(2, tables.Rows.Count)
+        Dim columns As DataTable = Query(connection, "select a.colid, a.name, a.xtype as typeID, b.name as typeName, a.length, a.prec, a.scale, a.isnullable, a.cdefault as defaultID, a.domain as domainID, a.offset, a.status, a.iscomputed from syscolumns a, systypes b where a.id=? and a.xtype=b.xtype and b.xtype=b.xusertype order by a.colid", tables.Rows(0)("id").ToString())
+        Assert.Equal("id INTEGER name VARCHAR2", String.Join(" ", columns.Rows.Cast(Of DataRow).Select(Function(r) r("name") & " " & r("typeName"))))
+        Assert.Equal(38L, Query(connection, "select SUM(length) AS RowLen from syscolumns where id=(select top 1 id from sysobjects where type='U' and name=?)", "dept").Rows(0)(0))
+        Assert.Equal(1, Query(connection, "SELECT TOP 1 * FROM [dept]").Rows.Count)
+        connection.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FailuresComeBackAsOleDbExceptions()
+        Dim connection As Object = OleDb("OleDbConnection", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & BlankDatabase("bad.mdb"))
+        connection.Open()
+        Dim badSql As Exception = Record.Exception(Sub() OleDb("OleDbCommand", "Create table (", connection).ExecuteNonQuery())
+        Assert.Equal("OleDbException", badSql.GetType().Name)
+        Dim missing As Exception = Record.Exception(Sub() OleDb("OleDbConnection", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=/nowhere/x.mdb").Open())
+        Assert.Equal("OleDbException", missing.GetType().Name)
+        Dim closed As Exception = Record.Exception(Sub() OleDb("OleDbCommand", "select 1", OleDb("OleDbConnection", "")).ExecuteReader())
+        Assert.IsType(Of InvalidOperationException)(closed)
+    End Sub
+
+End Class
