@@ -220,4 +220,41 @@ Public Class DialogFormsTests
         f.Close()
     End Sub
 
+    <Fact>
+    Public Sub TransXTableSettingsReplaceTheTablesRowsInSets()
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "transx" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(dir)
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AccessXML.dll"), dir & "TableSet.mdb")
+        Dim stub = Function(name As String, args As Object()) Activator.CreateInstance(GetType(frmMicros).Assembly.GetType("System.Data.OleDb." & name), args)
+        Dim cn As Object = stub("OleDbConnection", {"Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & dir & "TableSet.mdb"})
+        cn.Open()
+        For Each command As String In {"Create table Sets (fileName text, tableName text, ColumnName text, Type text, Constant text, Virtual text, Translate_ text, LookUpKey double, Query memo)",
+                         "Create table DataTypes (Type text)", "Insert into DataTypes values ('number')", "Insert into DataTypes values ('string')",
+                         "Create table Virtual (Virtual text)", "Insert into Virtual values ('Yes')",
+                         "Create table TempSet (ColumnName text, Type text, Constant text, Virtual text, Translate_ text, LookUpKey double, Query memo)",
+                         "Insert into TempSet values ('ID', 'number', '', '', '', 1, '')",
+                         "Insert into Sets values ('src.mdb', 'People', 'Old', 'number', '', '', '', 2, '')"}
+            stub("OleDbCommand", {command, cn}).ExecuteNonQuery()
+        Next
+        cn.Close()
+        Gbl("strPgPath") = dir
+        Gbl("strFileName") = "src.mdb"
+        Gbl("strTableName") = "People"
+
+        Dim f As New frmTransXSetTbl
+        f.Show()
+        Dim grid = CType(Find(f, "DataGrid1"), DataGrid)
+        grid.Focus()
+        grid.CurrentCell = New DataGridCell(0, 1)
+        grid.Controls.OfType(Of ComboBox)().Single(Function(c) c.Visible).SelectedIndex = 1
+        grid.CurrentCell = New DataGridCell(0, 0)
+        Click(f, "btnOk")
+
+        cn.Open()
+        Dim rows As New DataTable
+        stub("OleDbDataAdapter", {"Select fileName, tableName, ColumnName, Type, LookUpKey from Sets", cn}).Fill(rows)
+        cn.Close()
+        Assert.Equal({"src.mdb|People|ID|string|1"}, rows.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray())
+    End Sub
+
 End Class
