@@ -28,12 +28,13 @@ Public Class DialogFormsTests
 
     <Fact>
     Public Sub SecureCodeHoldsTheFirstFixedDrivesLetterSizeAndReversedSerial()
-        Dim drive As Object = New Scripting.FileSystemObject().Drives.Item("A")
+        Dim drives As Scripting.Drives = New Scripting.FileSystemObject().Drives
+        Dim drive As Scripting.Drive = Enumerable.Range(0, drives.Count).Select(Function(i) drives.Item(Chr(65 + i))).First(Function(d) d.IsReady AndAlso d.DriveType = Scripting.DriveTypeConst.Fixed)
         Dim f As New frmSecureCode With {.curAppName = "PDF Converter", .frmNumber = "68072"}
         f.Show()
         Dim code As String = Find(f, "TextBox1").Text
         f.Close()
-        Assert.Equal("B", code.Substring(0, 1))
+        Assert.Equal(Chr(Asc(drive.DriveLetter) + 1), code.Substring(0, 1))
         Dim parts() As String = code.Substring(1).Split("d"c)
         Assert.Equal(CStr(drive.TotalSize), Digits(parts(0)))
         Assert.Equal(CStr(Math.Abs(drive.SerialNumber)), StrReverse(Digits(parts(1))))
