@@ -164,28 +164,28 @@ Public Class DialogFormsTests
         Assert.Equal(">^|^5^and^<^|^9", n.Xpresn)
     End Sub
 
-    ''' <summary>A program-wide value of module gbl.</summary>
-    Private Shared Property Gbl(ByVal name As String) As Object
+    ''' <summary>A program-wide value of one of the program's modules.</summary>
+    Private Shared Property Field(ByVal moduleName As String, ByVal name As String) As Object
         Get
-            Return GetType(frmMicros).Assembly.GetType("PDFConverter.gbl").GetField(name).GetValue(Nothing)
+            Return GetType(frmMicros).Assembly.GetType("PDFConverter." & moduleName).GetField(name).GetValue(Nothing)
         End Get
         Set(ByVal value As Object)
-            GetType(frmMicros).Assembly.GetType("PDFConverter.gbl").GetField(name).SetValue(Nothing, value)
+            GetType(frmMicros).Assembly.GetType("PDFConverter." & moduleName).GetField(name).SetValue(Nothing, value)
         End Set
     End Property
 
     <Fact>
     Public Sub XlsConvertModeSetsFastModeAndWhetherToAskAgain()
-        Gbl("fastMode") = False
-        Gbl("showDialogOnXlsConvert") = True
+        Field("gbl", "fastMode") = False
+        Field("gbl", "showDialogOnXlsConvert") = True
         Dim f As New frmXlsConvertMode
         f.Show()
         CType(Find(f, "rbFastXls1"), RadioButton).Checked = True
         Assert.StartsWith("Fast conversion mode", Find(f, "lbl").Text)
         CType(Find(f, "chbDont"), CheckBox).Checked = True
         Click(f, "btnOk")
-        Assert.True(Gbl("fastMode"))
-        Assert.False(Gbl("showDialogOnXlsConvert"))
+        Assert.True(Field("gbl", "fastMode"))
+        Assert.False(Field("gbl", "showDialogOnXlsConvert"))
     End Sub
 
     ''' <summary>Closes the first modal window that opens; returns a function giving its caption.</summary>
@@ -203,14 +203,14 @@ Public Class DialogFormsTests
 
     <Fact>
     Public Sub OpenDatabaseWithAWrongConnectionShowsTheErrorAndKeepsTheLastValues()
-        Gbl("SaveConn") = True
-        Gbl("DatabaseType") = 0
-        Gbl("LastUsername") = "SCOTT"
+        Field("gbl", "SaveConn") = True
+        Field("gbl", "DatabaseType") = 0
+        Field("gbl", "LastUsername") = "SCOTT"
         Dim f As New frmOpenDB
         f.Show()
         Assert.Equal("SCOTT", Find(f, "txbxUserName").Text)
         CType(Find(f, "rbSQLServer"), RadioButton).Checked = True
-        Assert.Equal(1, Gbl("DatabaseType"))
+        Assert.Equal(1, Field("gbl", "DatabaseType"))
         Find(f, "txbxUserName").Text = "sa"
         Find(f, "txbxConnStr").Text = "no-such-server"
         Dim shown = CloseDialogWhenItOpens()
@@ -219,6 +219,32 @@ Public Class DialogFormsTests
         Assert.False(f.ReturnCode)
         Assert.Equal("SCOTT", Find(f, "txbxUserName").Text)
         f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PrintDialogShowsRegisterWhenUnregisteredElseReturnsTheChosenButton()
+        Dim f As New frmPrint With {.Title = "People"}
+        f.Show()
+        Dim shown = CloseDialogWhenItOpens()
+        Click(f, "btnPreview")
+        Assert.Equal("Please Register", shown())
+        Assert.Equal(0, f.Result)
+
+        Field("LicenseData", "usingDemo") = False
+        Try
+            f = New frmPrint With {.Title = "People"}
+            f.Show()
+            Assert.Equal("People", Find(f, "txbTitle").Text)
+            CType(Find(f, "chbBlWh"), CheckBox).Checked = False
+            Find(f, "txbTitle").Text = "All people"
+            Click(f, "btnPreview")
+            Assert.Equal(3, f.Result)
+            Assert.Equal("All people", f.Title)
+            Assert.Equal("0", GetSetting("PDFConverter", "PrinterOptions", "bBlackWhite"))
+        Finally
+            Field("LicenseData", "usingDemo") = True
+            DeleteSetting("PDFConverter", "PrinterOptions")
+        End Try
     End Sub
 
     <Fact>
@@ -238,9 +264,9 @@ Public Class DialogFormsTests
             stub("OleDbCommand", {command, cn}).ExecuteNonQuery()
         Next
         cn.Close()
-        Gbl("strPgPath") = dir
-        Gbl("strFileName") = "src.mdb"
-        Gbl("strTableName") = "People"
+        Field("gbl", "strPgPath") = dir
+        Field("gbl", "strFileName") = "src.mdb"
+        Field("gbl", "strTableName") = "People"
 
         Dim f As New frmTransXSetTbl
         f.Show()
