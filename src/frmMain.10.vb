@@ -90,19 +90,19 @@ Partial Public Class frmMain
         ' the default. This pattern repeats for every setting below.
         If (ValueName = "") Then ValueName = "0" : SaveSetting("PDFConverter", "Options", "MultipleTables", ValueName)
         ' Only the exact text "1" counts as on. "0", "True" or any other text is off.
-        mrt.bMultipleTables = (ValueName = "1")                                                             'A. Options
+        _IncludeMultiTablesOnFly = (ValueName = "1")                                                             'A. Options
         ' Multiple-table mode shows tree checkboxes and hides the single-table grid and its
         ' navigator. The two visibility lines must stay the inverse of this flag.
-        tvwData.CheckBoxes = mrt.bMultipleTables                                                            'A. Options
-        DataGridView1.Visible = Not (mrt.bMultipleTables)                                                   'A. Options
-        BindingNavigator1.Visible = Not (mrt.bMultipleTables)                                               'A. Options
+        tvwData.CheckBoxes = _IncludeMultiTablesOnFly                                                            'A. Options
+        DataGridView1.Visible = Not (_IncludeMultiTablesOnFly)                                                   'A. Options
+        BindingNavigator1.Visible = Not (_IncludeMultiTablesOnFly)                                               'A. Options
         ' The three toolbar buttons start disabled here, whatever the stored options say.
-        btnOptions.Image = StringImage(gifPreferences) : btnOptions.ImageScaling = ToolStripItemImageScaling.None : btnOptions.Enabled = False
-        btnPrint.Image = StringImage(gifPrint) : btnPrint.ImageScaling = ToolStripItemImageScaling.None : btnPrint.Enabled = False
-        btnFilter.Image = StringImage(gifFilter) : btnFilter.ImageScaling = ToolStripItemImageScaling.None : btnFilter.Enabled = False
+        btnOptions.Image = CopyVar.StringImage(CopyVar.gifPreferences) : btnOptions.ImageScaling = ToolStripItemImageScaling.None : btnOptions.Enabled = False
+        btnPrint.Image = CopyVar.StringImage(CopyVar.gifPrint) : btnPrint.ImageScaling = ToolStripItemImageScaling.None : btnPrint.Enabled = False
+        btnFilter.Image = CopyVar.StringImage(CopyVar.gifFilter) : btnFilter.ImageScaling = ToolStripItemImageScaling.None : btnFilter.Enabled = False
         ' Exactly one grid fills the client area, matching the visibility set above. The other
         ' grid is undocked or docked at the bottom.
-        If mrt.bMultipleTables Then
+        If _IncludeMultiTablesOnFly Then
             DataGrid1.Dock = DockStyle.Fill
             DataGridView1.Dock = DockStyle.None
         Else
@@ -112,388 +112,388 @@ Partial Public Class frmMain
 
         ValueName = GetSetting("PDFConverter", "Options", "allowXSL")                                       'A. Options
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "allowXSL", ValueName)
-        mrt.bUseXSLT = (ValueName = "1")                                                                    'A. Options
+        _AllowAllTagsFromXSL = (ValueName = "1")                                                                    'A. Options
 
         ValueName = GetSetting("PDFConverter", "Options", "SetTransX")                                      'A. Options
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "SetTransX", ValueName)
-        mrt.bSetTransX = (ValueName = "1")                                                                  'A. Options
+        _SetTransX = (ValueName = "1")                                                                  'A. Options
 
         ValueName = GetSetting("PDFConverter", "Options", "Scenario")                                       'A. Options
         If (ValueName = "") Then ValueName = "0" : SaveSetting("PDFConverter", "Options", "Scenario", ValueName)
-        mrt.bScenario = (ValueName = "1")                                                                   'A. Options
+        _Scenario = (ValueName = "1")                                                                   'A. Options
 
         ValueName = GetSetting("PDFConverter", "Options", "EncodeLow")                                      'A. Options
         If (ValueName = "") Then ValueName = "0" : SaveSetting("PDFConverter", "Options", "EncodeLow", ValueName)
-        mrt.bEncodeLow = (ValueName = "1")                                                                  'A. Options
+        _EncodeLowBit = (ValueName = "1")                                                                  'A. Options
 
         ValueName = GetSetting("PDFConverter", "Options", "Delimited")                                      'A. Options
         If (ValueName = "") Then ValueName = "0" : SaveSetting("PDFConverter", "Options", "Delimited", ValueName)
-        mrt.bDelimited = (ValueName = "1")                                                                  'A. Options
+        _Delimited = (ValueName = "1")                                                                  'A. Options
 
         ValueName = GetSetting("PDFConverter", "Options", "DelimitedChr")                                   'A. Options
         If (ValueName = "") Then ValueName = ";" : SaveSetting("PDFConverter", "Options", "DelimitedChr", ValueName)
         ' The delimiter is kept as raw text. Because "" counts as missing, an empty delimiter can
         ' never persist and reverts to ";" on the next start.
-        mrt.sDelimitedChr = ValueName                                                                       'A. Options
+        _DelimitedChar = ValueName                                                                       'A. Options
 
         ValueName = GetSetting("PDFConverter", "Options", "DateTimeCellFormat")                             'A. Options
         If (ValueName = "") Then ValueName = "3" : SaveSetting("PDFConverter", "Options", "DateTimeCellFormat", ValueName)
-        mrt.iDateTimeCellFormat = ValueName                                                                 'A. Options
+        _DateTimeFormat = ValueName                                                                 'A. Options
 
         ValueName = GetSetting("PDFConverter", "Options", "EmptyTags")                                      'A. Options
         If (ValueName = "") Then ValueName = "0" : SaveSetting("PDFConverter", "Options", "EmptyTags", ValueName)
-        mrt.bWriteEmptyTags = (ValueName = "1")                                                             'A. Options
+        _SkipEmptyTags = (ValueName = "1")                                                             'A. Options
 
         ValueName = GetSetting("PDFConverter", "Options", "WritMeth")                                       'A. Options
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "WritMeth", ValueName)
-        mrt.iWrireMETH = ValueName                                                                          'A. Options
+        _DBWritingMethod = ValueName                                                                          'A. Options
 
         ValueName = GetSetting("PDFConverter", "Options", "MappingMethod")                                  'A. Options
         If (ValueName = "") Then
             ' On first run the flag is set True directly, without the day test in the Else branch.
-            ValueName = "ReFC0A_FV" : SaveSetting("PDFConverter", "Options", "MappingMethod", ValueName) : mrt.bImplicitMapping = True
+            ValueName = "ReFC0A_FV" : SaveSetting("PDFConverter", "Options", "MappingMethod", ValueName) : _MppngMthdEPdf = True
         Else
             ' Mid is 1-based, so this looks at the fifth character. Chr(64 + Now.Day) runs from
             ' Chr(65) on the 1st to Chr(95) on the 31st, so the same stored text can give a
             ' different result on different days. A stored value shorter than five characters
             ' makes Mid return "", which never matches, so the flag is then True.
-            mrt.bImplicitMapping = Not (Mid(ValueName, 5, 1) = Chr(64 + Now.Day))                           'A. Options
+            _MppngMthdEPdf = Not (Mid(ValueName, 5, 1) = Chr(64 + Now.Day))                           'A. Options
         End If
 
         ValueName = GetSetting("PDFConverter", "Options", "MappMeth")                                       'A. Options
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "MappMeth", ValueName)
-        mrt.iMapMETH = ValueName                                                                            'A. Options
+        _MappingMethod = ValueName                                                                            'A. Options
 
         ValueName = GetSetting("PDFConverter", "Options", "WordWdth")                                       'A. Options
         If (ValueName = "") Then ValueName = "80" : SaveSetting("PDFConverter", "Options", "WordWdth", ValueName)
-        mrt.iWordWdth = ValueName                                                                           'A. Options
+        _LineWidth = ValueName                                                                           'A. Options
 
         ValueName = GetSetting("PDFConverter", "Options", "RidDBtags")                                      'A. Options
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "RidDBtags", ValueName)
-        mrt.bRidDBtags = (ValueName = "1")                                                                  'A. Options
+        _RidDBTagsIfOrphan = (ValueName = "1")                                                                  'A. Options
         ' Uses the heights the label, top panel and menu have at the moment this method runs.
         DIO_out = Me.lblSource.Height + Me.pnlTop.Height + Me.MainMenu1.Height + 5                          'property of the very above MenuStrip + 5 (gap)
 
         ValueName = GetSetting("PDFConverter", "Positions", "OpenFiltIn")                                   'B. Positions
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Positions", "OpenFiltIn", ValueName)
-        mrt.iFrmFilterPosToOpen = ValueName                                                                 'B. Positions
+        iFilterIndexIn = ValueName                                                                 'B. Positions
 
         ValueName = GetSetting("PDFConverter", "Positions", "frmHeight")                                    'B. Positions
         If (ValueName = "") Then ValueName = "687" : SaveSetting("PDFConverter", "Positions", "frmHeight", ValueName)
-        frmHeight = ValueName                                                                               'B. Positions
+        savedHeight = ValueName                                                                               'B. Positions
 
         ValueName = GetSetting("PDFConverter", "Positions", "frmWidth")                                     'B. Positions
         If (ValueName = "") Then ValueName = "868" : SaveSetting("PDFConverter", "Positions", "frmWidth", ValueName)
-        frmWidth = ValueName                                                                                'B. Positions
+        savedWidth = ValueName                                                                                'B. Positions
 
         ValueName = GetSetting("PDFConverter", "Positions", "pnlLHeight")                                   'B. Positions
         If (ValueName = "") Then ValueName = "545" : SaveSetting("PDFConverter", "Positions", "pnlLHeight", ValueName)
-        pnlLHeight = ValueName                                                                              'B. Positions
+        savedLeftPanelHeight = ValueName                                                                              'B. Positions
 
         ValueName = GetSetting("PDFConverter", "Positions", "pnlLWidth")                                    'B. Positions
         If (ValueName = "") Then ValueName = "394" : SaveSetting("PDFConverter", "Positions", "pnlLWidth", ValueName)
-        pnlLWidth = ValueName                                                                               'B. Positions
+        savedLeftPanelWidth = ValueName                                                                               'B. Positions
 
         ValueName = GetSetting("PDFConverter", "Positions", "pnlRWidth")                                    'B. Positions
         If (ValueName = "") Then ValueName = "454" : SaveSetting("PDFConverter", "Positions", "pnlRWidth", ValueName)
-        pnlRWidth = ValueName
+        savedRightPanelWidth = ValueName
 
         ValueName = GetSetting("PDFConverter", "Positions", "WindState")                                    'B. Positions
         If (ValueName = "") Then ValueName = "0" : SaveSetting("PDFConverter", "Positions", "WindState", ValueName)
-        winState = ValueName                                                                                'B. Positions
+        savedWindowState = ValueName                                                                                'B. Positions
 
         ValueName = GetSetting("PDFConverter", "Positions", "WindTop")                                      'B. Positions
         If (ValueName = "") Then ValueName = "100" : SaveSetting("PDFConverter", "Positions", "WindTop", ValueName)
-        winTop = ValueName                                                                                  'B. Positions
+        savedTop = ValueName                                                                                  'B. Positions
 
-        ValueName = GetSetting("PDFConverter", "Positions", "Windleft")                                     'B. Positions
-        If (ValueName = "") Then ValueName = "100" : SaveSetting("PDFConverter", "Positions", "Windleft", ValueName)
-        winLeft = ValueName                                                                                 'B. Positions
+        ValueName = GetSetting("PDFConverter", "Positions", "WindLeft")                                     'B. Positions
+        If (ValueName = "") Then ValueName = "100" : SaveSetting("PDFConverter", "Positions", "WindLeft", ValueName)
+        savedLeft = ValueName                                                                                 'B. Positions
 
         ValueName = GetSetting("PDFConverter", "Positions", "XlsConvertMode")                               'B. Positions
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Positions", "XlsConvertMode", ValueName)
         ' This key lives in the Positions section although it feeds an option flag. Moving it
         ' would leave existing stored values unread.
-        mrt.bCliCov = (ValueName = "1")                                                                     'B. Positions 
+        _XlsConvertMode = (ValueName = "1")                                                                     'B. Positions 
 
         ' Despite the trailing comment, this key and the next three are stored in the Options
         ' section.
         ValueName = GetSetting("PDFConverter", "Options", "allowHdr")                                       'B. Positions 
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "allowHdr", ValueName)
-        mrt.bHdrs = (ValueName = "1")
+        _AllowHdr = (ValueName = "1")
 
         ValueName = GetSetting("PDFConverter", "Options", "OfficeWord")                                     'B. Positions 
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "OfficeWord", ValueName)
-        mrt.bOfficeWord = (ValueName = "1")
+        _UseMsWord = (ValueName = "1")
 
         ValueName = GetSetting("PDFConverter", "Options", "FastXls")                                       'B. Positions 
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "FastXls", ValueName)
-        mrt.bFastXls = (ValueName = "1")
+        _FastXLS = (ValueName = "1")
 
         ValueName = GetSetting("PDFConverter", "Options", "UTF8")                                           'B. Positions 
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "UTF8", ValueName)
-        mrt.bCodingUTF8 = (ValueName = "1")
+        _UseUTF8 = (ValueName = "1")
 
         'C. XSL setup 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "EditFont")                                      'C. XSL setup 
         ' The default is whatever mrt.EditFont holds before this call. If that is also empty, ""
         ' is saved and the key reads as missing again on every start. The same holds for every
         ' setting below that defaults to its own mrt field.
-        If (ValueName = "") Then ValueName = mrt.EditFont : SaveSetting("PDFConverter", "XSLSetup", "EditFont", ValueName)
-        mrt.EditFont = ValueName                                                                            'C. XSL setup 
+        If (ValueName = "") Then ValueName = _EditFont : SaveSetting("PDFConverter", "XSLSetup", "EditFont", ValueName)
+        _EditFont = ValueName                                                                            'C. XSL setup 
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "EditStyle")                                      'C. XSL setup 
-        If (ValueName = "") Then ValueName = mrt.EditStyle : SaveSetting("PDFConverter", "XSLSetup", "EditStyle", ValueName)
-        mrt.EditStyle = ValueName
+        If (ValueName = "") Then ValueName = _EditStyle : SaveSetting("PDFConverter", "XSLSetup", "EditStyle", ValueName)
+        _EditStyle = ValueName
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "EditSize")                                      'C. XSL setup 
-        If (ValueName = "") Then ValueName = mrt.EditSize : SaveSetting("PDFConverter", "XSLSetup", "EditSize", ValueName)
-        mrt.EditSize = ValueName
+        If (ValueName = "") Then ValueName = _EditSize : SaveSetting("PDFConverter", "XSLSetup", "EditSize", ValueName)
+        _EditSize = ValueName
 
         'C. XSL setup       : Find/Replace       EditIni saves last state. Find and Replace - processes
         ValueName = GetSetting("PDFConverter", "Find", "FindList")                                          'Find List: string delimited by "; "
-        If (ValueName = "") Then ValueName = mrt.FindList : SaveSetting("PDFConverter", "Find", "FindList", ValueName)
-        mrt.FindList = ValueName
+        If (ValueName = "") Then ValueName = _FindList : SaveSetting("PDFConverter", "Find", "FindList", ValueName)
+        _FindList = ValueName
 
         ValueName = GetSetting("PDFConverter", "Find", "FindReplaceList")                                   'Find+Replace List: string delimited by "; "
-        If (ValueName = "") Then ValueName = mrt.FindReplaceList : SaveSetting("PDFConverter", "Find", "FindReplaceList", ValueName)
-        mrt.FindReplaceList = ValueName
+        If (ValueName = "") Then ValueName = _FindReplaceList : SaveSetting("PDFConverter", "Find", "FindReplaceList", ValueName)
+        _FindReplaceList = ValueName
 
         'C. XSL setup
         ValueName = GetSetting("PDFConverter", "XSLSetup", "TitleFont")                                     'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.TitleFont : SaveSetting("PDFConverter", "XSLSetup", "TitleFont", ValueName)
-        mrt.TitleFont = ValueName                                                                           'C. XSL setup
+        If (ValueName = "") Then ValueName = _TitleFont : SaveSetting("PDFConverter", "XSLSetup", "TitleFont", ValueName)
+        _TitleFont = ValueName                                                                           'C. XSL setup
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "TitleFClr")                                     'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.TitleFClr : SaveSetting("PDFConverter", "XSLSetup", "TitleFClr", ValueName)
-        mrt.TitleFClr = ValueName                                                                           'C. XSL setup
+        If (ValueName = "") Then ValueName = _TitleFontClr : SaveSetting("PDFConverter", "XSLSetup", "TitleFClr", ValueName)
+        _TitleFontClr = ValueName                                                                           'C. XSL setup
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "TitleBClr")                                     'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.TitleBClr : SaveSetting("PDFConverter", "XSLSetup", "TitleBClr", ValueName)
-        mrt.TitleBClr = ValueName                                                                           'C. XSL setup
+        If (ValueName = "") Then ValueName = _TitleBgClr : SaveSetting("PDFConverter", "XSLSetup", "TitleBClr", ValueName)
+        _TitleBgClr = ValueName                                                                           'C. XSL setup
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "TitleStyle")                                    'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.TitleStyle : SaveSetting("PDFConverter", "XSLSetup", "TitleStyle", ValueName)
-        mrt.TitleStyle = ValueName                                                                          'C. XSL setup
+        If (ValueName = "") Then ValueName = _TitleStyle : SaveSetting("PDFConverter", "XSLSetup", "TitleStyle", ValueName)
+        _TitleStyle = ValueName                                                                          'C. XSL setup
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "TitleSize")                                     'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.TitleSize : SaveSetting("PDFConverter", "XSLSetup", "TitleSize", ValueName)
-        mrt.TitleSize = ValueName                                                                           'C. XSL setup
+        If (ValueName = "") Then ValueName = _TitleSize : SaveSetting("PDFConverter", "XSLSetup", "TitleSize", ValueName)
+        _TitleSize = ValueName                                                                           'C. XSL setup
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "OddFont")                                       'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.OddFont : SaveSetting("PDFConverter", "XSLSetup", "OddFont", ValueName)
-        mrt.OddFont = ValueName                                                                             'C. XSL setup
+        If (ValueName = "") Then ValueName = _OddFont : SaveSetting("PDFConverter", "XSLSetup", "OddFont", ValueName)
+        _OddFont = ValueName                                                                             'C. XSL setup
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "OddFClr")                                       'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.OddFClr : SaveSetting("PDFConverter", "XSLSetup", "OddFClr", ValueName)
-        mrt.OddFClr = ValueName                                                                             'C. XSL setup
+        If (ValueName = "") Then ValueName = _OddFontClr : SaveSetting("PDFConverter", "XSLSetup", "OddFClr", ValueName)
+        _OddFontClr = ValueName                                                                             'C. XSL setup
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "OddBClr")                                       'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.OddBClr : SaveSetting("PDFConverter", "XSLSetup", "OddBClr", ValueName)
-        mrt.OddBClr = ValueName                                                                             'C. XSL setup
+        If (ValueName = "") Then ValueName = _OddBgClr : SaveSetting("PDFConverter", "XSLSetup", "OddBClr", ValueName)
+        _OddBgClr = ValueName                                                                             'C. XSL setup
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "OddStyle")                                      'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.OddStyle : SaveSetting("PDFConverter", "XSLSetup", "OddStyle", ValueName)
-        mrt.OddStyle = ValueName                                                                            'C. XSL setup
+        If (ValueName = "") Then ValueName = _OddStyle : SaveSetting("PDFConverter", "XSLSetup", "OddStyle", ValueName)
+        _OddStyle = ValueName                                                                            'C. XSL setup
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "OddSize")                                       'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.OddSize : SaveSetting("PDFConverter", "XSLSetup", "OddSize", ValueName)
-        mrt.OddSize = ValueName                                                                             'C. XSL setup
+        If (ValueName = "") Then ValueName = _OddSize : SaveSetting("PDFConverter", "XSLSetup", "OddSize", ValueName)
+        _OddSize = ValueName                                                                             'C. XSL setup
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "EvenFont")                                      'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.EvenFont : SaveSetting("PDFConverter", "XSLSetup", "EvenFont", ValueName)
-        mrt.EvenFont = ValueName
+        If (ValueName = "") Then ValueName = _EvenFont : SaveSetting("PDFConverter", "XSLSetup", "EvenFont", ValueName)
+        _EvenFont = ValueName
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "EvenFClr")                                      'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.EvenFClr : SaveSetting("PDFConverter", "XSLSetup", "EvenFClr", ValueName)
-        mrt.EvenFClr = ValueName
+        If (ValueName = "") Then ValueName = _EvenFontClr : SaveSetting("PDFConverter", "XSLSetup", "EvenFClr", ValueName)
+        _EvenFontClr = ValueName
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "EvenBClr")                                      'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.EvenBClr : SaveSetting("PDFConverter", "XSLSetup", "EvenBClr", ValueName)
-        mrt.EvenBClr = ValueName
+        If (ValueName = "") Then ValueName = _EvenBgClr : SaveSetting("PDFConverter", "XSLSetup", "EvenBClr", ValueName)
+        _EvenBgClr = ValueName
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "EvenStyle")                                     'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.EvenStyle : SaveSetting("PDFConverter", "XSLSetup", "EvenStyle", ValueName)
-        mrt.EvenStyle = ValueName
+        If (ValueName = "") Then ValueName = _EvenStyle : SaveSetting("PDFConverter", "XSLSetup", "EvenStyle", ValueName)
+        _EvenStyle = ValueName
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "EvenSize")                                      'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.EvenSize : SaveSetting("PDFConverter", "XSLSetup", "EvenSize", ValueName)
-        mrt.EvenSize = ValueName
+        If (ValueName = "") Then ValueName = _EvenSize : SaveSetting("PDFConverter", "XSLSetup", "EvenSize", ValueName)
+        _EvenSize = ValueName
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "BgClr")                                         'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.BgClr : SaveSetting("PDFConverter", "XSLSetup", "BgClr", ValueName)
-        mrt.BgClr = ValueName
+        If (ValueName = "") Then ValueName = _TdBgClr : SaveSetting("PDFConverter", "XSLSetup", "BgClr", ValueName)
+        _TdBgClr = ValueName
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "BorderClr")                                     'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.BorderClr : SaveSetting("PDFConverter", "XSLSetup", "BorderClr", ValueName)
-        mrt.BorderClr = ValueName                                                                           'C. XSL setup
+        If (ValueName = "") Then ValueName = _TblBorderClr : SaveSetting("PDFConverter", "XSLSetup", "BorderClr", ValueName)
+        _TblBorderClr = ValueName                                                                           'C. XSL setup
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "BorderClrLgt")                                  'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.BorderClrLgt : SaveSetting("PDFConverter", "XSLSetup", "BorderClrLgt", ValueName)
-        mrt.BorderClrLgt = ValueName
+        If (ValueName = "") Then ValueName = _TblBorderClrLgt : SaveSetting("PDFConverter", "XSLSetup", "BorderClrLgt", ValueName)
+        _TblBorderClrLgt = ValueName
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "BorderClrDrk")                                  'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.BorderClrDrk : SaveSetting("PDFConverter", "XSLSetup", "BorderClrDrk", ValueName)
-        mrt.BorderClrDrk = ValueName
+        If (ValueName = "") Then ValueName = _TblBorderClrDrk : SaveSetting("PDFConverter", "XSLSetup", "BorderClrDrk", ValueName)
+        _TblBorderClrDrk = ValueName
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "BorderW")                                       'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.BorderW : SaveSetting("PDFConverter", "XSLSetup", "BorderW", ValueName)
-        mrt.BorderW = ValueName                                                                             'C. XSL setup
+        If (ValueName = "") Then ValueName = _TblBorderWdth : SaveSetting("PDFConverter", "XSLSetup", "BorderW", ValueName)
+        _TblBorderWdth = ValueName                                                                             'C. XSL setup
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "CellP")                                         'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.CellP : SaveSetting("PDFConverter", "XSLSetup", "CellP", ValueName)
-        mrt.CellP = ValueName
+        If (ValueName = "") Then ValueName = _TdCellPad : SaveSetting("PDFConverter", "XSLSetup", "CellP", ValueName)
+        _TdCellPad = ValueName
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "CellS")                                         'C. XSL setup
-        If (ValueName = "") Then ValueName = mrt.CellS : SaveSetting("PDFConverter", "XSLSetup", "CellS", ValueName)
-        mrt.CellS = ValueName
+        If (ValueName = "") Then ValueName = _TdCellSpc : SaveSetting("PDFConverter", "XSLSetup", "CellS", ValueName)
+        _TdCellSpc = ValueName
 
         ValueName = GetSetting("PDFConverter", "XSLSetup", "bReplaceChrMnemCode")                           'C. XSL setup
         If (ValueName = "") Then ValueName = "0" : SaveSetting("PDFConverter", "XSLSetup", "bReplaceChrMnemCode", ValueName)
-        mrt.bReplaceChrMnemCode = (ValueName = "1")                                                         'C. XSL setup
+        _ReplaceChrMnemCode = (ValueName = "1")                                                         'C. XSL setup
 
         ' Unlike the other connection values, the database type defaults to the fixed "0" rather
         ' than to its current mrt field.
         ValueName = GetSetting("PDFConverter", "ConnectDB", "dbType")                                       'E. Database base
         If (ValueName = "") Then ValueName = "0" : SaveSetting("PDFConverter", "ConnectDB", "dbType", ValueName)
-        mrt.cmbDbType = ValueName
+        _dbType = ValueName
 
         ValueName = GetSetting("PDFConverter", "ConnectDB", "db_UserName")                                  'E. Database base
-        If (ValueName = "") Then ValueName = mrt.db_UserName : SaveSetting("PDFConverter", "ConnectDB", "db_UserName", ValueName)
-        mrt.db_UserName = ValueName
+        If (ValueName = "") Then ValueName = _dbUsrName : SaveSetting("PDFConverter", "ConnectDB", "db_UserName", ValueName)
+        _dbUsrName = ValueName
 
         ValueName = GetSetting("PDFConverter", "ConnectDB", "db_Password")                                 'E. Database base
-        If (ValueName = "") Then ValueName = mrt.db_Password : SaveSetting("PDFConverter", "ConnectDB", "db_Password", ValueName)
-        mrt.db_Password = ValueName
+        If (ValueName = "") Then ValueName = _dbPwd : SaveSetting("PDFConverter", "ConnectDB", "db_Password", ValueName)
+        _dbPwd = ValueName
 
         ValueName = GetSetting("PDFConverter", "ConnectDB", "db_ConnStr")                                   'E. Database base
-        If (ValueName = "") Then ValueName = mrt.db_ConnStr : SaveSetting("PDFConverter", "ConnectDB", "db_ConnStr", ValueName)
-        mrt.db_ConnStr = ValueName
+        If (ValueName = "") Then ValueName = _dbConStr : SaveSetting("PDFConverter", "ConnectDB", "db_ConnStr", ValueName)
+        _dbConStr = ValueName
 
         ValueName = GetSetting("PDFConverter", "ConnectDB", "db_InitCtlg")                                  'E. Database base
-        If (ValueName = "") Then ValueName = mrt.db_InitCtlg : SaveSetting("PDFConverter", "ConnectDB", "db_InitCtlg", ValueName)
-        mrt.db_InitCtlg = ValueName
+        If (ValueName = "") Then ValueName = _dbInitCat : SaveSetting("PDFConverter", "ConnectDB", "db_InitCtlg", ValueName)
+        _dbInitCat = ValueName
 
         ValueName = GetSetting("PDFConverter", "ConnectDB", "db_ODBCidx")                                   'E. Database base
-        If (ValueName = "") Then ValueName = mrt.db_ODBCidx : SaveSetting("PDFConverter", "ConnectDB", "db_ODBCidx", ValueName)
-        mrt.db_ODBCidx = ValueName
+        If (ValueName = "") Then ValueName = _dbODBCidx : SaveSetting("PDFConverter", "ConnectDB", "db_ODBCidx", ValueName)
+        _dbODBCidx = ValueName
 
         ValueName = GetSetting("PDFConverter", "ConnectDB", "db_SQLstr")                                    'E. Database base
-        If (ValueName = "") Then ValueName = mrt.db_SQLstr : SaveSetting("PDFConverter", "ConnectDB", "db_SQLstr", ValueName)
-        mrt.db_SQLstr = ValueName
+        If (ValueName = "") Then ValueName = _dbSQLstr : SaveSetting("PDFConverter", "ConnectDB", "db_SQLstr", ValueName)
+        _dbSQLstr = ValueName
 
         ValueName = GetSetting("PDFConverter", "ConnectDB", "db_ExtProps")                                  'E. Database base
-        If (ValueName = "") Then ValueName = mrt.db_ExtProps : SaveSetting("PDFConverter", "ConnectDB", "db_ExtProps", ValueName)
-        mrt.db_ExtProps = ValueName
+        If (ValueName = "") Then ValueName = _dbExtProps : SaveSetting("PDFConverter", "ConnectDB", "db_ExtProps", ValueName)
+        _dbExtProps = ValueName
 
         ValueName = GetSetting("PDFConverter", "ConnectDB", "dbSaveInfo")                                   'E. Database base
         If (ValueName = "") Then ValueName = "0" : SaveSetting("PDFConverter", "ConnectDB", "dbSaveInfo", ValueName)
-        mrt.bDbSaveInfo = (ValueName = "1")                                                               'E. Database base
+        _dbSaveInfo = (ValueName = "1")                                                               'E. Database base
 
         ' XML tag names may legitimately be empty, so "" cannot mean "missing" here. A sentinel
         ' text is passed as GetSetting's default instead, and only a result equal to it triggers
         ' the default, so a stored empty tag name is kept. For each key, the sentinel in
         ' GetSetting and the one in the If must stay identical.
         ValueName = GetSetting("PDFConverter", "XMLtags", "tag1Database", "qwe_(7&_25")                     'D. XML  tags
-        If (ValueName = "qwe_(7&_25") Then ValueName = mrt.tag1Database : SaveSetting("PDFConverter", "XMLtags", "tag1Database", ValueName)
-        mrt.tag1Database = ValueName
+        If (ValueName = "qwe_(7&_25") Then ValueName = _XML_Database : SaveSetting("PDFConverter", "XMLtags", "tag1Database", ValueName)
+        _XML_Database = ValueName
 
         ValueName = GetSetting("PDFConverter", "XMLtags", "tag2Database", "qwe_(7&_25")                     'D. XML tags 
-        If (ValueName = "qwe_(7&_25") Then ValueName = mrt.tag2Database : SaveSetting("PDFConverter", "XMLtags", "tag2Database", ValueName)
-        mrt.tag2Database = ValueName
+        If (ValueName = "qwe_(7&_25") Then ValueName = _XML_Database_id : SaveSetting("PDFConverter", "XMLtags", "tag2Database", ValueName)
+        _XML_Database_id = ValueName
 
         ValueName = GetSetting("PDFConverter", "XMLtags", "tagEndDatabase", "qwe_(7&_25")                   'D. XML tags
-        If (ValueName = "qwe_(7&_25") Then ValueName = mrt.tagEndDatabase : SaveSetting("PDFConverter", "XMLtags", "tagEndDatabase", ValueName)
-        mrt.tagEndDatabase = ValueName
+        If (ValueName = "qwe_(7&_25") Then ValueName = _XML_EndDatabase : SaveSetting("PDFConverter", "XMLtags", "tagEndDatabase", ValueName)
+        _XML_EndDatabase = ValueName
 
         ValueName = GetSetting("PDFConverter", "XMLtags", "tag1Table", "qwe_(7&_25")                        'D. XML tags
-        If (ValueName = "qwe_(7&_25") Then ValueName = mrt.tag1Table : SaveSetting("PDFConverter", "XMLtags", "tag1Table", ValueName)
-        mrt.tag1Table = ValueName
+        If (ValueName = "qwe_(7&_25") Then ValueName = _XML_Table : SaveSetting("PDFConverter", "XMLtags", "tag1Table", ValueName)
+        _XML_Table = ValueName
 
         ValueName = GetSetting("PDFConverter", "XMLtags", "tag2Table", "qwe_(7&_25")                        'D. XML tags
-        If (ValueName = "qwe_(7&_25") Then ValueName = mrt.tag2Table : SaveSetting("PDFConverter", "XMLtags", "tag2Table", ValueName)
-        mrt.tag2Table = ValueName
+        If (ValueName = "qwe_(7&_25") Then ValueName = _XML_Table_id : SaveSetting("PDFConverter", "XMLtags", "tag2Table", ValueName)
+        _XML_Table_id = ValueName
 
         ValueName = GetSetting("PDFConverter", "XMLtags", "tagEndTable", "qwe_(7&_25")                      'D. XML tags
-        If (ValueName = "qwe_(7&_25") Then ValueName = mrt.tagEndTable : SaveSetting("PDFConverter", "XMLtags", "tagEndTable", ValueName)
-        mrt.tagEndTable = ValueName
+        If (ValueName = "qwe_(7&_25") Then ValueName = _XML_EndTable : SaveSetting("PDFConverter", "XMLtags", "tagEndTable", ValueName)
+        _XML_EndTable = ValueName
 
         ValueName = GetSetting("PDFConverter", "XMLtags", "tag1Record", "qwe_(7&_25")                       'D. XML tags
-        If (ValueName = "qwe_(7&_25") Then ValueName = mrt.tag1Record : SaveSetting("PDFConverter", "XMLtags", "tag1Record", ValueName)
-        mrt.tag1Record = ValueName
+        If (ValueName = "qwe_(7&_25") Then ValueName = _XML_Record : SaveSetting("PDFConverter", "XMLtags", "tag1Record", ValueName)
+        _XML_Record = ValueName
 
         ValueName = GetSetting("PDFConverter", "XMLtags", "tag2Record", "qwe_(7&_25")                       'D. XML tags
-        If (ValueName = "qwe_(7&_25") Then ValueName = mrt.tag2Record : SaveSetting("PDFConverter", "XMLtags", "tag2Record", ValueName)
-        mrt.tag2Record = ValueName
+        If (ValueName = "qwe_(7&_25") Then ValueName = _XML_Record_id : SaveSetting("PDFConverter", "XMLtags", "tag2Record", ValueName)
+        _XML_Record_id = ValueName
 
         ValueName = GetSetting("PDFConverter", "XMLtags", "tagEndRecord", "qwe_(7&_25")                     'D. XML tags
-        If (ValueName = "qwe_(7&_25") Then ValueName = mrt.tagEndRecord : SaveSetting("PDFConverter", "XMLtags", "tagEndRecord", ValueName)
-        mrt.tagEndRecord = ValueName
+        If (ValueName = "qwe_(7&_25") Then ValueName = _XML_EndRecord : SaveSetting("PDFConverter", "XMLtags", "tagEndRecord", ValueName)
+        _XML_EndRecord = ValueName
 
         ValueName = GetSetting("PDFConverter", "XMLtags", "tag1Field", "qwe_(7&_25")                        'D. XML tags
-        If (ValueName = "qwe_(7&_25") Then ValueName = mrt.tag1Field : SaveSetting("PDFConverter", "XMLtags", "tag1Field", ValueName)
-        mrt.tag1Field = ValueName
+        If (ValueName = "qwe_(7&_25") Then ValueName = _XML_Field : SaveSetting("PDFConverter", "XMLtags", "tag1Field", ValueName)
+        _XML_Field = ValueName
 
         ValueName = GetSetting("PDFConverter", "XMLtags", "tag2Field", "qwe_(7&_25")                        'D. XML tags
-        If (ValueName = "qwe_(7&_25") Then ValueName = mrt.tag2Field : SaveSetting("PDFConverter", "XMLtags", "tag2Field", ValueName)
-        mrt.tag2Field = ValueName
+        If (ValueName = "qwe_(7&_25") Then ValueName = _XML_Field_id : SaveSetting("PDFConverter", "XMLtags", "tag2Field", ValueName)
+        _XML_Field_id = ValueName
 
         ' This key uses its own sentinel text, so the GetSetting default and the comparison must
         ' change together.
         ValueName = GetSetting("PDFConverter", "XMLtags", "tag3Field", "qwe_(7&_35")                        'D. XML tags
-        If (ValueName = "qwe_(7&_35") Then ValueName = mrt.tag3Field : SaveSetting("PDFConverter", "XMLtags", "tag3Field", ValueName)
-        mrt.tag3Field = ValueName
+        If (ValueName = "qwe_(7&_35") Then ValueName = _XML_FieldType : SaveSetting("PDFConverter", "XMLtags", "tag3Field", ValueName)
+        _XML_FieldType = ValueName
 
         ValueName = GetSetting("PDFConverter", "XMLtags", "tag4Field", "qwe_(7&_45")                        'D. XML tags
-        If (ValueName = "qwe_(7&_45") Then ValueName = mrt.tag4Field : SaveSetting("PDFConverter", "XMLtags", "tag4Field", ValueName)
-        mrt.tag4Field = ValueName
+        If (ValueName = "qwe_(7&_45") Then ValueName = _XML_FieldWidth : SaveSetting("PDFConverter", "XMLtags", "tag4Field", ValueName)
+        _XML_FieldWidth = ValueName
 
         ValueName = GetSetting("PDFConverter", "XMLtags", "tagEndField", "qwe_(7&_25")                      'D. XML tags
-        If (ValueName = "qwe_(7&_25") Then ValueName = mrt.tagEndField : SaveSetting("PDFConverter", "XMLtags", "tagEndField", ValueName)
-        mrt.tagEndField = ValueName
+        If (ValueName = "qwe_(7&_25") Then ValueName = _XML_EndField : SaveSetting("PDFConverter", "XMLtags", "tagEndField", ValueName)
+        _XML_EndField = ValueName
 
         ' These defaults are member names of the DataGridView enums, such as
         ' DataGridViewEditMode.EditOnEnter. They are kept as text, so a misspelt stored value is
         ' not detected here.
         ValueName = GetSetting("PDFConverter", "Options", "DGVEditMode")                                    'F. DataGridView options
         If (ValueName = "") Then ValueName = "EditOnEnter" : SaveSetting("PDFConverter", "Options", "DGVEditMode", ValueName)
-        mrt.EditMode = ValueName
+        _DGVEditMode = ValueName
 
         ValueName = GetSetting("PDFConverter", "Options", "DGVAutoSizeRowsMode")                            'F. DataGridView options
         If (ValueName = "") Then ValueName = "DisplayedCellsExceptHeaders" : SaveSetting("PDFConverter", "Options", "DGVAutoSizeRowsMode", ValueName)
-        mrt.AutoSizeRowsMode = ValueName
+        _DGVAutoSizeRowsMode = ValueName
 
         ValueName = GetSetting("PDFConverter", "Options", "DGVCellBorderStyle")                             'F. DataGridView options
         If (ValueName = "") Then ValueName = "SunkenVertical" : SaveSetting("PDFConverter", "Options", "DGVCellBorderStyle", ValueName)
-        mrt.CellBorderStyle = ValueName
+        _DGVCellBorderStyle = ValueName
 
         ValueName = GetSetting("PDFConverter", "Options", "DGVAllowUserToResizeRows")                       'F. DataGridView options
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "DGVAllowUserToResizeRows", ValueName)
-        mrt.AllowUserToResizeRows = (ValueName = "1")
+        _DGVAllowUserToResizeRows = (ValueName = "1")
 
         ValueName = GetSetting("PDFConverter", "Options", "DGVSelectionMode")                               'F. DataGridView options
         If (ValueName = "") Then ValueName = "FullRowSelect" : SaveSetting("PDFConverter", "Options", "DGVSelectionMode", ValueName)
-        mrt.SelectionMode = ValueName
+        _DGVSelectionMode = ValueName
 
         ValueName = GetSetting("PDFConverter", "Options", "DGVRowsWrapMode")                                'F. DataGridView options
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "DGVRowsWrapMode", ValueName)
-        mrt.RowsWrapMode = (ValueName = "1")
+        _DGVRowsWrapMode = (ValueName = "1")
 
         ValueName = GetSetting("PDFConverter", "Options", "DGVAutoSizeColumnsMode")                         'F. DataGridView options
         If (ValueName = "") Then ValueName = "AllCellsExceptHeader" : SaveSetting("PDFConverter", "Options", "DGVAutoSizeColumnsMode", ValueName)
-        mrt.AutoSizeColumnsMode = ValueName
+        _DGVAutoSizeColumnsMode = ValueName
 
         ValueName = GetSetting("PDFConverter", "Options", "DGVAllowUserToResizeColumns")                    'F. DataGridView options
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "DGVAllowUserToResizeColumns", ValueName)
-        mrt.AllowUserToResizeColumns = (ValueName = "1")
+        _DGVAllowUserToResizeColumns = (ValueName = "1")
 
         ValueName = GetSetting("PDFConverter", "Options", "DataGridAltBackColor")                           'F. DataGridView options
         If (ValueName = "") Then ValueName = "-2894893" : SaveSetting("PDFConverter", "Options", "DataGridAltBackColor", ValueName)
-        mrt.clrAlt = ValueName
+        _DataGridAltBackColor = ValueName
 
         ValueName = GetSetting("PDFConverter", "Options", "AlternateColors")                                'F. DataGridView options
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "AlternateColors", ValueName)
-        mrt.bAltColors = (ValueName = "1")
+        _AlternateColors = (ValueName = "1")
 
         'pdf values:
         Dim gf As GlobFunctions

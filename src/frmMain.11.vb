@@ -103,7 +103,7 @@ Partial Public Class frmMain
         sDatabase = "dtd"
 
         ' This reloads the source files with an empty argument after switching sDatabase.
-        Call LoadSourceFiles("")
+        Call ReadSource("")
 
         If (iSource = 2) Then
             ' PerformClick runs the button's Click handler as if the user had pressed it.

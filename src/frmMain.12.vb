@@ -55,7 +55,7 @@ Partial Public Class frmMain
                     xsltTag = xsltTag + "<xsl:output method=""xml"" version=""1.0"" encoding=""UTF-8"" indent=""yes""/>" & vbLf
                     xsltTag = xsltTag + "<xsl:template match=""/"">" & vbLf
                     xsltTag = xsltTag + "<center>" & vbLf
-                    xsltTag = xsltTag & "<table  bgcolor=""" & _TableBackColor & """ border=""" & _TableBorder & """ bordercolor=""" & _TableBorderColor & """ bordercolorlight=""" & _TableBorderColorLight & """" + " bordercolordark=""" & _TableBorderColorDark & """ cellpadding=""" & _CellPadding & """ cellspacing=""" & _CellSpacing & """>" & vbLf
+                    xsltTag = xsltTag & "<table  bgcolor=""" & _TdBgClr & """ border=""" & _TblBorderWdth & """ bordercolor=""" & _TblBorderClr & """ bordercolorlight=""" & _TblBorderClrLgt & """" + " bordercolordark=""" & _TblBorderClrDrk & """ cellpadding=""" & _TdCellPad & """ cellspacing=""" & _TdCellSpc & """>" & vbLf
                 End If
 
                 tableName = _selectedTableName
@@ -69,7 +69,7 @@ Partial Public Class frmMain
                     ' Connect to the OLE DB provider
                     Dim ds As New DataSet
                     ' The Jet 4.0 provider is available only to 32-bit processes.
-                    Dim sqlCon As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & g_strAbsoluteAppPath & "TableSet.mdb")
+                    Dim sqlCon As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strAssemblyPath & "TableSet.mdb")
                     sqlCon.Open()
 
                     ' Create a data adapter and command object for our query.
@@ -117,11 +117,11 @@ Partial Public Class frmMain
                     xsltTag += "	<tr>" & vbLf
                     ' There is one header cell per scenario row, in ColIdx order.
                     For Each dr In dt.Rows
-                        xsltTag += "		<td vAlign=""top"" align=""left"" STYLE=""font-family: " & _HeaderFontFamily & "; font-size: " & _HeaderFontSize & "pt; background-color: " & _HeaderBackColor & "; color: " & _HeaderFontColor & """>" & vbLf
+                        xsltTag += "		<td vAlign=""top"" align=""left"" STYLE=""font-family: " & _TitleFont & "; font-size: " & _TitleSize & "pt; background-color: " & _TitleBgClr & "; color: " & _TitleFontClr & """>" & vbLf
 
                         ' Bold is opened before italic and closed after it, so the tags nest
                         ' correctly.
-                        xsltTag += "			" + IIf(InStr(UCase(_HeaderFontStyle), "BOLD") > 0, "<B>", "") + IIf(InStr(UCase(_HeaderFontStyle), "ITALIC") > 0, "<I>", "") + IIf(_DoUnderscore, Replace(dr("TagName").ToString(), "_fielD_", ""), dr("TagName").ToString()) + IIf(InStr(UCase(_HeaderFontStyle), "ITALIC") > 0, "</I>", "") + IIf(InStr(UCase(_HeaderFontStyle), "BOLD") > 0, "</B>", "") + vbLf
+                        xsltTag += "			" + IIf(InStr(UCase(_TitleStyle), "BOLD") > 0, "<B>", "") + IIf(InStr(UCase(_TitleStyle), "ITALIC") > 0, "<I>", "") + IIf(_DoUnderscore, Replace(dr("TagName").ToString(), "_fielD_", ""), dr("TagName").ToString()) + IIf(InStr(UCase(_TitleStyle), "ITALIC") > 0, "</I>", "") + IIf(InStr(UCase(_TitleStyle), "BOLD") > 0, "</B>", "") + vbLf
 
                         xsltTag += "		</td>" & vbLf
                     Next
@@ -151,7 +151,7 @@ Partial Public Class frmMain
                             ' x1=3 and 5 rows, 3 cells are padded and then 2 are indented.
                             If iLevel < nxtLevel Then
                                 For j As Integer = x1 To dt.Rows.Count
-                                    xsltTag += "		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + IIf(x2 = 1, _FontFamily, _FontFamily1) + "; font-size: " + IIf(x2 = 1, _FontSize, _FontSize1) + "pt; background-color: " & IIf(x2 = 1, _BackColor + "; color: " + _FontColor, _BackColor1 + "; color: " + _FontColor1) + """></td>" & vbLf
+                                    xsltTag += "		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + IIf(x2 = 1, _OddFont, _EvenFont) + "; font-size: " + IIf(x2 = 1, _OddSize, _EvenSize) + "pt; background-color: " & IIf(x2 = 1, _OddBgClr + "; color: " + _OddFontClr, _EvenBgClr + "; color: " + _EvenFontClr) + """></td>" & vbLf
                                 Next
 
                                 ' RowsTagName is used as a path prefix only when RowFlag is set
@@ -161,12 +161,12 @@ Partial Public Class frmMain
                                 xsltTag = xsltTag + "		<tr>" & vbLf
                                 For j As Integer = 1 To x1 - 1
                                     ' XML tag
-                                    xsltTag = xsltTag & ("		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + IIf(x2 = 1, _FontFamily, _FontFamily1)) + "; font-size: " + IIf(x2 = 1, _FontSize, _FontSize1) + "pt; background-color: " & IIf(x2 = 1, _BackColor + "; color: " + _FontColor, _BackColor1 + "; color: " + _FontColor1) + """></td>" & vbLf
+                                    xsltTag = xsltTag & ("		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + IIf(x2 = 1, _OddFont, _EvenFont)) + "; font-size: " + IIf(x2 = 1, _OddSize, _EvenSize) + "pt; background-color: " & IIf(x2 = 1, _OddBgClr + "; color: " + _OddFontClr, _EvenBgClr + "; color: " + _EvenFontClr) + """></td>" & vbLf
                                 Next
                             ElseIf iLevel > nxtLevel Then
                                 For j As Integer = x1 To dt.Rows.Count
                                     ' XML tag
-                                    xsltTag += "		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + IIf(x2 = 1, _FontFamily, _FontFamily1) + "; font-size: " + IIf(x2 = 1, _FontSize, _FontSize1) + "pt; background-color: " & IIf(x2 = 1, _BackColor + "; color: " + _FontColor, _BackColor1 + "; color: " + _FontColor1) + """></td>" & vbLf
+                                    xsltTag += "		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + IIf(x2 = 1, _OddFont, _EvenFont) + "; font-size: " + IIf(x2 = 1, _OddSize, _EvenSize) + "pt; background-color: " & IIf(x2 = 1, _OddBgClr + "; color: " + _OddFontClr, _EvenBgClr + "; color: " + _EvenFontClr) + """></td>" & vbLf
                                 Next
                                 ' One row and one for-each are closed for each level dropped. For
                                 ' example, going from level 3 to level 1 closes two.
@@ -177,7 +177,7 @@ Partial Public Class frmMain
 
                                 For j As Integer = 1 To x1 - 1
                                     ' XML tag
-                                    xsltTag = xsltTag & ("		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + IIf(x2 = 1, _FontFamily, _FontFamily1)) + "; font-size: " + IIf(x2 = 1, _FontSize, _FontSize1) + "pt; background-color: " & IIf(x2 = 1, _BackColor + "; color: " + _FontColor, _BackColor1 + "; color: " + _FontColor1) + """></td>" & vbLf
+                                    xsltTag = xsltTag & ("		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + IIf(x2 = 1, _OddFont, _EvenFont)) + "; font-size: " + IIf(x2 = 1, _OddSize, _EvenSize) + "pt; background-color: " & IIf(x2 = 1, _OddBgClr + "; color: " + _OddFontClr, _EvenBgClr + "; color: " + _EvenFontClr) + """></td>" & vbLf
                                 Next
 
                             ElseIf Not sSubTag = String.Empty Then
@@ -188,7 +188,7 @@ Partial Public Class frmMain
                                 For j As Integer = x1 To dt.Rows.Count
                                     ' XML tag
                                     ' <td>fld1</td>
-                                    xsltTag = xsltTag & ("		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + IIf(x2 = 1, _FontFamily, _FontFamily1)) + "; font-size: " + IIf(x2 = 1, _FontSize, _FontSize1) + "pt; background-color: " & IIf(x2 = 1, _BackColor + "; color: " + _FontColor, _BackColor1 + "; color: " + _FontColor1) + """></td>" & vbLf
+                                    xsltTag = xsltTag & ("		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + IIf(x2 = 1, _OddFont, _EvenFont)) + "; font-size: " + IIf(x2 = 1, _OddSize, _EvenSize) + "pt; background-color: " & IIf(x2 = 1, _OddBgClr + "; color: " + _OddFontClr, _EvenBgClr + "; color: " + _EvenFontClr) + """></td>" & vbLf
                                 Next
                                 xsltTag = xsltTag + "		</tr>" & vbLf
                                 xsltTag = xsltTag + "		</xsl:for-each>" & vbLf
@@ -199,18 +199,18 @@ Partial Public Class frmMain
                                 For j As Integer = 1 To x1 - 1
                                     ' XML tag
                                     ' <td>fld1</td>
-                                    xsltTag = xsltTag & ("		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + IIf(x2 = 1, _FontFamily, _FontFamily1)) + "; font-size: " + IIf(x2 = 1, _FontSize, _FontSize1) + "pt; background-color: " & IIf(x2 = 1, _BackColor + "; color: " + _FontColor, _BackColor1 + "; color: " + _FontColor1) + """></td>" & vbLf
+                                    xsltTag = xsltTag & ("		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + IIf(x2 = 1, _OddFont, _EvenFont)) + "; font-size: " + IIf(x2 = 1, _OddSize, _EvenSize) + "pt; background-color: " & IIf(x2 = 1, _OddBgClr + "; color: " + _OddFontClr, _EvenBgClr + "; color: " + _EvenFontClr) + """></td>" & vbLf
                                 Next
                             End If
                             ' The select is relative to the innermost open for-each.
                             tmp = XmlConvert.EncodeName(IIf(_DoUnderscore, Replace(dr("TagName").ToString(), "_fielD_", ""), dr("TagName").ToString()))
-                            xsltTag = xsltTag + "		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + IIf(x2 = 1, _FontFamily, _FontFamily1) + "; font-size: " + IIf(x2 = 1, _FontSize, _FontSize1) + "pt; background-color: " & IIf(x2 = 1, _BackColor + "; color: " + _FontColor, _BackColor1 + "; color: " + _FontColor1) + """>" & vbLf
+                            xsltTag = xsltTag + "		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + IIf(x2 = 1, _OddFont, _EvenFont) + "; font-size: " + IIf(x2 = 1, _OddSize, _EvenSize) + "pt; background-color: " & IIf(x2 = 1, _OddBgClr + "; color: " + _OddFontClr, _EvenBgClr + "; color: " + _EvenFontClr) + """>" & vbLf
 
                             ' In data cells italic opens before bold; the closing tags below
                             ' mirror this order.
-                            xsltTag = xsltTag + (IIf(InStr(UCase(IIf(x2 = 1, FontStyle, FontStyle1)), "ITALIC") > 0, "<I>", "") + IIf(InStr(UCase(IIf(x2 = 1, FontStyle, FontStyle1)), "BOLD") > 0, "<B>", ""))
+                            xsltTag = xsltTag + (IIf(InStr(UCase(IIf(x2 = 1, _OddStyle, _EvenStyle)), "ITALIC") > 0, "<I>", "") + IIf(InStr(UCase(IIf(x2 = 1, _OddStyle, _EvenStyle)), "BOLD") > 0, "<B>", ""))
                             xsltTag = xsltTag + "			<xsl:value-of select=""" + tmp + """/>"
-                            xsltTag = xsltTag + (IIf(InStr(UCase(IIf(x2 = 1, FontStyle, FontStyle1)), "BOLD") > 0, "</B>", "") + IIf(InStr(UCase(IIf(x2 = 1, FontStyle, FontStyle1)), "ITALIC") > 0, "</I>", "") + vbLf)
+                            xsltTag = xsltTag + (IIf(InStr(UCase(IIf(x2 = 1, _OddStyle, _EvenStyle)), "BOLD") > 0, "</B>", "") + IIf(InStr(UCase(IIf(x2 = 1, _OddStyle, _EvenStyle)), "ITALIC") > 0, "</I>", "") + vbLf)
                             xsltTag = xsltTag + "		</td>" & vbLf
                             iLevel = nxtLevel
                             x1 = x1 + 1
@@ -238,9 +238,9 @@ Partial Public Class frmMain
                     xsltTag += "	<tr>" & vbLf
                     For Each dc In dtTable.Columns
                         If dc.ColumnMapping <> MappingType.Hidden Then
-                            xsltTag = xsltTag & ("		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + _HeaderFontFamily) + "; font-size: " + _HeaderFontSize + "pt; background-color: " + _HeaderBackColor + "; color: " + _HeaderFontColor + """>" + vbLf
+                            xsltTag = xsltTag & ("		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + _TitleFont) + "; font-size: " + _TitleSize + "pt; background-color: " + _TitleBgClr + "; color: " + _TitleFontClr + """>" + vbLf
 
-                            xsltTag = xsltTag + (IIf(InStr(UCase(_HeaderFontStyle), "BOLD") > 0, "<B>", "") + IIf(InStr(UCase(_HeaderFontStyle), "ITALIC") > 0, "<I>", "") + IIf(_DoUnderscore, Replace(dc.ColumnName, "_fielD_", ""), dc.ColumnName) + IIf(InStr(UCase(_HeaderFontStyle), "ITALIC") > 0, "</I>", "") + IIf(InStr(UCase(_HeaderFontStyle), "BOLD") > 0, "</B>", ""))
+                            xsltTag = xsltTag + (IIf(InStr(UCase(_TitleStyle), "BOLD") > 0, "<B>", "") + IIf(InStr(UCase(_TitleStyle), "ITALIC") > 0, "<I>", "") + IIf(_DoUnderscore, Replace(dc.ColumnName, "_fielD_", ""), dc.ColumnName) + IIf(InStr(UCase(_TitleStyle), "ITALIC") > 0, "</I>", "") + IIf(InStr(UCase(_TitleStyle), "BOLD") > 0, "</B>", ""))
                             xsltTag = xsltTag + "		</td>" & vbLf
                         End If
                     Next
@@ -256,12 +256,12 @@ Partial Public Class frmMain
                                 ' When _XML_AttrLayout is 2, the leading "@" makes each column be
                                 ' read as an attribute rather than a child element.
                                 tmp = IIf(_XML_AttrLayout = 2, "@", "") + XmlConvert.EncodeName(IIf(_DoUnderscore, Replace(dc.ColumnName, "_fielD_", ""), dc.ColumnName)) + vbLf
-                                xsltTag = xsltTag + "		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + IIf(x = 1, _FontFamily, _FontFamily1) + "; font-size: " + IIf(x = 1, _FontSize, _FontSize1) + "pt; background-color: " & IIf(x = 1, _BackColor + "; color: " + _FontColor, _BackColor1 + "; color: " + _FontColor1) + """>" & vbLf
-                                xsltTag = xsltTag + (IIf(InStr(UCase(IIf(x = 1, FontStyle, FontStyle1)), "ITALIC") > 0, "<I>", "") + IIf(InStr(UCase(IIf(x = 1, FontStyle, FontStyle1)), "BOLD") > 0, "<B>", ""))
+                                xsltTag = xsltTag + "		<td vAlign=""top"" align=""left"" STYLE=""font-family: " + IIf(x = 1, _OddFont, _EvenFont) + "; font-size: " + IIf(x = 1, _OddSize, _EvenSize) + "pt; background-color: " & IIf(x = 1, _OddBgClr + "; color: " + _OddFontClr, _EvenBgClr + "; color: " + _EvenFontClr) + """>" & vbLf
+                                xsltTag = xsltTag + (IIf(InStr(UCase(IIf(x = 1, _OddStyle, _EvenStyle)), "ITALIC") > 0, "<I>", "") + IIf(InStr(UCase(IIf(x = 1, _OddStyle, _EvenStyle)), "BOLD") > 0, "<B>", ""))
 
                                 ' Values containing "_x0" go through ReplaceChrMnemCode; all other
                                 ' values are copied as they are.
-                                If _DoMnemonics Then
+                                If _ReplaceChrMnemCode Then
                                     xsltTag += "		<xsl:choose>" & vbLf
                                     xsltTag += "		<xsl:when test=""contains(" + tmp + ",'_x0')"">" & vbLf
                                     xsltTag += "		<xsl:call-template name=""ReplaceChrMnemCode"">" & vbLf
@@ -273,12 +273,12 @@ Partial Public Class frmMain
                                     xsltTag += "		<xsl:otherwise>" & vbLf
                                 End If
                                 xsltTag += "		<xsl:value-of select=""" + tmp + """/>" & vbLf
-                                If _DoMnemonics Then
+                                If _ReplaceChrMnemCode Then
                                     xsltTag += "		</xsl:otherwise>" & vbLf
                                     xsltTag += "		</xsl:choose>" & vbLf
                                 End If
 
-                                xsltTag = xsltTag + (IIf(InStr(UCase(IIf(x = 1, FontStyle, FontStyle1)), "BOLD") > 0, "</B>", "") + IIf(InStr(UCase(IIf(x = 1, FontStyle, FontStyle1)), "ITALIC") > 0, "</I>", ""))
+                                xsltTag = xsltTag + (IIf(InStr(UCase(IIf(x = 1, _OddStyle, _EvenStyle)), "BOLD") > 0, "</B>", "") + IIf(InStr(UCase(IIf(x = 1, _OddStyle, _EvenStyle)), "ITALIC") > 0, "</I>", ""))
 
                                 xsltTag = xsltTag + "		</td>" & vbLf
                             End If
@@ -297,7 +297,7 @@ Partial Public Class frmMain
 
                     ' The template is emitted only in the grid case, which is the only place that
                     ' calls it.
-                    If _DoMnemonics And Not _UseTableSet Then
+                    If _ReplaceChrMnemCode And Not _UseTableSet Then
                         ' This is a recursive scan. At "_x0" the template emits the pending
                         ' character, takes 7 characters as the code, writes the matching character
                         ' and recurses on the rest. Otherwise it emits the pending character and

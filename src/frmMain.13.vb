@@ -173,7 +173,7 @@ Partial Public Class frmMain
             SaveSetting("PDFConverter", "Options", "pdf_gridWidth", pdf_gridWidth)
             SaveSetting("PDFConverter", "Options", "pdf_gridColor", IIf(Mid(pdf_gridColor.Name, 1, 2) = "ff", Mid(pdf_gridColor.Name, 3), pdf_gridColor.Name))
             SaveSetting("PDFConverter", "Options", "pdf_FirstRowIsHeaders", IIf(pdf_FirstRowIsHeaders = True, "1", "0"))
-            SaveSetting("PDFConverter", "Options", "pdf_HeadersOnEachPage", IIf(pdf_FirstRowIsHeaders = True, "1", "0"))
+            SaveSetting("PDFConverter", "Options", "pdf_HeadersOnEachPage", IIf(pdf_HeadersOnEachPage = True, "1", "0"))
             SaveSetting("PDFConverter", "Options", "HeadersFontName", HeadersFontName)
             SaveSetting("PDFConverter", "Options", "pdf_HeadersTextColor", IIf(Mid(pdf_HeadersTextColor.Name, 1, 2) = "ff", Mid(pdf_HeadersTextColor.Name, 3), pdf_HeadersTextColor.Name))
             SaveSetting("PDFConverter", "Options", "pdf_Title", pdf_Title)
@@ -201,10 +201,10 @@ Partial Public Class frmMain
             ' next remaining match. A file that cannot be deleted would be returned again and
             ' again, so a failure ends the loop and leaves the rest of the files in place.
             Do
-                myFile = Dir(_ApplPath & "temp*.*", FileAttribute.Normal)
+                myFile = Dir(g_strTempDirectory & "temp*.*", FileAttribute.Normal)
                 If myFile <> "" Then
                     Try
-                        Kill(_ApplPath & myFile)
+                        Kill(g_strTempDirectory & myFile)
                     Catch ex As Exception
                         Exit Do
                     End Try

@@ -42,7 +42,7 @@ NEXT_CONVERSION:
         Dim Sheet_Names As DataTable
         Dim CmdText, ConnString, sheet_name As String
         Dim fld_Nbr As Integer
-        Dim bl_File_Nm As String = AppGlobals.SourceFile
+        Dim bl_File_Nm As String = strFileName
         ' X(row) becomes True once the row holds any non-empty cell; step 6 uses it to drop
         ' trailing empty rows.
         Dim X(0) As Boolean
@@ -51,34 +51,34 @@ NEXT_CONVERSION:
             'check for spaces in excel sheets names
             '------------------------------------------
             Change_Names = False
-            SheetsCount = SheetsList()
-            For i = 0 To SheetsCount - 1
+            m_XlsSheets = SheetsList()
+            For i = 0 To m_XlsSheets - 1
                 ' Once one sheet name contains a space, Change_Names stays True and the file is
                 ' rewritten.
-                If Change_Names = False Then Change_Names = InStr(AppGlobals.SheetNames(i), " ") > 0
+                If Change_Names = False Then Change_Names = InStr(SheetNames(i), " ") > 0
             Next
 
             'change names if found
             If Change_Names = True Then
                 'file name
-                bl_File_Nm = AppGlobals.TempFolder + "Temp.xls"
+                bl_File_Nm = g_strTempDirectory + "Temp.xls"
                 ' FileGet fills a string already sized to the file's byte length, so the whole
                 ' file is read. Each space in a sheet name is swapped for an underscore of the
                 ' same length, so no byte in the rewritten file moves.
-                Dim stemp As String = Space(FileLen(AppGlobals.SourceFile))
+                Dim stemp As String = Space(FileLen(strFileName))
                 Dim newFile As Integer = FreeFile()
                 'read source file
-                FileOpen(newFile, AppGlobals.SourceFile, OpenMode.Binary)
+                FileOpen(newFile, strFileName, OpenMode.Binary)
                 FileGet(newFile, stemp)
                 FileClose(newFile)
                 'perform replacement
-                For i = 0 To SheetsCount - 1
-                    If InStr(AppGlobals.SheetNames(i), " ") > 0 Then
-                        stemp = Replace(stemp, AppGlobals.SheetNames(i), Replace(AppGlobals.SheetNames(i), " ", "_"))
+                For i = 0 To m_XlsSheets - 1
+                    If InStr(SheetNames(i), " ") > 0 Then
+                        stemp = Replace(stemp, SheetNames(i), Replace(SheetNames(i), " ", "_"))
                     End If
                     ' Every sheet name is updated, not only those found in the file text, so the
                     ' "$" references built below match the rewritten copy.
-                    AppGlobals.SheetNames(i) = Replace(AppGlobals.SheetNames(i), " ", "_")
+                    SheetNames(i) = Replace(SheetNames(i), " ", "_")
                 Next
                 ' A Binary-mode open does not cut off an existing file, so an older, longer copy
                 ' is deleted first to avoid leftover bytes at its end. A failed delete, such as a
@@ -93,19 +93,19 @@ NEXT_CONVERSION:
 
             'create Arrs
             ShowProgress(10, "Open Excel file")
-            sht2conv = SheetsCount
+            sht2conv = m_XlsSheets
             ReDim Xls_Col_Names(sht2conv, 4)
             ReDim Xls_Fld_Types(sht2conv, 254)
             'need to create table names
-            For f1 = 1 To SheetsCount
+            For f1 = 1 To m_XlsSheets
                 ' Builds a table name from the sheet name. For example, "Q1 Sales & Costs" becomes
                 ' "Q1_Sales_And_Costs".
                 Xls_Col_Names(f1, 1) = _
-                Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(AppGlobals.SheetNames(f1 - 1), "$", ""), _
+                Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(SheetNames(f1 - 1), "$", ""), _
                 "?", ""), "#", ""), "'", ""), _
                 "-", "_"), " ", "_"), ".", "_"), "&", "And")
                 ' Jet addresses a worksheet as its name followed by "$".
-                Xls_Col_Names(f1, 4) = AppGlobals.SheetNames(f1 - 1) & "$"
+                Xls_Col_Names(f1, 4) = SheetNames(f1 - 1) & "$"
             Next
         Catch ex As Exception
             MessageBox.Show(ex.Message, "PDF Converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -118,18 +118,18 @@ NEXT_CONVERSION:
             'step 1a
             ShowProgress(15, "Open Excel file")
             'step 1b
-            Dim fstemp As New FileInfo(AppGlobals.TempFolder + "TEMP_XLS.mdb")
+            Dim fstemp As New FileInfo(g_strTempDirectory + "TEMP_XLS.mdb")
             If fstemp.Exists = True Then
-                Try : Kill(AppGlobals.TempFolder + "TEMP_XLS.mdb") : Catch ex As Exception : End Try
+                Try : Kill(g_strTempDirectory + "TEMP_XLS.mdb") : Catch ex As Exception : End Try
             End If
-            fstemp = New FileInfo(AppGlobals.AppFolder + "AccessXML.dll")
+            fstemp = New FileInfo(strAssemblyPath + "AccessXML.dll")
             If fstemp.Exists = False Then
                 MessageBox.Show("The 'AccessXML.dll' library does not exist!", "PDF Converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
             Else
                 ' The database always starts as a fresh copy of this file, overwriting any earlier
                 ' one.
-                fstemp.CopyTo(AppGlobals.TempFolder + "TEMP_XLS.mdb", True)
+                fstemp.CopyTo(g_strTempDirectory + "TEMP_XLS.mdb", True)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "PDF Converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -197,7 +197,7 @@ NEXT_CONVERSION:
                 MessageBox.Show(UCase(ex.Message) & _
                 vbLf & _
                 "You have defined too many columns in your Excel Source " & _
-                Replace(AppGlobals.SourceName, "$", "") & " file." & vbLf & _
+                Replace(m_DataSourceName, "$", "") & " file." & vbLf & _
                 "Please open that file in MS Excel and eliminate unnecessary OR EMPTY fields." & _
                 " PDF Converter can open data source with maximum 256 columns only." & _
                 " Probably your Excel file contents empty tail columns. Just select them and delete.", _
@@ -217,7 +217,7 @@ NEXT_CONVERSION:
         ShowProgress(30, "Define names of Excel spreadsheets")
 
         File_Name = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _
-        AppGlobals.TempFolder & "TEMP_XLS.mdb"
+        g_strTempDirectory & "TEMP_XLS.mdb"
         Xls_Conn = New OleDb.OleDbConnection(File_Name)
         Xls_Dat_Conn = New OleDb.OleDbConnection(ConnString)
         'get total sum of rows
@@ -243,7 +243,7 @@ NEXT_CONVERSION:
 
                 If Xls_Col_Names(sht_Indx, 2) <> 0 Then
                     'Arrange Fld_Names
-                    If AppGlobals.HasHeaderRow = False Then
+                    If _AllowHdr = False Then
                         For f1 = 0 To Xls_Col_Names(sht_Indx, 3) - 1
                             ' Without a header row, columns are named F1, F2 and so on.
                             Xls_Fld_Names(f1) = "F" & (f1 + 1)
@@ -331,7 +331,7 @@ NEXT_CONVERSION:
                             End Try
                             '---------------------------------------------
                             'Duplicate columns
-                            If f1 = 1 And AppGlobals.HasHeaderRow = True Then
+                            If f1 = 1 And _AllowHdr = True Then
                                 If Xls_Parse_Line = "" Then
                                     Xls_Fld_Names(f2) = "F" & (f2 + 1)
                                 Else
@@ -455,7 +455,7 @@ NEXT_CONVERSION:
                     cmd.Cancel()
                 Catch ex As OleDb.OleDbException
                     Try
-                        AppGlobals.FieldNamesChanged = True
+                        bFieldNamesChanged = True
                         'try to create a table with "_fielD_" string at the end of the field name
                         GetTables = "Create table " & Xls_Col_Names(sht_Indx, 1) & " ("
                         For f1 = 0 To Xls_Col_Names(sht_Indx, 3) - 1
@@ -519,7 +519,7 @@ NEXT_CONVERSION:
 
 
                     'skip the header row if present
-                    For f1 = IIf(AppGlobals.HasHeaderRow = True, 2, 1) To CInt(Xls_Col_Names(sht_Indx, 2))
+                    For f1 = IIf(_AllowHdr = True, 2, 1) To CInt(Xls_Col_Names(sht_Indx, 2))
                         'there's a string for each row in table: @str
                         'copy it to mbd
                         'Insert into Table Values(Nov, 4)

@@ -164,7 +164,7 @@ Partial Public Class frmMain
 
 
         ' Only table type 2 is scanned; every other type reports no sheets.
-        If ifTableType <> 2 Then Return 0
+        If iFileNumber <> 2 Then Return 0
         Try
             ifRet = 0
 
@@ -175,10 +175,10 @@ Partial Public Class frmMain
             ifData = ifData + ifData + Chr(30) + Chr(16) + Chr(0) + Chr(0)
 
             ' The whole file is read into one string so byte patterns can be found with InStr.
-            ifBuf = New String(" "c, FileLen(FN))
+            ifBuf = New String(" "c, FileLen(strFileName))
 
             ifRec = FreeFile()
-            FileOpen(ifRec, FN, OpenMode.Binary)
+            FileOpen(ifRec, strFileName, OpenMode.Binary)
 
             FileGet(ifRec, ifBuf)
 

@@ -58,7 +58,7 @@ Partial Public Class frmMain
 
         sName = RightFieldName(sName)
 
-        exportfile = ExportFileName
+        exportfile = strFileName
 
         iFileNum = FreeFile()
         ' Opens and closes the file only to test that it can be read. A failure returns False
@@ -76,7 +76,7 @@ Partial Public Class frmMain
         ' bound. Do not reuse xx in between.
         xx = FileLen(exportfile)
         If xx = 0 Then
-            MessageBox.Show(ExportFileName & " file is empty!", "Error",
+            MessageBox.Show(strFileName & " file is empty!", "Error",
                             MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Txt2Mdb = False
             Exit Function
@@ -121,7 +121,7 @@ Partial Public Class frmMain
         ReDim strArr(0, 1)
 
         ' "tab" in any case, with surrounding spaces, selects the tab character.
-        OuterDelim = IIf(Trim(UCase(DelimiterText)) = "TAB", vbTab, DelimiterText)
+        OuterDelim = IIf(Trim(UCase(_DelimitedChar)) = "TAB", vbTab, _DelimitedChar)
 
         If ODBC Then
             OuterDelim = "^|^"
@@ -133,7 +133,7 @@ Partial Public Class frmMain
 
 
         Try
-            If doShowBar Or ODBC Then
+            If _Delimited Or ODBC Then
                 XONE = 1
                 Do While (True)
                     ' Counts LFs. After the trailing LF is ensured, this equals the number of
@@ -170,8 +170,8 @@ Partial Public Class frmMain
                     ' When the header has no delimiter, a .csv file falls back to comma and a .txt
                     ' file to tab.
                     If lCnt = 1 And Not ODBC Then
-                        If UCase(Mid(ExportFileName, Len(ExportFileName) - 2)) = "CSV" Then OuterDelim = ","
-                        If UCase(Mid(ExportFileName, Len(ExportFileName) - 2)) = "TXT" Then OuterDelim = vbTab
+                        If UCase(Mid(strFileName, Len(strFileName) - 2)) = "CSV" Then OuterDelim = ","
+                        If UCase(Mid(strFileName, Len(strFileName) - 2)) = "TXT" Then OuterDelim = vbTab
                         FieldDelimiterLen = 1
                         XONE = 1
                         Do While (True)
@@ -238,16 +238,16 @@ Partial Public Class frmMain
 
         Try
             Refresh()
-            pn(20, "Read from Text file")
+            ShowProgress(20, "Read from Text file")
             ' The copy overwrites the file anyway, so a failed delete is ignored.
-            Dim destbfilander As New FileInfo(pdf_output & "TEMP_XLS.mdb")
+            Dim destbfilander As New FileInfo(g_strTempDirectory & "TEMP_XLS.mdb")
             If destbfilander.Exists Then
                 Try
-                    Kill(pdf_output & "TEMP_XLS.mdb")
+                    Kill(g_strTempDirectory & "TEMP_XLS.mdb")
                 Catch ex As Exception
                 End Try
             End If
-            Dim sourcefile As New FileInfo(_filesPath & "AccessXML.dll")
+            Dim sourcefile As New FileInfo(strAssemblyPath & "AccessXML.dll")
             If Not sourcefile.Exists Then
                 MessageBox.Show("The 'AccessXML.dll' library does not exist!", "PDF Converter",
                                 MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -255,7 +255,7 @@ Partial Public Class frmMain
                 Exit Function
             End If
             ' The library file is copied to serve as the database that Jet opens below.
-            sourcefile.CopyTo(pdf_output & "TEMP_XLS.mdb", True)
+            sourcefile.CopyTo(g_strTempDirectory & "TEMP_XLS.mdb", True)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error")
             Txt2Mdb = False
@@ -264,21 +264,21 @@ Partial Public Class frmMain
 
         Try
             Refresh()
-            pn(30, "Read from Text file")
-            Dim ConnectString As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & pdf_output & _
+            ShowProgress(30, "Read from Text file")
+            Dim ConnectString As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & g_strTempDirectory & _
                                           "TEMP_XLS.mdb"
             Dim dbConn As New OleDbConnection(ConnectString)
             dbConn.Open()
 
             Refresh()
-            pn(50, "Read from Text file")
+            ShowProgress(50, "Read from Text file")
             CreateSql = "Create table " & sName & " ("
-            If Not doShowBar And Not ODBC Then
+            If Not _Delimited And Not ODBC Then
                 CreateSql = CreateSql & sName & " Text(255)"
 
             Else
                 If lCntDel <> 0 Then
-                    If Not doSaveFirst Then
+                    If Not _AllowHdr Then
                         For iCol = 0 To lCnt - 1
                             ArrFldName(iCol) = "F" & iCol + 1
                         Next
@@ -301,7 +301,7 @@ Partial Public Class frmMain
                             Catch
                                 Ifield = ""
                             End Try
-                            If iRow = 1 And doSaveFirst Then
+                            If iRow = 1 And _AllowHdr Then
                                 If Ifield = "" Then
                                     ArrFldName(iCol) = "F" & iCol + 1
                                 Else
@@ -428,7 +428,7 @@ Partial Public Class frmMain
                 Exit Function
             End Try
 
-            If Not doShowBar And Not ODBC Then
+            If Not _Delimited And Not ODBC Then
                 lPos = 1
                 Do While (True)
                     lNext = InStr(Mid(TextLine, lPos), vbLf)
@@ -437,7 +437,7 @@ Partial Public Class frmMain
                     If lPos + 1 > xx Then Exit Do '=========reaches the end of file! ===========
                     x = Replace(Mid(TextLine, lPos, lNext - 1), vbLf, "")
                     LenX = Len(x)
-                    If LenX <= TelWidth Then
+                    If LenX <= _LineWidth Then
                         Dim StrTemp() As String =
                                 {"Insert into ", sName, " values (?)"}
                         CreateSql = String.Concat(StrTemp)
@@ -457,14 +457,14 @@ Partial Public Class frmMain
                         ' cut after its last space, unless that space lies before half the width.
                         ' With TelWidth 10, "hello world again" first stores "hello ".
                         LenAdd = 1
-                        LenDsp = TelWidth
+                        LenDsp = _LineWidth
                         Do While (True)
                             If LenAdd - LenDsp > LenX Then Exit Do
-                            LenDsp = TelWidth
+                            LenDsp = _LineWidth
                             If Not (Strings.Right(Mid(x, LenAdd, LenDsp), 1) = " " Or Mid(x, LenAdd + LenDsp, 1) = " ") _
                                 Then
                                 LenDsp = InStrRev(Mid(x, LenAdd, LenDsp), " ")
-                                If LenDsp = 0 Or LenDsp < CInt(TelWidth / 2) Then LenDsp = TelWidth
+                                If LenDsp = 0 Or LenDsp < CInt(_LineWidth / 2) Then LenDsp = _LineWidth
                             End If
                             Dim StrTemp() As String =
                                     {"Insert into ", sName, " values (?)"}
@@ -487,7 +487,7 @@ Partial Public Class frmMain
                 Loop
             Else
                 If lCntDel <> 0 Then
-                    For iRow = IIf(doSaveFirst, 2, 1) To lCntDel
+                    For iRow = IIf(_AllowHdr, 2, 1) To lCntDel
 
                         CreateSql = "Insert into " & sName & " values ("
 

@@ -29,17 +29,17 @@ Partial Public Class frmMain
 		hd = RightFieldName(hd)
 
 		Try
-			LenX = FileLen(sFile)
+			LenX = FileLen(strFileName)
 			If LenX = 0 Then
-				MessageBox.Show(sFile + " file is empty!", "Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+				MessageBox.Show(strFileName + " file is empty!", "Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 				Return False
 			End If
-			If Glb.mie Then
+			If _UseMsWord Then
 				Try
 					Dim oApp As Word.Application = New Word.ApplicationClass()
 					Dim oDoc As Word.Document
 					Try
-						oDoc = oApp.Documents.Open(sFile)
+						oDoc = oApp.Documents.Open(strFileName)
 						oDoc.Activate()
 						fromwhere = Trim(oDoc.Range(0).Text)
 						oDoc.Close()
@@ -56,9 +56,9 @@ Partial Public Class frmMain
 					MessageBox.Show("Error accessing Word document." + vbLf + "You have to have MS Office 2007 installed at the PC!", "Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 				End Try
 			Else
-				fromwhere = New String(" "c, CInt(FileLen(sFile)))
+				fromwhere = New String(" "c, CInt(FileLen(strFileName)))
 				Dim ff As Integer = FreeFile()
-				FileOpen(ff, sFile, OpenMode.Binary)
+				FileOpen(ff, strFileName, OpenMode.Binary)
 				FileGet(ff, fromwhere)
 				FileClose(ff)
 
@@ -142,20 +142,20 @@ Partial Public Class frmMain
 
 		Try
 			Me.Refresh()
-			KorektStatus(20, "Read from Word file")
-			Dim a As FileInfo = New FileInfo(g_SLN + "TEMP_XLS.mdb")
+			ShowProgress(20, "Read from Word file")
+			Dim a As FileInfo = New FileInfo(g_strTempDirectory + "TEMP_XLS.mdb")
 			If a.Exists Then
 				Try
-					Kill(g_SLN + "TEMP_XLS.mdb")
+					Kill(g_strTempDirectory + "TEMP_XLS.mdb")
 				Catch
 				End Try
 			End If
-			Dim a1 As FileInfo = New FileInfo(g_SLNWSP + "AccessXML.dll")
+			Dim a1 As FileInfo = New FileInfo(strAssemblyPath + "AccessXML.dll")
 			If Not a1.Exists Then
 				MessageBox.Show("The 'AccessXML.dll' library does not exist!", "PDF Converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
 				Return False
 			End If
-			a1.CopyTo(g_SLN + "TEMP_XLS.mdb", True)
+			a1.CopyTo(g_strTempDirectory + "TEMP_XLS.mdb", True)
 		Catch ex As Exception
 			MessageBox.Show(ex.Message, "Error")
 			Return False
@@ -163,12 +163,12 @@ Partial Public Class frmMain
 
 		Try
 			Me.Refresh()
-			KorektStatus(30, "Read from Word file")
-			Dim fromxls As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + g_SLN + "TEMP_XLS.mdb"
+			ShowProgress(30, "Read from Word file")
+			Dim fromxls As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + g_strTempDirectory + "TEMP_XLS.mdb"
 			Dim Conn As OleDbConnection = New OleDbConnection(fromxls)
 			Conn.Open()
 			Me.Refresh()
-			KorektStatus(50, "Read from Word file")
+			ShowProgress(50, "Read from Word file")
 			Dim Str As String = "Create table " + hd + " (" + hd + " Text(255))"
 			Try
 				Dim cmmd As OleDbCommand = New OleDbCommand(Str, Conn)
@@ -201,7 +201,7 @@ Partial Public Class frmMain
 
 				s = Len(st)
 
-				If s <= g_ffcornp Then
+				If s <= _LineWidth Then
 					Str = "Insert into " + hd + " values (?)"
 					Try
 						Dim cmmd As OleDbCommand = New OleDbCommand(Str, Conn)
@@ -215,14 +215,14 @@ Partial Public Class frmMain
 					End Try
 				Else
 					j = 1
-					a = g_ffcornp
+					a = _LineWidth
 					While (1)
 						If (j - a > s) Then Exit While
-						a = g_ffcornp
+						a = _LineWidth
 						If Not (Strings.Right(Mid(st, CInt(j), a), 1) = " " Or Mid(st, CInt(j + a), 1) = " ") Then
 							a = InStrRev(Mid(st, CInt(j), a), " ")
-							If a = 0 Or a < CInt(g_ffcornp / 2) Then
-								a = g_ffcornp
+							If a = 0 Or a < CInt(_LineWidth / 2) Then
+								a = _LineWidth
 							End If
 						End If
 

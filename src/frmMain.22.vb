@@ -22,7 +22,7 @@ Partial Public Class frmMain
         Dim selnode, scriptview As TreeNode
         Dim strsql As String
         ' In demo mode only the registration dialog appears and no script is run.
-        If _demo Then
+        If blnNotRegistered Then
             ' Demo registration screen
             Dim info As New frmRegister
             With info
@@ -36,27 +36,27 @@ Partial Public Class frmMain
             Try
                 ' Table SQL
                 If Mid(lblScript.Text, 1, 8) = "Table - " Then
-                    _cnct_tarp = New OleDb.OleDbConnection(_tdb_cntstr)
+                    _cnct_tarp = New OleDb.OleDbConnection(gstrConnectionString)
                     Dim cmmnd As OleDb.OleDbCommand
                     Dim dtapt As New OleDb.OleDbDataAdapter
                     ' Fill would otherwise name the result table "Table"; every later lookup by
                     ' _tbl_nam depends on this mapping.
-                    dtapt.TableMappings.Add("Table", _tbl_nam)
+                    dtapt.TableMappings.Add("Table", gstrTableName)
                     _cnct_tarp.Open()
                     cmmnd = New OleDb.OleDbCommand(rchScript.Text, _cnct_tarp)
                     cmmnd.CommandType = CommandType.Text
                     dtapt.SelectCommand = cmmnd
-                    _dtbs_srcp = New DataSet(_tbl_nam)
+                    _dtbs_srcp = New DataSet(gstrTableName)
                     dtapt.Fill(_dtbs_srcp)
                     prgrBar.Visible = True
                     lblPrg.Visible = True
-                    progression(10, "Run SQL script")
+                    ShowProgress(10, "Run SQL script")
 
                     ' An OLAP result is shown in the DataGrid with search, print and filter turned
                     ' off. Otherwise the DataGridView is used with those buttons on.
                     If _fnd_olap Then
                         With DataGrid1
-                            .SetDataBinding(_dtbs_srcp, _tbl_nam)
+                            .SetDataBinding(_dtbs_srcp, gstrTableName)
                             .Dock = DockStyle.Fill
                             DataGridView1.Dock = DockStyle.None
                             btnOptions.Enabled = False                ' Search, Find and Replace
@@ -68,15 +68,15 @@ Partial Public Class frmMain
                             .ParentRowsBackColor = Color.Lavender
                             .ParentRowsForeColor = Color.SlateBlue
                             ' Target types up to 4 show the result read-only.
-                            .ReadOnly = _tdb_type <= 4
-                            progression(90, "Run SQL script")
+                            .ReadOnly = glngDatabase <= 4
+                            ShowProgress(90, "Run SQL script")
 
                             Dim i As Integer
                             Dim dtcl As DataColumn
                             Dim ts As DataGridTableStyle
 
                             .Name = "DataGrid1"
-                            .CaptionText = _tbl_nam
+                            .CaptionText = gstrTableName
                             ' _row_clr must hold at least 256 elements, or Array.Clear throws.
                             Array.Clear(_row_clr, 0, 256)
                             _cmd_opxd = -1
@@ -85,14 +85,14 @@ Partial Public Class frmMain
                             DataGrid1.TableStyles.Clear()
                             ' The currency manager supplies the property descriptors used by the
                             ' text box column styles.
-                            Dim cm As CurrencyManager = CType(Me.BindingContext(_dtbs_srcp.Tables(_tbl_nam)), CurrencyManager)
+                            Dim cm As CurrencyManager = CType(Me.BindingContext(_dtbs_srcp.Tables(gstrTableName)), CurrencyManager)
 
                             ' Set the table style 
                             ts = New DataGridTableStyle
                             With ts
                                 ' The style only applies when MappingName equals the DataSet table
                                 ' name used in SetDataBinding.
-                                .MappingName = _tbl_nam
+                                .MappingName = gstrTableName
                                 .BackColor = Color.White
                                 .ForeColor = Color.DarkSlateBlue
                                 .GridLineColor = Color.MediumSlateBlue
@@ -103,13 +103,13 @@ Partial Public Class frmMain
 
                                 ' set the editing columns.
                                 With .GridColumnStyles
-                                    Dim dt As DataTable = _dtbs_srcp.Tables(_tbl_nam)
+                                    Dim dt As DataTable = _dtbs_srcp.Tables(gstrTableName)
 
                                     i = 0
                                     For Each dtcl In dt.Columns
                                         ' On target type 5, a ROWID column ends the loop, so it
                                         ' and every column after it get no column style.
-                                        If _tdb_type = 5 And UCase(dtcl.ColumnName) = "ROWID" Then Exit For
+                                        If glngDatabase = 5 And UCase(dtcl.ColumnName) = "ROWID" Then Exit For
 
                                         ' Mid from position 8 drops the seven-character "System."
                                         ' prefix of the type name, so "System.String" is passed as
@@ -139,11 +139,11 @@ Partial Public Class frmMain
                             DataGrid1.TableStyles.Add(ts)
 
                             ' See if the resutl is blank
-                            If _tdb_type > 4 Then
+                            If glngDatabase > 4 Then
                                 _col_pos = 0
                                 _row_pos = 0
                                 ' An empty result leaves no cell value and sets _noBlank.
-                                If _dtbs_srcp.Tables(_tbl_nam).Rows.Count = 0 Then
+                                If _dtbs_srcp.Tables(gstrTableName).Rows.Count = 0 Then
                                     ' If there was no data, blank row and disable it
                                     _cel_value = Nothing
                                     _noBlank = True
@@ -161,7 +161,7 @@ Partial Public Class frmMain
                             End If
                         End With
                     Else
-                        BindingSource1.DataSource = _dtbs_srcp.Tables(_tbl_nam)
+                        BindingSource1.DataSource = _dtbs_srcp.Tables(gstrTableName)
                         BindingNavigator1.BindingSource = BindingSource1
                         DataGridView1.DataSource = BindingSource1
                         DataGrid1.Dock = DockStyle.None
@@ -169,7 +169,7 @@ Partial Public Class frmMain
                         btnOptions.Enabled = True                ' Search, Find and Replace
                         btnPrint.Enabled = True                ' Print mast be to allow
                         btnFilter.Enabled = True                ' Filter
-                        lblDGVTitle.Text = _tbl_nam
+                        lblDGVTitle.Text = gstrTableName
 
                         Dim dgvcolumn As DataGridViewColumn
                         For Each dgvcolumn In DataGridView1.Columns
@@ -179,7 +179,7 @@ Partial Public Class frmMain
                             dgvcolumn.HeaderCell.ContextMenuStrip = menuColumn
                         Next
                     End If
-                    progression(100, "Done")
+                    ShowProgress(100, "Done")
                     prgrBar.Visible = False
                     lblPrg.Visible = False
                     TabControl1.SelectedTab = TabPage1
@@ -206,7 +206,7 @@ Partial Public Class frmMain
 
                         ' Run the select satement.
                         Try
-                            _cnct_tarp = New OleDb.OleDbConnection(_tdb_cntstr)
+                            _cnct_tarp = New OleDb.OleDbConnection(gstrConnectionString)
                             _cnct_tarp.Open()
                         Catch ex As Exception
                         End Try
@@ -297,7 +297,7 @@ Partial Public Class frmMain
                                 ' The name is used exactly as shown in the tree node text.
                                 Dim strsql As String = "Drop " & stent & " " & tblnam
                                 Try
-                                    _cnct_tarp = New OleDb.OleDbConnection(_tdb_cntstr)
+                                    _cnct_tarp = New OleDb.OleDbConnection(gstrConnectionString)
                                     _cnct_tarp.Open()
                                 Catch ex As Exception
                                 End Try
@@ -375,7 +375,7 @@ Partial Public Class frmMain
                         ' Run the select satement.
                         strsql = Trim(Replace(ntbs.NewTableScript, " " & tblnam & " ", " " & dstscript & " ", 1))
                         Try
-                            _cnct_tarp = New OleDb.OleDbConnection(_tdb_cntstr)
+                            _cnct_tarp = New OleDb.OleDbConnection(gstrConnectionString)
                             _cnct_tarp.Open()
                         Catch ex As Exception
                         End Try
@@ -389,7 +389,7 @@ Partial Public Class frmMain
                             End Try
                         End With
                         ' Refresh the table list 
-                        fillObjectList(True)
+                        Load_Database(True)
                         For Each curnode In tvwData.Nodes(0).Nodes(curmntn).Nodes
                             ' The new node is matched on tag "Table" and the adjusted name.
                             If curnode.Tag = "Table" And curnode.Text = dstscript Then Exit For

@@ -103,11 +103,11 @@ Partial Public Class frmMain
             With Me.DataGridView1
                 ' CInt rounds the font size to a whole number, so 10.5 becomes 10 (banker's
                 ' rounding) and 11.5 becomes 12.
-                .ColumnHeadersDefaultCellStyle.Font = New Font(Globals.DGVFontName, CInt(Globals.DGVFontSize), XMLVw.Utils.FontValue(Globals.DGVFontStyle))
-                .Font = New Font(Globals.DGVFontName, CInt(Globals.DGVFontSize), XMLVw.Utils.FontValue(Globals.DGVFontStyle))
+                .ColumnHeadersDefaultCellStyle.Font = New Font(sFrmFontName, CInt(iFrmFontSize), XMLVw.Utils.FontValue(sFrmFontStyle))
+                .Font = New Font(sFrmFontName, CInt(iFrmFontSize), XMLVw.Utils.FontValue(sFrmFontStyle))
 
-                If Globals.DGVAlternatingRows Then
-                    .AlternatingRowsDefaultCellStyle.BackColor = StringToColor(Globals.DGVAlternatingColor)
+                If _AlternateColors Then
+                    .AlternatingRowsDefaultCellStyle.BackColor = StringToColor(_DataGridAltBackColor)
                 Else
                     .AlternatingRowsDefaultCellStyle.BackColor = .BackColor
                 End If
@@ -115,40 +115,40 @@ Partial Public Class frmMain
                 ' Each enum setting is matched by its member name. If the saved text matches no
                 ' name, the grid property keeps its current value.
                 For Each el In System.Enum.GetValues(GetType(DataGridViewEditMode))
-                    If el.ToString = Globals.DGVEditMode Then
+                    If el.ToString = _DGVEditMode Then
                         .EditMode = DirectCast(el, DataGridViewEditMode)
                         Exit For
                     End If
                 Next
                 For Each el In System.Enum.GetValues(GetType(DataGridViewAutoSizeRowsMode))
-                    If el.ToString = Globals.DGVAutoSizeRowsMode Then
+                    If el.ToString = _DGVAutoSizeRowsMode Then
                         .AutoSizeRowsMode = DirectCast(el, DataGridViewAutoSizeRowsMode)
                         Exit For
                     End If
                 Next
                 For Each el In System.Enum.GetValues(GetType(DataGridViewCellBorderStyle))
-                    If el.ToString = Globals.DGVCellBorderStyle Then
+                    If el.ToString = _DGVCellBorderStyle Then
                         .CellBorderStyle = DirectCast(el, DataGridViewCellBorderStyle)
                         Exit For
                     End If
                 Next
                 For Each el In System.Enum.GetValues(GetType(DataGridViewSelectionMode))
-                    If el.ToString = Globals.DGVSelectionMode Then
+                    If el.ToString = _DGVSelectionMode Then
                         .SelectionMode = DirectCast(el, DataGridViewSelectionMode)
                         Exit For
                     End If
                 Next
                 For Each el In System.Enum.GetValues(GetType(DataGridViewAutoSizeColumnsMode))
-                    If el.ToString = Globals.DGVAutoSizeColumnsMode Then
+                    If el.ToString = _DGVAutoSizeColumnsMode Then
                         .AutoSizeColumnsMode = DirectCast(el, DataGridViewAutoSizeColumnsMode)
                         Exit For
                     End If
                 Next
 
-                .RowsDefaultCellStyle.WrapMode = IIf(Globals.DGVWrapMode, DataGridViewTriState.True, DataGridViewTriState.False)
+                .RowsDefaultCellStyle.WrapMode = IIf(_DGVRowsWrapMode, DataGridViewTriState.True, DataGridViewTriState.False)
 
-                .AllowUserToResizeColumns = Globals.DGVAllowUserToResizeColumns
-                .AllowUserToResizeRows = Globals.DGVAllowUserToResizeRows
+                .AllowUserToResizeColumns = _DGVAllowUserToResizeColumns
+                .AllowUserToResizeRows = _DGVAllowUserToResizeRows
             End With
         Catch ex As Exception
 
@@ -198,7 +198,7 @@ Partial Public Class frmMain
     End Function
 
 
-    Private Sub ToolStripMenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
+    Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
         Try
             ' Both dialogs share PrintDocument2, so page setup changes carry over to the next
             ' print or preview.
@@ -207,7 +207,7 @@ Partial Public Class frmMain
             Dim Frm As New frmPrint()
 
             With Frm
-                .Title = Globals.DGVTitle
+                .Title = ip_tbl_Distinct
                 .TopMost = True
                 .ShowDialog()
                 ' Result 1 prints, 2 opens page setup, 3 previews. Zero or less means the dialog
@@ -260,9 +260,9 @@ Partial Public Class frmMain
         Try
             Dim frm As New frmFilter
             With frm
-                .Title = Globals.DGVTitle
+                .Title = ip_tbl_Distinct
                 .Width = IIf(Me.Width < .Width, .Width, Me.Width)
-                .tableName = Globals.DGVTitle
+                .tableName = ip_tbl_Distinct
                 .bBtrDGV = True
                 Dim dt As New DataTable()
                 Dim tbl As DataTable = DataGridView1_DataTable()
@@ -387,7 +387,7 @@ Partial Public Class frmMain
                 wrkData = DataGridView1.DataSource
             Catch ex As Exception
                 Try
-                    Dim cm As CurrencyManager = Me.BindingContext(dsCode.Tables(Globals.DGVTitle), DataGridView1.DataMember)
+                    Dim cm As CurrencyManager = Me.BindingContext(dsCode.Tables(ip_tbl_Distinct), DataGridView1.DataMember)
                     wrkData = DirectCast(cm.List, System.Data.DataView).Table
                 Catch ex2 As Exception
                     Return Nothing

@@ -13,7 +13,7 @@ Partial Public Class frmMain
     Private Sub menuColumn1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuColumn1.Click 'Move to first
         ' Move-first, freeze and unique are gated on registration. Move right, move left and
         ' filter are not.
-        If NotRegistered Then
+        If blnNotRegistered Then
             With New frmRegister
                 .curAppName = "PDF Converter"
                 .frmNumber = "68072"
@@ -54,7 +54,7 @@ Partial Public Class frmMain
         Dim oFontNew As Font
         Dim i As Integer
 
-        If NotRegistered Then
+        If blnNotRegistered Then
             With New frmRegister
                 .curAppName = "PDF Converter"
                 .frmNumber = "68072"
@@ -97,7 +97,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub menuColumn5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuColumn5.Click 'Unique
-        If NotRegistered Then
+        If blnNotRegistered Then
             With New frmRegister
                 .curAppName = "PDF Converter"
                 .frmNumber = "68072"

@@ -16,7 +16,9 @@ Partial Public Class frmMain
     ''' Prepares the main screen: builds the column context menu, applies the saved layout around
     ''' the opening dialog, and copies the stored PDF settings into the controls.
     ''' </summary>
-    Private Sub btnSourceTarget_Click(sender As Object, e As EventArgs)
+    Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        LoadGlobVars()
+        CheckLicence()
         Dim imgVar As New ImagingVariables
         lblStatus.Text = "Please open Data Source first"
 

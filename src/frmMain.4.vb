@@ -79,7 +79,7 @@ Partial Public Class frmMain
                 Me.lblSource.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
                 Me.lblSource.BackColor = System.Drawing.SystemColors.ActiveCaption
                 Me.Refresh()
-                PrgrsBarShow(5, "Data Source file openning. Please wait...")
+                ShowProgress(5, "Data Source file openning. Please wait...")
 
                 'Convert XLS to MDB
                 strTempExt = UCase(Mid(strFileName, InStrRev(strFileName, ".") + 1))
@@ -91,12 +91,12 @@ Partial Public Class frmMain
                 ElseIf strTempExt = "XLS" Then
                     iFileNumber = 2 'This is Excel
                     If bFastConvertMode Then
-                        PrgrsBarShow(0, "Open " & m_DataSourceName)
+                        ShowProgress(0, "Open " & m_DataSourceName)
                         frmConvMode = New frmXlsConvertMode
                         frmConvMode.ShowDialog()
                         frmConvMode.Dispose()
                         Me.Refresh()
-                        PrgrsBarShow(5, "Open " & m_DataSourceName)
+                        ShowProgress(5, "Open " & m_DataSourceName)
                     End If
                     ' Only this branch reads the workbook directly. Otherwise it is converted and
                     ' the temporary database is opened instead.
@@ -135,7 +135,7 @@ Partial Public Class frmMain
                         Me.lblSource.ForeColor = System.Drawing.SystemColors.ActiveCaption
                         Me.lblSource.BackColor = System.Drawing.SystemColors.Control
                         Me.Refresh()
-                        MessageBox.Show("Word document is not accessible!" & IIf(g_bAutomationMode, "", vbLf & "Go: Tools->Options and check 'Use MS Office Automation for Word documents conversion'. MS Office 2007 must be installed at the PC."), "Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        MessageBox.Show("Word document is not accessible!" & IIf(_UseMsWord, "", vbLf & "Go: Tools->Options and check 'Use MS Office Automation for Word documents conversion'. MS Office 2007 must be installed at the PC."), "Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         Exit Sub
                     End If
                     strFileName = g_strTempDirectory & "TEMP_XLS.mdb"
@@ -160,14 +160,14 @@ Partial Public Class frmMain
                 End If
 
                 Me.Refresh()
-                PrgrsBarShow(60, "Define names of Excel spreadsheets")
+                ShowProgress(60, "Define names of Excel spreadsheets")
                 ' The sheet list is needed only when the workbook is read through OLE DB.
                 ' Converted sources are filtered by nothing.
                 If iFileNumber = 2 And bOLEDBPassed Then
                     m_XlsSheets = SheetsList()
                 End If
                 Me.Refresh()
-                PrgrsBarShow(70, "Define names of Excel spreadsheets")
+                ShowProgress(70, "Define names of Excel spreadsheets")
 
                 'Open database connection
                 cnData = New OleDb.OleDbConnection(strConnect)
@@ -192,7 +192,7 @@ Partial Public Class frmMain
                 Me.tvwData.Nodes.Add(ndBase)
 
                 Me.Refresh()
-                PrgrsBarShow(80, "Add to Tree database properties")
+                ShowProgress(80, "Add to Tree database properties")
 
                 'Add node with DataBase properties
                 ndBase = New TreeNode("DBProperties")
@@ -212,7 +212,7 @@ Partial Public Class frmMain
                 'Add nodes with DataBase tables
                 nSh = 1
                 Me.Refresh()
-                PrgrsBarShow(90, "Parse table schema and add to Tree")
+                ShowProgress(90, "Parse table schema and add to Tree")
                 For Each iRow In dt.Rows
                     objDataType = CStr(iRow("TABLE_NAME"))
                     objDataName = objDataType
@@ -233,7 +233,7 @@ Partial Public Class frmMain
                                     If InStrRev(objDataName, "$") = Len(objDataName) Then               'Change next to Excel 2000
                                         objDataName = Mid(objDataName, 1, Len(objDataName) - 1)
                                     End If
-                                    If Trim(objDataName) = sSheets_(i) Then
+                                    If Trim(objDataName) = SheetNames(i) Then
                                         pos = 0
                                     End If
                                 End If
@@ -268,7 +268,7 @@ Partial Public Class frmMain
 
                         If FileName <> "" Then
                             If strTblnQry = "" Then
-                                ndBase = New TreeNode("Query script = " & strTblQry)
+                                ndBase = New TreeNode("Query script = " & strTblnQry)
                                 Me.tvwData.Nodes(0).Nodes(nSh).Nodes(0).Nodes.Add(ndBase)
                             End If
                         End If
@@ -327,7 +327,7 @@ Partial Public Class frmMain
                 Me.lblSource.ForeColor = System.Drawing.SystemColors.ActiveCaption
                 Me.lblSource.BackColor = System.Drawing.SystemColors.Control
                 Me.Refresh()
-                PrgrsBarShow(100, "Done")
+                ShowProgress(100, "Done")
                 cnData.Close()
                 Me.tvwData.EndUpdate()
                 Me.tvwData.ContextMenuStrip = Nothing

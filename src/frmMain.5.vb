@@ -25,7 +25,7 @@ Partial Public Class frmMain
 				If Not frmODB.ReturnCode Then
 					Exit Sub
 				End If
-				strDatabase = ServerName & "." & UserName
+				strDatabase = ServerName & "." & gstrUSER
 			End If
 			prgrBar.Visible = True
 			lblPrg.Visible = True
@@ -33,15 +33,15 @@ Partial Public Class frmMain
 			lblSource.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
 			lblSource.BackColor = System.Drawing.SystemColors.ActiveCaption
 			Me.Refresh()
-			Call PrgBar(10, "Open Database")
+			Call ShowProgress(10, "Open Database")
 			' SourceType 0 is Oracle, 1 is SQL Server and 3 is a CSV file. NodeSelected 5 or 6
 			' later picks the caption on the source label.
 			If SourceType = 0 Then
-				NodeSelected = 5	'Oracle
-				glblServerConnectionString = "Provider=MSDAORA; Data Source=" & ServerName & "; User ID=" & UserName & "; Password=" & Password & ";"
+				glngDatabase = 5	'Oracle
+				gstrConnectionString = "Provider=MSDAORA; Data Source=" & ServerName & "; User ID=" & gstrUSER & "; Password=" & Password & ";"
 			ElseIf SourceType = 1 Then
-				NodeSelected = 6
-				glblServerConnectionString = "Provider=SQLOLEDB.1;Password=" & Password & ";Persist Security Info=True;User ID=" & UserName & ";Initial Catalog=" & DBName & ";Data Source=" & ServerName & ";Extended Properties='" & ExtProp & "';"
+				glngDatabase = 6
+				gstrConnectionString = "Provider=SQLOLEDB.1;Password=" & Password & ";Persist Security Info=True;User ID=" & gstrUSER & ";Initial Catalog=" & DBName & ";Data Source=" & ServerName & ";Extended Properties='" & ExtProp & "';"
 				strDatabase += IIf(Mid(strDatabase, 1, 1) = ".", "", ".") + IIf(DBName = "", "Master", DBName)
 			ElseIf SourceType = 3 Then
 				'AS400
@@ -54,15 +54,15 @@ Partial Public Class frmMain
 				newStr = Replace(Application.ExecutablePath, objFileInfo.OriginalFilename, "")
 				newStr = Replace(newStr, UCase(objFileInfo.OriginalFilename), "")
 				strNewFileName = newStr & "TEMP.csv"
-				Call OpenTextFile(strNewFileName)
+				Call ReadSource(strNewFileName)
 				' The CSV path builds its own view, so none of the database steps below run.
 				Exit Sub
 			End If
 			tvwData.ContextMenuStrip = Me.mnutvwData
 			Me.Refresh()
-			Call PrgBar(20, "Open Database connection")
+			Call ShowProgress(20, "Open Database connection")
 			Dim ds As DataSet = New DataSet
-			Dim cn As OleDbConnection = New OleDbConnection(glblServerConnectionString)
+			Dim cn As OleDbConnection = New OleDbConnection(gstrConnectionString)
 			Dim da As OleDbDataAdapter
 			DataGrid1.Visible = False
 			Dim strSQL As String
@@ -72,7 +72,7 @@ Partial Public Class frmMain
 			cn.Open()
 
 			Me.Refresh()
-			Call PrgBar(30, "Open Database connection")
+			Call ShowProgress(30, "Open Database connection")
 			'Create a DataAdapter based on the table names
 			da = New OleDbDataAdapter
 			With da
@@ -89,7 +89,7 @@ Partial Public Class frmMain
 				cmd = New OleDbCommand(strSQL, cn)
 				cmd.CommandType = CommandType.Text
 				If SourceType = 0 Then
-					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = UserName
+					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = gstrUSER
 				End If
 				.SelectCommand = cmd
 				.Fill(ds)
@@ -113,7 +113,7 @@ Partial Public Class frmMain
 			v.ImageIndex = 0
 			Me.tvwData.Nodes.Add(v)
 			Me.Refresh()
-			Call PrgBar(40, "Add to Tree main database nodes")
+			Call ShowProgress(40, "Add to Tree main database nodes")
 
 			v = New TreeNode("Properties")
 			v.ImageIndex = 1
@@ -187,7 +187,7 @@ Partial Public Class frmMain
 			Me.tvwData.Nodes(0).Nodes(0).Nodes.Add(v)
 
 			Me.Refresh()
-			Call PrgBar(50, "Parse table schema and add Tables info to Tree")
+			Call ShowProgress(50, "Parse table schema and add Tables info to Tree")
 
 			Dim i As Integer = 0
 			'list the rows in the table
@@ -244,7 +244,7 @@ Partial Public Class frmMain
 			Next rw
 
 			Me.Refresh()
-			Call PrgBar(60, "Open Database synonyms")
+			Call ShowProgress(60, "Open Database synonyms")
 			' nTables ends as the table count plus the view count.
 			nTables = objTable.Rows.Count
 
@@ -255,7 +255,7 @@ Partial Public Class frmMain
 					strSQL = "select * from all_synonyms where owner='PUBLIC' or owner=? order by synonym_name"
 					cmd = New OleDbCommand(strSQL, cn)
 					cmd.CommandType = CommandType.Text
-					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = UserName
+					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = gstrUSER
 					.SelectCommand = cmd
 					.Fill(ds)
 					.Dispose()
@@ -279,7 +279,7 @@ Partial Public Class frmMain
 				Next rw
 
 				Me.Refresh()
-				Call PrgBar(70, "Open Database views")
+				Call ShowProgress(70, "Open Database views")
 			End If
 
 			With da
@@ -293,7 +293,7 @@ Partial Public Class frmMain
 				cmd = New OleDbCommand(strSQL, cn)
 				cmd.CommandType = CommandType.Text
 				If SourceType = 0 Then
-					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = UserName
+					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = gstrUSER
 				End If
 				.SelectCommand = cmd
 				.Fill(ds)
@@ -304,7 +304,7 @@ Partial Public Class frmMain
 			Dim j As Integer = 0
 			' One slot more than rows. Views(j) matches the node tagged "View" & j, and the last
 			' slot stays empty.
-			ReDim Views(0 To objTable.Rows.Count)
+			ReDim gstrView(0 To objTable.Rows.Count)
 			For Each rw In objTable.Rows
 				With Me.tvwData
 					strNodeName = rw.Item(IIf(SourceType = 0, "VIEW_NAME", "name"))
@@ -313,12 +313,12 @@ Partial Public Class frmMain
 					v.ImageIndex = 8
 					v.SelectedImageIndex = 8
 					.Nodes(0).Nodes(IIf(SourceType = 0, 3, 2)).Nodes.Add(v)
-					Views(j) = rw.Item("Text")
+					gstrView(j) = rw.Item("Text")
 					If SourceType > 0 Then
 						' Drops the first 12 characters, so the text must start with exactly
 						' "CREATE VIEW ". For example, "CREATE VIEW v AS ..." becomes "ALTER VIEW
 						' v AS ...".
-						Views(j) = "ALTER VIEW " & Mid(Views(j), 13)
+						gstrView(j) = "ALTER VIEW " & Mid(gstrView(j), 13)
 					End If
 					j = j + 1
 				End With
@@ -327,7 +327,7 @@ Partial Public Class frmMain
 			nTables = nTables + objTable.Rows.Count
 
 			Me.Refresh()
-			Call PrgBar(80, "Open Database stored procedures, functions and packages")
+			Call ShowProgress(80, "Open Database stored procedures, functions and packages")
 			If SourceType = 0 Then
 				'Packages, Stored Procedures and Functions
 				With da
@@ -337,7 +337,7 @@ Partial Public Class frmMain
 					strSQL = "select * from all_source where owner=? order by type,name,line"
 					cmd = New OleDbCommand(strSQL, cn)
 					cmd.CommandType = CommandType.Text
-					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = UserName
+					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = gstrUSER
 					.SelectCommand = cmd
 					.Fill(ds)
 					.Dispose()
@@ -348,7 +348,7 @@ Partial Public Class frmMain
 				Dim vCurrent As String
 				Dim vPack As String
 				j = 0
-				ReDim Packs(0 To objTable.Rows.Count)
+				ReDim gstrPack(0 To objTable.Rows.Count)
 				For Each rw In objTable.Rows
 					With Me.tvwData
 						vPack = rw.Item("NAME")
@@ -372,15 +372,15 @@ Partial Public Class frmMain
 								.Nodes(0).Nodes(6).Nodes.Add(v)
 							End If
 							j = j + 1
-							Packs(j) = rw.Item("Text")
+							gstrPack(j) = rw.Item("Text")
 						Else
-							Packs(j) = Packs(j) + rw.Item("Text")
+							gstrPack(j) = gstrPack(j) + rw.Item("Text")
 						End If
 					End With
 				Next rw
 
 				Me.Refresh()
-				Call PrgBar(90, "Open Database triggers")
+				Call ShowProgress(90, "Open Database triggers")
 				With da
 					.TableMappings.Add("Table", "all_triggers")
 					' user_triggers lists the connected user's triggers, so no owner parameter is
@@ -396,7 +396,7 @@ Partial Public Class frmMain
 				objTable = ds.Tables("all_triggers")
 
 				j = 0
-				ReDim Triggers(0 To objTable.Rows.Count)
+				ReDim gstrTgger(0 To objTable.Rows.Count)
 				For Each rw In objTable.Rows
 					With Me.tvwData
 						' Each attribute sits in its own Try, so a missing column or failed
@@ -491,7 +491,7 @@ Partial Public Class frmMain
 						End Try
 						Try
 							' Triggers(j) matches the node tagged "Trigger" & j.
-							Triggers(j) = rw.Item("Trigger_Body")
+							gstrTgger(j) = rw.Item("Trigger_Body")
 						Catch ex As Exception
 						End Try
 						j = j + 1
@@ -502,11 +502,11 @@ Partial Public Class frmMain
 			Me.lblSource.ForeColor = System.Drawing.SystemColors.ActiveCaption
 			Me.lblSource.BackColor = System.Drawing.SystemColors.Control
 			Me.Refresh()
-			Call PrgBar(100, "Done")
+			Call ShowProgress(100, "Done")
 			cn.Close()
 			Me.tvwData.EndUpdate()
 			Me.tvwData.Nodes(0).Expand()
-			lblSource.Text = "Source: " + IIf(NodeSelected = 5, "Oracle", "SQL Server") + " - " + strDatabase
+			lblSource.Text = "Source: " + IIf(glngDatabase = 5, "Oracle", "SQL Server") + " - " + strDatabase
 			Me.prgrBar.Visible = False
 			Me.lblPrg.Visible = False
 		Catch ex As Exception

@@ -52,7 +52,7 @@ Partial Public Class frmMain
             Me.Refresh()
 
             ' Progress steps 10, 50 and 90 repeat for every table in the loop.
-            PrgSetup(10, "Create DTD module")
+            ShowProgress(10, "Create DTD module")
 
             Dim k As Integer
             Dim sFile As String
@@ -102,7 +102,7 @@ Partial Public Class frmMain
 
                 Me.Refresh()
 
-                PrgSetup(50, "Define DTD data types")
+                ShowProgress(50, "Define DTD data types")
 
                 ' Drops the ", " after the last column name. This expects at least one column;
                 ' otherwise the two characters removed come from the opening "  (".
@@ -171,7 +171,7 @@ Partial Public Class frmMain
 
                 Me.Refresh()
 
-                PrgSetup(90, "Create DTD module")
+                ShowProgress(90, "Create DTD module")
 
                 If FileIni.Provider = 2 Then
                     ' The encoded table name is replaced everywhere in the module, not only in the
@@ -189,7 +189,7 @@ Partial Public Class frmMain
 
             Me.Refresh()
 
-            PrgSetup(100, "Done")
+            ShowProgress(100, "Done")
 
             Me.prgrBar.Visible = False
             Me.lblPrg.Visible = False
@@ -288,7 +288,7 @@ Partial Public Class frmMain
                 Me.lblPrg.Visible = True
                 Me.Refresh()
 
-                PrgSetup(10, "Create TransX schema")
+                ShowProgress(10, "Create TransX schema")
 
             End If
 
@@ -665,7 +665,7 @@ Partial Public Class frmMain
                     If booProg Then
                         Me.Refresh()
 
-                        PrgSetup(50, "Create TransX schema")
+                        ShowProgress(50, "Create TransX schema")
                     End If
 
                     For Each iRow In tbl.Rows
@@ -718,7 +718,7 @@ Partial Public Class frmMain
                 If booProg Then
                     Me.Refresh()
 
-                    PrgSetup(90, "Create TransX schema")
+                    ShowProgress(90, "Create TransX schema")
                 End If
 
                 If FileIni.Provider = 2 Then
@@ -741,7 +741,7 @@ Partial Public Class frmMain
             If booProg = True Then
                 Me.Refresh()
 
-                PrgSetup(100, "Done")
+                ShowProgress(100, "Done")
 
                 Me.prgrBar.Visible = False
                 Me.lblPrg.Visible = False

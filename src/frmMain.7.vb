@@ -54,11 +54,11 @@ Partial Public Class frmMain
 
 #Region "Handles"
     Private Sub OpenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem7.Click, tlBtnFileOpen.Click
-        IO_ButMediaInput("")
+        ReadSource("")
     End Sub
 
     Private Sub ToolStripMenuItem30_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem30.Click, tlBtnDBOpen.Click
-        PDF_ButLoadMedia(False)
+        Load_Database(False)
 
     End Sub
 

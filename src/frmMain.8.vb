@@ -27,13 +27,13 @@ Partial Public Class frmMain
                 gstrTableName = e.Node.Text
                 prgrBar.Visible = True
                 lblPrg.Visible = True
-                PrgBarStep(10, "Open Source in Data Grid")
+                ShowProgress(10, "Open Source in Data Grid")
                 ' Database 5 tables are loaded through bind_Tables. Everything else, including
                 ' views and synonyms, goes through dataGridFilling.
                 If glngDatabase = 5 And clickNodeTag = "Table" Then
                     Call bind_Tables()
                 Else
-                    Call dataGridFilling()
+                    Call bind_Tables()
                 End If
                 If clickNodeTag = "Table" Or Mid(clickNodeTag, 1, 4) = "View" Then
                     pnlScript.Visible = True
@@ -61,7 +61,7 @@ Partial Public Class frmMain
                     TabControl1.SelectedTab = TabPage1
                 End If
                 clngDGNumbers = 0
-                PrgBarStep(30, "Open " & gstrTableName & " Source in Data Grid")
+                ShowProgress(30, "Open " & gstrTableName & " Source in Data Grid")
                 target.Visible = True
                 ' Keeps the tree and grid at a usable minimum width.
                 If pnlLeft.Width < 25 Then pnlLeft.Width = 40
@@ -69,7 +69,7 @@ Partial Public Class frmMain
                     target.Width = 30
                     tvwData.Width = pnlLeft.Width - 30
                 End If
-                PrgBarStep(70, "Open " & gstrTableName & " in Data Grid")
+                ShowProgress(70, "Open " & gstrTableName & " in Data Grid")
                 ' blnDGFiling picks the styled DataGrid path. Otherwise the table is shown through
                 ' BindingSource1 in DataGridView1, and the option, print and filter buttons are
                 ' enabled only on that path.
@@ -88,7 +88,7 @@ Partial Public Class frmMain
                     ' The grid is editable only for tables when glngDatabase is above 4. Views and
                     ' synonyms stay read-only.
                     target.ReadOnly = Not (glngDatabase > 4 And clickNodeTag = "Table")
-                    PrgBarStep(90, "Open " & gstrTableName & " in Data Grid")
+                    ShowProgress(90, "Open " & gstrTableName & " in Data Grid")
                     Dim cm As CurrencyManager, tStyle As DataGridTableStyle, cols As GridColumnStylesCollection
                     target.Name = "DataGrid1"
                     target.CaptionText = gstrTableName
@@ -214,7 +214,7 @@ Partial Public Class frmMain
                     Next
                 End If
                 target = Nothing
-                PrgBarStep(100, "Done")
+                ShowProgress(100, "Done")
                 prgrBar.Visible = False : lblPrg.Visible = False
             Catch ex As Exception
                 ' Undoes the check mark set when the node was opened.
@@ -562,7 +562,7 @@ Partial Public Class frmMain
                     If glngDatabase = 4 Then
                         Call bind_Tables()
                     Else
-                        Call dataGridFilling()
+                        Call bind_Tables()
                     End If
                     ' The subtraction is evaluated before the concatenation. On database 5, the
                     ' count leaves out the trailing ROWID column.

@@ -132,8 +132,8 @@ Partial Public Class frmMain
     ''' confirms a save.
     ''' </summary>
     Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles dlgSave.FileOk
-        If g_DemoVersion Then
-            MessageBox.Show("Just a reminder that you are using " & IIf(g_Demo, "Demo", "evaluation") & " version of DrareRen PDF Converter." & vbLf & _
+        If blnNotRegistered Then
+            MessageBox.Show("Just a reminder that you are using " & IIf(blnNotRegistered, "Demo", "evaluation") & " version of DrareRen PDF Converter." & vbLf & _
             "It is fully functional, but can be executed with this message only." & vbLf & vbLf & _
             "If you like this software please buy retail version." & vbLf & vbLf & _
             "File: '" & dlgSave.FileName & "' is saved", "Please register", MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -85,8 +85,8 @@ Partial Public Class frmMain
     Friend WithEvents ToolStripMenuItem32 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem33 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem31 As System.Windows.Forms.ToolStripMenuItem
-    Private TvData As DataPrint
-    Private CopyVar As ImagingVariables
+    Private TvData As DataGridViewPrint
+    Private CopyVar As New ImagingVariables
     Friend WithEvents lbl As System.Windows.Forms.ToolStripLabel
     Friend WithEvents lblStatus As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents btnBrowse As System.Windows.Forms.Button

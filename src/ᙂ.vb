@@ -9,4 +9,13 @@ Module ᙂ
     Public ka As Integer
     Public ᙒ() As String
     Public jm, jn, jo, jp, jq, jr, js, jt, ju, jv, jw, jx, jy, ᠾ As String
+
+    ' The commands behind frmMain's RunCommand/SetModeOn/OtherCommand/SetModeOff handlers, which no
+    ' control raises and no file of the program defines: they do nothing.
+    Public Sub ᥑᙂ()
+    End Sub
+    Public Sub ᥓᙂ(ByVal mode As Integer)
+    End Sub
+    Public Sub ᥔᙂ()
+    End Sub
 End Module

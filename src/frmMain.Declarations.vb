@@ -1,0 +1,246 @@
+' The state frmMain's parts share: the saved options (LoadGlobVars reads them, frmMain_FormClosing
+' saves them), the open source and database, and the helpers the parts call.
+Imports System.IO
+
+Partial Public Class frmMain
+
+    ' Options, read at start and saved on close under the same keys.
+    Private _Advrt, _AllowAllTagsFromXSL, _AllowHdr, _AlternateColors, _DGVAllowUserToResizeColumns, _DGVAllowUserToResizeRows As Boolean
+    Private _DGVRowsWrapMode, _Delimited, _EncodeLowBit, _FastXLS, _GroupTbl, _IncludeMultiTablesOnFly, _MppngMthdEPdf As Boolean
+    Private _ReplaceChrMnemCode, _RidDBTagsIfOrphan, _Scenario, _SetTransX, _ShowV, _SkipEmptyTags, _StopFromDisp As Boolean
+    Private _UseMsWord, _UseUTF8, _XlsConvertMode, _dbSaveInfo As Boolean
+    Private _DBWritingMethod, _DateTimeFormat, _MappingMethod, _PanelFixedWidth, _PanelSizeMode, _dbODBCidx As Integer
+    Private _dbType As Integer
+    Private _DGVAutoSizeColumnsMode As String = ""
+    Private _DGVAutoSizeRowsMode As String = ""
+    Private _DGVCellBorderStyle As String = ""
+    Private _DGVEditMode As String = ""
+    Private _DGVSelectionMode As String = ""
+    Private _DataGridAltBackColor As String = ""
+    Private _DelimitedChar As String = ""
+    Private _EditFont As String = "Courier New"
+    Private _EditSize As String = "10"
+    Private _EditStyle As String = "Regular"
+    Private _EvenBgClr As String = "LightGray"
+    Private _EvenFont As String = "Arial"
+    Private _EvenFontClr As String = "Black"
+    Private _EvenSize As String = "2"
+    Private _EvenStyle As String = "Regular"
+    Private _FindList As String = ""
+    Private _FindReplaceList As String = ""
+    Private _OddBgClr As String = "White"
+    Private _OddFont As String = "Arial"
+    Private _OddFontClr As String = "Black"
+    Private _OddSize As String = "2"
+    Private _OddStyle As String = "Regular"
+    Private _TblBorderClr As String = "Black"
+    Private _TblBorderClrDrk As String = "Gray"
+    Private _TblBorderClrLgt As String = "Silver"
+    Private _TblBorderWdth As String = "1"
+    Private _TdBgClr As String = "White"
+    Private _TdCellPad As String = "2"
+    Private _TdCellSpc As String = "0"
+    Private _TitleBgClr As String = "Navy"
+    Private _TitleFont As String = "Arial"
+    Private _TitleFontClr As String = "White"
+    Private _TitleSize As String = "3"
+    Private _TitleStyle As String = "Bold"
+    Private _XML_Database As String = "Database"
+    Private _XML_Database_id As String = "name"
+    Private _XML_EndDatabase As String = "Database"
+    Private _XML_EndField As String = "Field"
+    Private _XML_EndRecord As String = "Record"
+    Private _XML_EndTable As String = "Table"
+    Private _XML_Field As String = "Field"
+    Private _XML_FieldType As String = "type"
+    Private _XML_FieldWidth As String = "width"
+    Private _XML_Field_id As String = "name"
+    Private _XML_Record As String = "Record"
+    Private _XML_Record_id As String = "id"
+    Private _XML_Table As String = "Table"
+    Private _XML_Table_id As String = "name"
+    Private _dbConStr As String = ""
+    Private _dbExtProps As String = ""
+    Private _dbInitCat As String = ""
+    Private _dbPwd As String = ""
+    Private _dbSQLstr As String = ""
+    Private _dbUsrName As String = ""
+    Private _LineWidth As Integer = 80
+    Private DIO_out As Integer
+
+    ' Folders: the temporary folder (converted sources, TEMP_XLS.mdb) and the XSL output folder.
+    Private g_strTempDirectory As String = Path.Combine(Path.GetTempPath(), "PDFConverter") & Path.DirectorySeparatorChar
+    Private _OutputPathXSL As String = g_strTempDirectory & "XSL" & Path.DirectorySeparatorChar
+    Private libPath As String = g_strTempDirectory
+
+    ' The opened source.
+    Private strFileName, strConnect, strDbTitle, strTblName, strTblnQry, strDatabase As String
+    Private iFileNumber, iFilterIndexIn As Integer
+    Private bNew, bFastConvertMode, bOLEDBPassed, bNoHdrXLS, bExIgnoreHdr, bFieldNamesChanged, bTableExists As Boolean
+    Private SheetNames() As String
+    Private TableName, ODBCTableName As String
+    Private g_connection, g_SelectedTable As String
+    Private g_Converter As Integer
+    Private g_FileType As ExtensionType
+    Private g_XMLpreview As Boolean
+    Private Const aerr As String = "PDF Converter"
+    Private Const g_ERRORCAPTION As String = "PDF Converter"
+    Private Const STR_NO_KEY_FOR_TABLE As String = "SELECT * FROM "
+
+    ''' <summary>The source path without its extension, the default name of the PDF.</summary>
+    Private ReadOnly Property IO_LeftPathAndFilename As String
+        Get
+            If String.IsNullOrEmpty(strFileName) Then Return Nothing
+            Return Path.Combine(Path.GetDirectoryName(strFileName), Path.GetFileNameWithoutExtension(strFileName))
+        End Get
+    End Property
+
+    ' The open database: frmOpenDB's choice, the tree's database objects.
+    Private ServerName, Password, DBName, ExtProp As String
+    Private SourceType, nTables As Integer
+    Private gstrTableName, gstrConnectionString, gstrUSER As String
+    Private gstrView(), gstrPack(), gstrTgger(), _scpt_txt() As String
+    Private glngDatabase, glngUseSqlFlg, _tdb_id, DirePozitio As Integer
+    Private _sdb_nam As String = ""
+    Private blnDGFiling, bFlag, _fnd_olap As Boolean
+    Private objDS As New DataSet
+    Private clngDGNumbers As Long
+    Private arry(255) As Object
+    Private intArry As Integer
+    Friend mgMyDGColumn, mgMyDGRow, mgMyDGColTemp As Integer
+    Friend mgMyDGError As Object
+    Friend mgMyDGIsDBNull As Boolean
+
+    ' The grid and its options.
+    Private sFrmFontName As String = "Arial", sFrmFontStyle As String = "Regular"
+    Private iFrmFontSize As Single = 9
+    Private ip_tbl_Distinct As String
+    Private Splitter1 As Control = spltrCenter
+
+    ' The XSL and DTD builders.
+    Private DoTraverseTag, _selectedTable, _UseTableSet, _DoUnderscore As Boolean
+    Private filesTable() As String
+    Private ds As New DataSet
+    Private field(,) As String
+    Private _selectedTableName As String = ""
+    Private _selectedFileToApply As String = ""
+    Private _currentRadio, _XML_Layout, _XML_AttrLayout As Integer
+
+    ' Start and licence.
+    Friend exitAll As Boolean
+    Private blnNotRegistered As Boolean = True
+
+    ''' <summary>The data-source settings the DTD and TransX builders read.</summary>
+    Private Class SourceIni
+        Public iMode, iGetOrCreate As Boolean
+        Public strTable, strConn, strCurr As String
+        Public Provider As Integer
+        Public SchePath As String
+    End Class
+    Private FileIni As New SourceIni With {.SchePath = g_strTempDirectory}
+
+    ''' <summary>Fits the saved window to this screen and sets the split that frmMain_Resize keeps.</summary>
+    Private Sub AdjstScr()
+        Dim area As Rectangle = Screen.PrimaryScreen.WorkingArea
+        savedHeight = Math.Max(300, Math.Min(savedHeight, area.Height))
+        savedWidth = Math.Max(400, Math.Min(savedWidth, area.Width))
+        savedTop = Math.Max(area.Top, Math.Min(savedTop, area.Bottom - 100))
+        savedLeft = Math.Max(area.Left, Math.Min(savedLeft, area.Right - 100))
+        pnlLeftDeployment = lblSource.Top + lblSource.Height
+        scriptViewInPercents = savedLeftPanelWidth
+        scriptViewOutPercents = savedLeftPanelWidth + savedRightPanelWidth
+    End Sub
+
+    ''' <summary>Printing needs a printer; without one the grid can still be previewed.</summary>
+    Private Sub CheckPrntrs()
+        If Printing.PrinterSettings.InstalledPrinters.Count = 0 Then btnPrint.ToolTipText = "Print preview (no printer installed)"
+    End Sub
+
+    ''' <summary>Loads the source table strTblName into m_DataSet.</summary>
+    Private Sub iRecOptions()
+        m_DataSet = New DataSet
+        Using da As New OleDb.OleDbDataAdapter("SELECT * FROM [" & strTblName & "]", strConnect)
+            da.Fill(m_DataSet, strTblName)
+        End Using
+    End Sub
+
+    ''' <summary>Loads the selected table or view gstrTableName into objDS.</summary>
+    Private Sub bind_Tables()
+        If objDS.Tables.Contains(gstrTableName) Then objDS.Tables.Remove(gstrTableName)
+        Using da As New OleDb.OleDbDataAdapter("SELECT * FROM " & gstrTableName, gstrConnectionString)
+            da.Fill(objDS, gstrTableName)
+        End Using
+    End Sub
+
+    ''' <summary>Reloads the edited table after an insert, so the grid shows the row with its ROWID.</summary>
+    Private Sub op()
+        ᙲᙃ = New DataSet
+        Using da As New OleDb.OleDbDataAdapter("select t.*, ROWID from " & ip & " t", ᝂᙃ)
+            da.Fill(ᙲᙃ, ip)
+        End Using
+    End Sub
+
+    ''' <summary>The stylesheet that an XML preview of the saved file applies.</summary>
+    Private Sub SetXslFileName(ByVal xslFileName As String)
+        _selectedFileToApply = xslFileName
+    End Sub
+
+    Private Function GetLevel(ByVal level As String) As Integer
+        Return CInt(Val(level))
+    End Function
+
+    ''' <summary>Loads the table _selectedTableName of the TableSet database into ds.</summary>
+    Private Sub fillDataTableWitnColnames()
+        If ds.Tables.Contains(_selectedTableName) Then ds.Tables.Remove(_selectedTableName)
+        Using da As New OleDb.OleDbDataAdapter("SELECT * FROM [" & _selectedTableName & "]", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strAssemblyPath & "TableSet.mdb")
+            da.Fill(ds, _selectedTableName)
+        End Using
+    End Sub
+
+    ''' <summary>Shows the table _selectedTableName of ds in DataGrid1.</summary>
+    Private Sub fillDataGridWithTable()
+        If ds.Tables.Contains(_selectedTableName) Then DataGrid1.SetDataBinding(ds, _selectedTableName)
+    End Sub
+
+    ' MINIMAL, to be replaced by the pdf helper's PDF writer, which writes the grid to txbxOut.Text.
+    Private Sub mg_PDFSaveCMD()
+        MessageBox.Show("The PDF writer is not in this build yet.", "Save PDF")
+    End Sub
+
+    ''' <summary>The one licence check, run at start: with no valid installation key the program runs unregistered.</summary>
+    Private Sub CheckLicence()
+        blnNotRegistered = Not (LicenseData.InstallKey <> "" AndAlso IsInstallationValid())
+        ᙀ = blnNotRegistered
+        gblnNotRegistered = blnNotRegistered
+        usingDemo = blnNotRegistered
+        IsLicensed = Not blnNotRegistered
+    End Sub
+End Class
+
+''' <summary>Kinds of source file.</summary>
+Public Enum ExtensionType
+    dbf
+    mdb
+    xls
+End Enum
+
+''' <summary>Column kinds, as XlsColDataType numbers them.</summary>
+Public Enum enuColDataType
+    [String] = 0
+    General = 4
+    DateTime = 2
+    Numeric = 3
+    Logical = 5
+    [Byte] = 6
+    Guid = 7
+    Time = 8
+    [Decimal] = 9
+    Empty = 10
+End Enum
+
+''' <summary>String tests for the settings.</summary>
+Public Class GlobFunctions
+    Public Function IsNumericString(ByVal s As String) As Boolean
+        Return s <> "" AndAlso System.Text.RegularExpressions.Regex.IsMatch(s, "^[0-9A-Fa-f]+$") AndAlso Not [Enum].IsDefined(GetType(KnownColor), s)
+    End Function
+End Class
