@@ -8,7 +8,7 @@ Partial Public Class frmMain
     ' Utilized in Main File 
 
     '------------------------------ APPLICATION  EVENTS --------------------------------------------
-    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.FormClosing
         ' Event: Form/Application exit
         Try
             ' Saves options, layout, styles, connection and tag settings with SaveSetting, which
@@ -65,13 +65,13 @@ Partial Public Class frmMain
                 ' at it. The other panel gets the rest of the active form's width; with a width of
                 ' 1000 and a fixed width of 250, that is 750.
                 pnlLeft.Width = _PanelFixedWidth
-                pnlRight.Width = Form.ActiveForm.Width - _PanelFixedWidth
+                pnlRight.Width = Me.Width - _PanelFixedWidth
             ElseIf _PanelSizeMode = 2 Then
                 pnlRight.Width = _PanelFixedWidth
-                pnlLeft.Width = Form.ActiveForm.Width - _PanelFixedWidth
+                pnlLeft.Width = Me.Width - _PanelFixedWidth
             End If
-            SaveSetting("PDFConverter", "Positions", My.Resources.mOMaxHght, CStr(Form.ActiveForm.Height))
-            SaveSetting("PDFConverter", "Positions", My.Resources.mOMaxWdth, CStr(Form.ActiveForm.Width))
+            SaveSetting("PDFConverter", "Positions", My.Resources.mOMaxHght, CStr(Me.Height))
+            SaveSetting("PDFConverter", "Positions", My.Resources.mOMaxWdth, CStr(Me.Width))
             SaveSetting("PDFConverter", "Positions", "pnlLHeight", CStr(pnlLeft.Height))
             SaveSetting("PDFConverter", "Positions", "pnlLWidth", CStr(pnlLeft.Width))
             SaveSetting("PDFConverter", "Positions", "pnlRWidth", CStr(pnlRight.Width))
