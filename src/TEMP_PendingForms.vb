@@ -6,8 +6,10 @@ Partial Class frmFilter
     Public tblGrid, tbl, tblXtra As New DataTable
     Public Filtered, bBtrDGV As Boolean
 End Class
-Partial Class frmDGVOptions
-    Public Changed As Boolean = False
+Partial Class DBTreeView
+    Public Function FontValue(ByVal FontName As String) As FontStyle
+        Return XmlViewControl.Utils.FontValue(FontName)
+    End Function
 End Class
 Partial Class frmNewView
     Public frmReturn As Boolean

@@ -10,9 +10,9 @@ Public Class frmDGVOptions
 
     Private Sub frmDGVOptions_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            btnAltBackColor.BackColor = _frmMain.StringToColor(AlternatingBackColor, False)
-            chbAlter.Checked = UseAlternatingRowBackColor
-            btnAltBackColor.Enabled = UseAlternatingRowBackColor
+            btnAltBackColor.BackColor = _frmMain.StringToColor(_DataGridAltBackColor, False)
+            chbAlter.Checked = _AlternateColors
+            btnAltBackColor.Enabled = _AlternateColors
 
             ' Check Edit Mode
             Dim enumEdit As DataGridViewEditMode() = [Enum].GetValues(GetType(DataGridViewEditMode))
@@ -22,11 +22,11 @@ Public Class frmDGVOptions
             ' Enum values come in ascending order, so this removes the last one,
             ' EditProgrammatically, from the list offered.
             cbx1.Items.RemoveAt(cbx1.Items.Count - 1)
-            cbx1.Text = EditMode
+            cbx1.Text = _DGVEditMode
 
             ' Check Chek Mode Row
             cbx2.DataSource = [Enum].GetValues(GetType(DataGridViewAutoSizeRowsMode))
-            cbx2.Text = AutoSizeRowsMode
+            cbx2.Text = _DGVAutoSizeRowsMode
 
             ' Check Cell Border Style
             Dim enumBord As DataGridViewCellBorderStyle() = [Enum].GetValues(GetType(DataGridViewCellBorderStyle))
@@ -34,24 +34,24 @@ Public Class frmDGVOptions
                 cbx3.Items.Add(bord.ToString)
             Next
             cbx3.Items.RemoveAt(0) 'delete "Custom"
-            cbx3.Text = CellBorderStyle
+            cbx3.Text = _DGVCellBorderStyle
 
             ' Check Selection Mode
             cbx5.DataSource = [Enum].GetValues(GetType(DataGridViewSelectionMode))
-            cbx5.Text = SelectionMode
+            cbx5.Text = _DGVSelectionMode
 
             ' Check Columns Mode
             cbx6.DataSource = [Enum].GetValues(GetType(DataGridViewAutoSizeColumnsMode))
-            cbx6.Text = AutoSizeColumnsMode
+            cbx6.Text = _DGVAutoSizeColumnsMode
 
             ' Check Wrap Text in Row Cells
-            chb1.Checked = TextWithWordBreak
+            chb1.Checked = _DGVRowsWrapMode
 
             ' Check Allow to resize column
-            chb2.Checked = AllowToResizeColumn
+            chb2.Checked = _DGVAllowUserToResizeColumns
 
             ' Check Allow to resize row
-            chb3.Checked = AllowToResizeRow
+            chb3.Checked = _DGVAllowUserToResizeRows
         Catch ex As Exception
         End Try
     End Sub
@@ -62,18 +62,18 @@ Public Class frmDGVOptions
 
     Private Sub btnOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOk.Click
         Try
-            AlternatingBackColor = _frmMain.ColorToString(btnAltBackColor.BackColor)
-            UseAlternatingRowBackColor = chbAlter.Checked
-            btnAltBackColor.Enabled = UseAlternatingRowBackColor
+            _DataGridAltBackColor = _frmMain.ColorToString(btnAltBackColor.BackColor)
+            _AlternateColors = chbAlter.Checked
+            btnAltBackColor.Enabled = _AlternateColors
 
-            EditMode = cbx1.Text
-            AutoSizeRowsMode = cbx2.Text
-            CellBorderStyle = cbx3.Text
-            SelectionMode = cbx5.Text
-            AutoSizeColumnsMode = cbx6.Text
-            TextWithWordBreak = chb1.Checked
-            AllowToResizeColumn = chb2.Checked
-            AllowToResizeRow = chb3.Checked
+            _DGVEditMode = cbx1.Text
+            _DGVAutoSizeRowsMode = cbx2.Text
+            _DGVCellBorderStyle = cbx3.Text
+            _DGVSelectionMode = cbx5.Text
+            _DGVAutoSizeColumnsMode = cbx6.Text
+            _DGVRowsWrapMode = chb1.Checked
+            _DGVAllowUserToResizeColumns = chb2.Checked
+            _DGVAllowUserToResizeRows = chb3.Checked
             ' This is set only after every value is stored. If a step throws, it stays False.
             Changed = True
         Catch ex As Exception
@@ -100,42 +100,42 @@ Public Class frmDGVOptions
             chbAlter.Checked = True
 
             ' Reset Font
-            FontName = "Tahoma"
-            FontStyle = "Regular"
-            FontSize = "8"
+            sFrmFontName = "Tahoma"
+            sFrmFontStyle = "Regular"
+            iFrmFontSize = "8"
 
-            EditMode = "EditOnEnter"
-            AutoSizeRowsMode = "DisplayedCellsExceptHeaders"
-            CellBorderStyle = "SunkenVertical"
-            AllowToResizeRow = True
-            SelectionMode = "FullRowSelect"
-            TextWithWordBreak = True
-            AutoSizeColumnsMode = "AllCellsExceptHeader"
-            AllowToResizeColumn = True
+            _DGVEditMode = "EditOnEnter"
+            _DGVAutoSizeRowsMode = "DisplayedCellsExceptHeaders"
+            _DGVCellBorderStyle = "SunkenVertical"
+            _DGVAllowUserToResizeRows = True
+            _DGVSelectionMode = "FullRowSelect"
+            _DGVRowsWrapMode = True
+            _DGVAutoSizeColumnsMode = "AllCellsExceptHeader"
+            _DGVAllowUserToResizeColumns = True
 
             ' Controls are reloaded from the settings just written, so they show what was saved.
-            btnAltBackColor.BackColor = _frmMain.StringToColor(AlternatingBackColor, False)
-            chbAlter.Checked = UseAlternatingRowBackColor
-            btnAltBackColor.Enabled = UseAlternatingRowBackColor
+            btnAltBackColor.BackColor = _frmMain.StringToColor(_DataGridAltBackColor, False)
+            chbAlter.Checked = _AlternateColors
+            btnAltBackColor.Enabled = _AlternateColors
 
             cbx1.DataSource = [Enum].GetValues(GetType(DataGridViewEditMode))
-            cbx1.Text = EditMode
+            cbx1.Text = _DGVEditMode
 
             cbx2.DataSource = [Enum].GetValues(GetType(DataGridViewAutoSizeRowsMode))
-            cbx2.Text = AutoSizeRowsMode
+            cbx2.Text = _DGVAutoSizeRowsMode
 
             cbx3.DataSource = [Enum].GetValues(GetType(DataGridViewCellBorderStyle))
-            cbx3.Text = CellBorderStyle
+            cbx3.Text = _DGVCellBorderStyle
 
             cbx5.DataSource = [Enum].GetValues(GetType(DataGridViewSelectionMode))
-            cbx5.Text = SelectionMode
+            cbx5.Text = _DGVSelectionMode
 
             cbx6.DataSource = [Enum].GetValues(GetType(DataGridViewAutoSizeColumnsMode))
-            cbx6.Text = AutoSizeColumnsMode
+            cbx6.Text = _DGVAutoSizeColumnsMode
 
-            chb1.Checked = TextWithWordBreak
-            chb2.Checked = AllowToResizeColumn
-            chb3.Checked = AllowToResizeRow
+            chb1.Checked = _DGVRowsWrapMode
+            chb2.Checked = _DGVAllowUserToResizeColumns
+            chb3.Checked = _DGVAllowUserToResizeRows
 
         Catch ex As Exception
         End Try
@@ -156,15 +156,15 @@ Public Class frmDGVOptions
         Try
             Dim tv As New DBTreeView
             With FontDialog1
-                .Font = New Font(FontName, CInt(FontSize), tv.FontValue(FontStyle))
+                .Font = New Font(sFrmFontName, CInt(iFrmFontSize), tv.FontValue(sFrmFontStyle))
 
                 ' The dialog result is ignored. Cancel still rewrites the font settings, but with
                 ' the values just loaded.
                 .ShowDialog()
-                FontName = .Font.Name
-                FontStyle = .Font.Style.ToString
+                sFrmFontName = .Font.Name
+                sFrmFontStyle = .Font.Style.ToString
                 ' The size is saved as a whole number, so 8.25 becomes 8 and 10.5 becomes 10.
-                FontSize = CInt(.Font.Size)
+                iFrmFontSize = CInt(.Font.Size)
             End With
         Catch ex As Exception
         End Try
@@ -177,7 +177,7 @@ Public Class frmDGVOptions
             If cbx2.SelectedIndex > 0 Then
                 chb3.Checked = False
                 chb3.Enabled = False
-                AllowToResizeRow = False
+                _DGVAllowUserToResizeRows = False
             Else
                 chb3.Enabled = True
             End If
@@ -193,7 +193,7 @@ Public Class frmDGVOptions
             If cbx6.SelectedIndex > 0 And cbx6.SelectedIndex < 6 Then
                 chb2.Checked = False
                 chb2.Enabled = False
-                AllowToResizeColumn = False
+                _DGVAllowUserToResizeColumns = False
             Else
                 chb2.Enabled = True
             End If

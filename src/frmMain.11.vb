@@ -98,7 +98,7 @@ Partial Public Class frmMain
         StatusStrip1.Refresh()
     End Sub
 
-    Private Sub DtdToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DtdToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DtdToolStripMenuItem.Click
 
         sDatabase = "dtd"
 
@@ -145,7 +145,7 @@ Partial Public Class frmMain
         StatusStrip1.Refresh()
     End Sub
 
-    Private Sub ToolStripMenuItem13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem13.Click
         lblStatus.Text = "Call XMLFox Advance interface"
         StatusStrip1.Refresh()
 
@@ -200,7 +200,7 @@ Partial Public Class frmMain
         StatusStrip1.Refresh()
     End Sub
 
-    Private Sub MicrosInterface_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MicrosInterface_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MicrosInterface.Click
         lblStatus.Text = "Call Micros interface"
         StatusStrip1.Refresh()
 
@@ -214,7 +214,7 @@ Partial Public Class frmMain
         StatusStrip1.Refresh()
     End Sub
 
-    Private Sub ToolStripMenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem15.Click
         lblStatus.Text = "XML tags Setup interface"
         StatusStrip1.Refresh()
 

@@ -154,6 +154,7 @@ Partial Public Class frmMain
             SaveSetting("PDFConverter", "Options", "DGVAutoSizeColumnsMode", _DGVAutoSizeColumnsMode)
             SaveSetting("PDFConverter", "Options", "DGVAllowUserToResizeColumns", IIf(_DGVAllowUserToResizeColumns, "1", "0"))
             SaveSetting("PDFConverter", "Options", "DataGridAltBackColor", _DataGridAltBackColor)
+            SaveSetting("PDFConverter", "Options", "AlternateColors", IIf(_AlternateColors, "1", "0"))
             SaveSetting("PDFConverter", "Options", My.Resources.mShowv, IIf(_ShowV, "1", "0"))
 
             SaveSetting("PDFConverter", "Options", "fontName", fontName)

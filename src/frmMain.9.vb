@@ -183,7 +183,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize, Me.Shown
         ' Layout is skipped while the form is hidden.
         If Me.Visible Then
             Try

@@ -5,18 +5,13 @@ Imports System.IO
 Partial Public Class frmMain
 
     ' Options, read at start and saved on close under the same keys.
-    Private _Advrt, _AllowAllTagsFromXSL, _AllowHdr, _AlternateColors, _DGVAllowUserToResizeColumns, _DGVAllowUserToResizeRows As Boolean
-    Private _DGVRowsWrapMode, _Delimited, _EncodeLowBit, _FastXLS, _GroupTbl, _IncludeMultiTablesOnFly, _MppngMthdEPdf As Boolean
-    Private _ReplaceChrMnemCode, _RidDBTagsIfOrphan, _Scenario, _SetTransX, _ShowV, _SkipEmptyTags, _StopFromDisp As Boolean
+    Friend _RidDBTagsIfOrphan As Boolean
+    Private _Advrt, _AllowAllTagsFromXSL, _AllowHdr As Boolean
+    Private _Delimited, _EncodeLowBit, _FastXLS, _GroupTbl, _IncludeMultiTablesOnFly, _MppngMthdEPdf As Boolean
+    Private _ReplaceChrMnemCode, _Scenario, _SetTransX, _ShowV, _SkipEmptyTags, _StopFromDisp As Boolean
     Private _UseMsWord, _UseUTF8, _XlsConvertMode, _dbSaveInfo As Boolean
     Private _DBWritingMethod, _DateTimeFormat, _MappingMethod, _PanelFixedWidth, _PanelSizeMode, _dbODBCidx As Integer
     Private _dbType As Integer
-    Private _DGVAutoSizeColumnsMode As String = ""
-    Private _DGVAutoSizeRowsMode As String = ""
-    Private _DGVCellBorderStyle As String = ""
-    Private _DGVEditMode As String = ""
-    Private _DGVSelectionMode As String = ""
-    Private _DataGridAltBackColor As String = ""
     Private _DelimitedChar As String = ""
     Private _EditFont As String = "Courier New"
     Private _EditSize As String = "10"
@@ -45,20 +40,20 @@ Partial Public Class frmMain
     Private _TitleFontClr As String = "White"
     Private _TitleSize As String = "3"
     Private _TitleStyle As String = "Bold"
-    Private _XML_Database As String = "Database"
-    Private _XML_Database_id As String = "name"
-    Private _XML_EndDatabase As String = "Database"
-    Private _XML_EndField As String = "Field"
-    Private _XML_EndRecord As String = "Record"
-    Private _XML_EndTable As String = "Table"
-    Private _XML_Field As String = "Field"
-    Private _XML_FieldType As String = "type"
-    Private _XML_FieldWidth As String = "width"
-    Private _XML_Field_id As String = "name"
-    Private _XML_Record As String = "Record"
-    Private _XML_Record_id As String = "id"
-    Private _XML_Table As String = "Table"
-    Private _XML_Table_id As String = "name"
+    Friend _XML_Database As String = "database"
+    Friend _XML_Database_id As String = ""
+    Friend _XML_EndDatabase As String = "database"
+    Friend _XML_EndField As String = "field"
+    Friend _XML_EndRecord As String = "record"
+    Friend _XML_EndTable As String = "table"
+    Friend _XML_Field As String = "field"
+    Friend _XML_FieldType As String = ""
+    Friend _XML_FieldWidth As String = ""
+    Friend _XML_Field_id As String = ""
+    Friend _XML_Record As String = "record"
+    Friend _XML_Record_id As String = ""
+    Friend _XML_Table As String = "table"
+    Friend _XML_Table_id As String = ""
     Private _dbConStr As String = ""
     Private _dbExtProps As String = ""
     Private _dbInitCat As String = ""
@@ -112,8 +107,6 @@ Partial Public Class frmMain
     Friend mgMyDGIsDBNull As Boolean
 
     ' The grid and its options.
-    Private sFrmFontName As String = "Arial", sFrmFontStyle As String = "Regular"
-    Private iFrmFontSize As Single = 9
     Private ip_tbl_Distinct As String
     Private Splitter1 As Control = spltrCenter
 
@@ -244,3 +237,13 @@ Public Class GlobFunctions
         Return s <> "" AndAlso System.Text.RegularExpressions.Regex.IsMatch(s, "^[0-9A-Fa-f]+$") AndAlso Not [Enum].IsDefined(GetType(KnownColor), s)
     End Function
 End Class
+
+''' <summary>The grid's display options: LoadGlobVars reads them, frmDGVOptions edits them, ApplyDGVOptions
+''' applies them and frmMain_FormClosing saves them.</summary>
+Module GridOptions
+    Public _DGVEditMode As String = "EditOnKeystrokeOrF2", _DGVAutoSizeRowsMode As String = "None", _DGVCellBorderStyle As String = "Single"
+    Public _DGVSelectionMode As String = "RowHeaderSelect", _DGVAutoSizeColumnsMode As String = "None", _DataGridAltBackColor As String = "-2894893"
+    Public _DGVAllowUserToResizeColumns, _DGVAllowUserToResizeRows, _DGVRowsWrapMode, _AlternateColors As Boolean
+    Public sFrmFontName As String = "Arial", sFrmFontStyle As String = "Regular"
+    Public iFrmFontSize As Single = 9
+End Module

@@ -78,6 +78,7 @@ Partial Class frmMain
         Me.tlBtnFileOpen = New System.Windows.Forms.Button()
         Me.tlBtnDBOpen = New System.Windows.Forms.Button()
         Me.tlBtnSave = New System.Windows.Forms.Button()
+        Me.btnSecureCode = New System.Windows.Forms.Button()
         Me.prgrBar = New System.Windows.Forms.ProgressBar()
         Me.lblPrg = New System.Windows.Forms.Label()
         Me.lblSource = New System.Windows.Forms.Label()
@@ -129,15 +130,18 @@ Partial Class frmMain
         '
         'pnlTop: the tool buttons and the progress bar
         '
-        Me.pnlTop.Controls.AddRange(New System.Windows.Forms.Control() {Me.tlBtnFileOpen, Me.tlBtnDBOpen, Me.tlBtnSave, Me.prgrBar, Me.lblPrg})
+        Me.pnlTop.Controls.AddRange(New System.Windows.Forms.Control() {Me.tlBtnFileOpen, Me.tlBtnDBOpen, Me.btnSecureCode, Me.tlBtnSave, Me.prgrBar, Me.lblPrg})
         Me.pnlTop.SetBounds(0, 25, 860, 30)
         Me.tlBtnFileOpen.SetBounds(2, 2, 80, 26)
         Me.tlBtnFileOpen.Text = "Open file"
         Me.tlBtnDBOpen.SetBounds(84, 2, 100, 26)
         Me.tlBtnDBOpen.Text = "Open database"
-        Me.tlBtnSave.SetBounds(186, 2, 80, 26)
+        Me.btnSecureCode.SetBounds(186, 2, 90, 26)
+        Me.btnSecureCode.Text = "Secure code"
+        AddHandler Me.btnSecureCode.Click, AddressOf ShowSecureCodeForm
+        Me.tlBtnSave.SetBounds(278, 2, 80, 26)
         Me.tlBtnSave.Text = "Save PDF"
-        Me.prgrBar.SetBounds(272, 6, 500, 18)
+        Me.prgrBar.SetBounds(364, 6, 420, 18)
         Me.lblPrg.SetBounds(820, 8, 40, 16)
         Me.lblSource.SetBounds(0, 56, 394, 18)
         Me.lblSource.Text = "Source"

@@ -33,7 +33,7 @@ Private inpDBtag As String = "    "
 
     Private Sub frmTagSetup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        chbRidDBtags.Checked = frmMain.chbRidDBSchemaTagsOp
+        chbRidDBtags.Checked = frmMain._RidDBTagsIfOrphan
         populateDropDowns()
 
         Dim i As Integer, OpTagsListIndex As Integer = -1
@@ -76,10 +76,10 @@ Private inpDBtag As String = "    "
         .EndUpdate()
         ' Only the first box of each level and cbxField3 accept typed text. A stored custom value
         ' that is not in the list is inserted at index 0 so the selection below can find it.
-        if cbxDatabase1.FindStringExact(trim(frmMain.cbxDBopTagsFrmTagSetup1))<0 _
-        And frmMain.cbxDBopTagsFrmTagSetup1 <> "" then
+        if cbxDatabase1.FindStringExact(trim(frmMain._XML_Database))<0 _
+        And frmMain._XML_Database <> "" then
             .beginupdate()
-            .items.Insert(0, frmMain.cbxDBopTagsFrmTagSetup1)
+            .items.Insert(0, frmMain._XML_Database)
             .EndUpdate()
         end if
         End With
@@ -101,10 +101,10 @@ Private inpDBtag As String = "    "
         .items.add("table number=")
         .items.add("")
         .EndUpdate()
-        if cbxTable1.FindStringExact(trim(frmMain.cbxTblOpTagsFrmTagSetup1))<0 _
-        And frmMain.cbxTblOpTagsFrmTagSetup1 <> "" then
+        if cbxTable1.FindStringExact(trim(frmMain._XML_Table))<0 _
+        And frmMain._XML_Table <> "" then
             .beginupdate()
-            .items.Insert(0, frmMain.cbxTblOpTagsFrmTagSetup1)
+            .items.Insert(0, frmMain._XML_Table)
             .EndUpdate()
         end if
         End With
@@ -127,10 +127,10 @@ Private inpDBtag As String = "    "
         .items.add("record number=")
         .items.add("")
         .EndUpdate()
-        if cbxRecord1.FindStringExact(trim(frmMain.cbxRecOpTagsFrmTagSetup1))<0 _
-        And frmMain.cbxRecOpTagsFrmTagSetup1 <> "" then
+        if cbxRecord1.FindStringExact(trim(frmMain._XML_Record))<0 _
+        And frmMain._XML_Record <> "" then
             .beginupdate()
-            .items.Insert(0, frmMain.cbxRecOpTagsFrmTagSetup1)
+            .items.Insert(0, frmMain._XML_Record)
             .EndUpdate()
         end if
         End With
@@ -155,10 +155,10 @@ Private inpDBtag As String = "    "
         .items.add("col number=")
         .items.add("")        
         .EndUpdate()
-        if cbxField1.FindStringExact(trim(frmMain.cbxColOpTagsFrmTagSetup1))<0 _
-        And frmMain.cbxColOpTagsFrmTagSetup1 <> "" then
+        if cbxField1.FindStringExact(trim(frmMain._XML_Field))<0 _
+        And frmMain._XML_Field <> "" then
             .beginupdate()
-            .items.Insert(0, frmMain.cbxColOpTagsFrmTagSetup1)
+            .items.Insert(0, frmMain._XML_Field)
             .EndUpdate()
         end if
         End With
@@ -180,10 +180,10 @@ Private inpDBtag As String = "    "
         .items.add("type=")
         .items.add("")
         .EndUpdate()
-        if cbxField3.FindStringExact(trim(frmMain.cbxField3OpTagsFrmTagSetup1))<0 _
-        And frmMain.cbxField3OpTagsFrmTagSetup1 <> "" then
+        if cbxField3.FindStringExact(trim(frmMain._XML_FieldType))<0 _
+        And frmMain._XML_FieldType <> "" then
             .beginupdate()
-            .items.Insert(0, frmMain.cbxField3OpTagsFrmTagSetup1)
+            .items.Insert(0, frmMain._XML_FieldType)
             .EndUpdate()
         end if
         End With
@@ -198,16 +198,16 @@ Private inpDBtag As String = "    "
 
         ' FindStringExact returns -1 for a value not in the list, which leaves that box with no
         ' selection.
-        cbxDatabase1.SelectedIndex = cbxDatabase1.FindStringExact(frmMain.cbxDBopTagsFrmTagSetup1)
-        cbxDatabase2.SelectedIndex = cbxDatabase2.FindStringExact(frmMain.cbxDBopTagsFrmTagSetup2)
-        cbxTable1.SelectedIndex = cbxTable1.FindStringExact(frmMain.cbxTblOpTagsFrmTagSetup1)
-        cbxTable2.SelectedIndex = cbxTable2.FindStringExact(frmMain.cbxTblOpTagsFrmTagSetup2)
-        cbxRecord1.SelectedIndex = cbxRecord1.FindStringExact(frmMain.cbxRecOpTagsFrmTagSetup1)
-        cbxRecord2.SelectedIndex = cbxRecord2.FindStringExact(frmMain.cbxRecOpTagsFrmTagSetup2)
-        cbxField1.SelectedIndex = cbxField1.FindStringExact(frmMain.cbxColOpTagsFrmTagSetup1)
-        cbxField2.SelectedIndex = cbxField2.FindStringExact(frmMain.cbxColOpTagsFrmTagSetup2)
-        cbxField3.SelectedIndex = cbxField3.FindStringExact(frmMain.cbxField3OpTagsFrmTagSetup1)
-        cbxField4.SelectedIndex = cbxField4.FindStringExact(frmMain.cbxField4OpTagsFrmTagSetup2)
+        cbxDatabase1.SelectedIndex = cbxDatabase1.FindStringExact(frmMain._XML_Database)
+        cbxDatabase2.SelectedIndex = cbxDatabase2.FindStringExact(frmMain._XML_Database_id)
+        cbxTable1.SelectedIndex = cbxTable1.FindStringExact(frmMain._XML_Table)
+        cbxTable2.SelectedIndex = cbxTable2.FindStringExact(frmMain._XML_Table_id)
+        cbxRecord1.SelectedIndex = cbxRecord1.FindStringExact(frmMain._XML_Record)
+        cbxRecord2.SelectedIndex = cbxRecord2.FindStringExact(frmMain._XML_Record_id)
+        cbxField1.SelectedIndex = cbxField1.FindStringExact(frmMain._XML_Field)
+        cbxField2.SelectedIndex = cbxField2.FindStringExact(frmMain._XML_Field_id)
+        cbxField3.SelectedIndex = cbxField3.FindStringExact(frmMain._XML_FieldType)
+        cbxField4.SelectedIndex = cbxField4.FindStringExact(frmMain._XML_FieldWidth)
     End Sub
 
     Private Sub btnDatabase_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDatabase.Click
@@ -386,20 +386,20 @@ Private inpDBtag As String = "    "
         ' frmMain, not the boxes. The schema compared and saved is therefore the setup just
         ' confirmed.
         With frmMain
-            .cbxDBopTagsFrmTagSetup1 = cbxDatabase1.Text
-            .cbxDBopTagsFrmTagSetup2 = cbxDatabase2.Text
-            .cbxTblOpTagsFrmTagSetup1 = cbxTable1.Text
-            .cbxTblOpTagsFrmTagSetup2 = cbxTable2.Text
-            .cbxRecOpTagsFrmTagSetup1 = cbxRecord1.Text
-            .cbxRecOpTagsFrmTagSetup2 = cbxRecord2.Text
-            .cbxColOpTagsFrmTagSetup1 = cbxField1.Text
-            .cbxColOpTagsFrmTagSetup2 = cbxField2.Text
-            .cbxField3OpTagsFrmTagSetup1 = cbxField3.Text
-            .cbxField4OpTagsFrmTagSetup2 = cbxField4.Text
+            ._XML_Database = cbxDatabase1.Text
+            ._XML_Database_id = cbxDatabase2.Text
+            ._XML_Table = cbxTable1.Text
+            ._XML_Table_id = cbxTable2.Text
+            ._XML_Record = cbxRecord1.Text
+            ._XML_Record_id = cbxRecord2.Text
+            ._XML_Field = cbxField1.Text
+            ._XML_Field_id = cbxField2.Text
+            ._XML_FieldType = cbxField3.Text
+            ._XML_FieldWidth = cbxField4.Text
 
             Call SplitTagStructure()
             ' Only the element name is handed on, unless the placeholder check below replaces it.
-            .DBtags = DBtags
+            ._XML_EndDatabase = DBtags
 
             'To close the structure ranking in right order, the very first defined replace tags must be searched for and catched
             'in case they precede the replaced structure items.
@@ -411,27 +411,27 @@ Private inpDBtag As String = "    "
                 ' "database name=" plus "SourceDBName" was cut to "database" and stays unmarked.
                 ' The same rule applies to the table, record and field tags below.
                 iPos = InStr(DBtags, cbxDatabase2.Text)
-                .DBtags = Mid(DBtags, 1, iPos - 1) & "|" & Trim(cbxDatabase2.Text) & "|"
+                ._XML_EndDatabase = Mid(DBtags, 1, iPos - 1) & "|" & Trim(cbxDatabase2.Text) & "|"
             End If
 
-            .tblTags = tblTags
+            ._XML_EndTable = tblTags
             If Trim(cbxTable2.Text) <> "" And InStr(tblTags, cbxTable2.Text) > 0 Then
                 iPos = InStr(tblTags, cbxTable2.Text)
-                .tblTags = Mid(tblTags, 1, iPos - 1) & "|" & Trim(cbxTable2.Text) & "|"
+                ._XML_EndTable = Mid(tblTags, 1, iPos - 1) & "|" & Trim(cbxTable2.Text) & "|"
             End If
 
-            .recordTags = recordTags
+            ._XML_EndRecord = recordTags
             If Trim(cbxRecord2.Text) <> "" And InStr(recordTags, cbxRecord2.Text) > 0 Then
                 iPos = InStr(recordTags, cbxRecord2.Text)
-                .recordTags = Mid(recordTags, 1, iPos - 1) & "|" & Trim(cbxRecord2.Text) & "|"
+                ._XML_EndRecord = Mid(recordTags, 1, iPos - 1) & "|" & Trim(cbxRecord2.Text) & "|"
             End If
-            .fieldTags = fieldTags
+            ._XML_EndField = fieldTags
             If Trim(cbxField2.Text) <> "" And InStr(fieldTags, cbxField2.Text) > 0 Then
                 iPos = InStr(fieldTags, cbxField2.Text)
-                .fieldTags = Mid(fieldTags, 1, iPos - 1) & "|" & Trim(cbxField2.Text) & "|"
+                ._XML_EndField = Mid(fieldTags, 1, iPos - 1) & "|" & Trim(cbxField2.Text) & "|"
             End If
 
-            .chbRidDBSchemaTagsOp = chbRidDBtags.Checked
+            ._RidDBTagsIfOrphan = chbRidDBtags.Checked
 
             '25 Aug 2008
             'added to allow for a Save-Cancel option
@@ -492,11 +492,11 @@ Private inpDBtag As String = "    "
     ''' </summary>
     Private Function BuildOptagsList() As String
 
-        Return frmMain.cbxDBopTagsFrmTagSetup1 & Chr(1) & frmMain.cbxDBopTagsFrmTagSetup2 _
-           & Chr(2) & frmMain.cbxTblOpTagsFrmTagSetup1 & Chr(3) & frmMain.cbxTblOpTagsFrmTagSetup2 _
-           & Chr(4) & frmMain.cbxRecOpTagsFrmTagSetup1 & Chr(5) & frmMain.cbxRecOpTagsFrmTagSetup2 _
-           & Chr(6) & frmMain.cbxColOpTagsFrmTagSetup1 & Chr(7) & frmMain.cbxColOpTagsFrmTagSetup2 _
-           & Chr(8) & frmMain.cbxField3OpTagsFrmTagSetup1 & Chr(9) & frmMain.cbxField4OpTagsFrmTagSetup2 & Chr(10)
+        Return frmMain._XML_Database & Chr(1) & frmMain._XML_Database_id _
+           & Chr(2) & frmMain._XML_Table & Chr(3) & frmMain._XML_Table_id _
+           & Chr(4) & frmMain._XML_Record & Chr(5) & frmMain._XML_Record_id _
+           & Chr(6) & frmMain._XML_Field & Chr(7) & frmMain._XML_Field_id _
+           & Chr(8) & frmMain._XML_FieldType & Chr(9) & frmMain._XML_FieldWidth & Chr(10)
     End Function
 
 
@@ -518,34 +518,34 @@ Private inpDBtag As String = "    "
             iPosLast = 1
             ' Values go straight into frmMain because populateDropDowns reads them back from there
             ' to rebuild and select the lists.
-            frmMain.cbxDBopTagsFrmTagSetup1 = Mid(Tags, iPosLast, iPos - iPosLast)
+            frmMain._XML_Database = Mid(Tags, iPosLast, iPos - iPosLast)
             iPosLast = iPos + 1
             iPos = InStr(Tags, Chr(2))
-            frmMain.cbxDBopTagsFrmTagSetup2 = Mid(Tags, iPosLast, iPos - iPosLast)
+            frmMain._XML_Database_id = Mid(Tags, iPosLast, iPos - iPosLast)
             iPosLast = iPos + 1
             iPos = InStr(Tags, Chr(3))
-            frmMain.cbxTblOpTagsFrmTagSetup1 = Mid(Tags, iPosLast, iPos - iPosLast)
+            frmMain._XML_Table = Mid(Tags, iPosLast, iPos - iPosLast)
             iPosLast = iPos + 1
             iPos = InStr(Tags, Chr(4))
-            frmMain.cbxTblOpTagsFrmTagSetup2 = Mid(Tags, iPosLast, iPos - iPosLast)
+            frmMain._XML_Table_id = Mid(Tags, iPosLast, iPos - iPosLast)
             iPosLast = iPos + 1
             iPos = InStr(Tags, Chr(5))
-            frmMain.cbxRecOpTagsFrmTagSetup1 = Mid(Tags, iPosLast, iPos - iPosLast)
+            frmMain._XML_Record = Mid(Tags, iPosLast, iPos - iPosLast)
             iPosLast = iPos + 1
             iPos = InStr(Tags, Chr(6))
-            frmMain.cbxRecOpTagsFrmTagSetup2 = Mid(Tags, iPosLast, iPos - iPosLast)
+            frmMain._XML_Record_id = Mid(Tags, iPosLast, iPos - iPosLast)
             iPosLast = iPos + 1
             iPos = InStr(Tags, Chr(7))
-            frmMain.cbxColOpTagsFrmTagSetup1 = Mid(Tags, iPosLast, iPos - iPosLast)
+            frmMain._XML_Field = Mid(Tags, iPosLast, iPos - iPosLast)
             iPosLast = iPos + 1
             iPos = InStr(Tags, Chr(8))
-            frmMain.cbxColOpTagsFrmTagSetup2 = Mid(Tags, iPosLast, iPos - iPosLast)
+            frmMain._XML_Field_id = Mid(Tags, iPosLast, iPos - iPosLast)
             iPosLast = iPos + 1
             iPos = InStr(Tags, Chr(9))
-            frmMain.cbxField3OpTagsFrmTagSetup1 = Mid(Tags, iPosLast, iPos - iPosLast)
+            frmMain._XML_FieldType = Mid(Tags, iPosLast, iPos - iPosLast)
             iPosLast = iPos + 1
             iPos = InStr(Tags, Chr(10))
-            frmMain.cbxField4OpTagsFrmTagSetup2 = Mid(Tags, iPosLast, iPos - iPosLast)
+            frmMain._XML_FieldWidth = Mid(Tags, iPosLast, iPos - iPosLast)
 
             populateDropDowns()
             btnRefresh.PerformClick()

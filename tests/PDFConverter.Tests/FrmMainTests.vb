@@ -13,11 +13,8 @@ Public Class FrmMainTests
 
     <Fact>
     Public Sub SettingsSavedOnCloseReadBackAtTheNextStart()
-        Dim keys As String(,) = {{"Positions", "frmWidth"}, {"Positions", "WindLeft"}, {"Options", "fontName"}, {"Options", "pdf_HeadersOnEachPage"}}
-        Dim kept(3) As String
-        For i As Integer = 0 To 3
-            kept(i) = GetSetting("PDFConverter", keys(i, 0), keys(i, 1))
-        Next
+        Dim sections() As String = {"Options", "Positions", "XSLSetup", "Find", "ConnectDB", "XMLtags"}
+        Dim kept = sections.Select(Function(section) GetAllSettings("PDFConverter", section)).ToArray()
         Try
             Dim first As New PDFConverter.frmMain
             Run(first, "LoadGlobVars")
@@ -35,8 +32,12 @@ Public Class FrmMainTests
             Assert.Equal(PDFConverter.pdfFont.Helvetica_Bold, second.pdf_font)
             Assert.Equal(headers, second.pdf_HeadersOnEachPage)
         Finally
-            For i As Integer = 0 To 3
-                If kept(i) <> "" Then SaveSetting("PDFConverter", keys(i, 0), keys(i, 1), kept(i))
+            For i As Integer = 0 To sections.Length - 1
+                If kept(i) IsNot Nothing Then
+                    For row As Integer = 0 To kept(i).GetUpperBound(0)
+                        SaveSetting("PDFConverter", sections(i), kept(i)(row, 0), kept(i)(row, 1))
+                    Next
+                End If
             Next
         End Try
     End Sub
