@@ -193,7 +193,7 @@ Partial Public Class frmMain
                     ' Repaints so the "open table" label shows while the binding below runs.
                     Me.Refresh()
                     lblOpenTable.Top = CInt(tvwData.Height / 2)
-                    lblOpenTable.Left = Splitter1.Left + 10
+                    lblOpenTable.Left = spltrCenter.Left + 10
                     BindingSource1.DataSource = objDS.Tables(gstrTableName)
                     BindingNavigator1.BindingSource = BindingSource1
                     DataGridView1.DataSource = BindingSource1

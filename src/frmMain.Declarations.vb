@@ -65,7 +65,7 @@ Partial Public Class frmMain
 
     ' Folders: the temporary folder (converted sources, TEMP_XLS.mdb) and the XSL output folder.
     Private g_strTempDirectory As String = Path.Combine(Path.GetTempPath(), "PDFConverter") & Path.DirectorySeparatorChar
-    Private _OutputPathXSL As String = g_strTempDirectory & "XSL" & Path.DirectorySeparatorChar
+    Private _OutputPathXSL As String = g_strTempDirectory
     Private libPath As String = g_strTempDirectory
 
     ' The opened source.
@@ -108,7 +108,6 @@ Partial Public Class frmMain
 
     ' The grid and its options.
     Private ip_tbl_Distinct As String
-    Private Splitter1 As Control = spltrCenter
 
     ' The XSL and DTD builders.
     Private DoTraverseTag, _selectedTable, _UseTableSet, _DoUnderscore As Boolean
