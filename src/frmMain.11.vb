@@ -98,12 +98,12 @@ Partial Public Class frmMain
         StatusStrip1.Refresh()
     End Sub
 
-    Private Sub DtdToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DtdToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DtdToolStripMenuItem.Click
 
         sDatabase = "dtd"
 
         ' This reloads the source files with an empty argument after switching sDatabase.
-        Call LoadSourceFiles("")
+        Call ReadSource("")
 
         If (iSource = 2) Then
             ' PerformClick runs the button's Click handler as if the user had pressed it.
@@ -145,7 +145,7 @@ Partial Public Class frmMain
         StatusStrip1.Refresh()
     End Sub
 
-    Private Sub ToolStripMenuItem13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem13.Click
         lblStatus.Text = "Call XMLFox Advance interface"
         StatusStrip1.Refresh()
 
@@ -200,7 +200,7 @@ Partial Public Class frmMain
         StatusStrip1.Refresh()
     End Sub
 
-    Private Sub MicrosInterface_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MicrosInterface_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MicrosInterface.Click
         lblStatus.Text = "Call Micros interface"
         StatusStrip1.Refresh()
 
@@ -214,7 +214,7 @@ Partial Public Class frmMain
         StatusStrip1.Refresh()
     End Sub
 
-    Private Sub ToolStripMenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem15.Click
         lblStatus.Text = "XML tags Setup interface"
         StatusStrip1.Refresh()
 
