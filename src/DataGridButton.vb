@@ -357,3 +357,35 @@ Public Class DataGridButton : Inherits Button
     Public isInEditOrNavigateMode As Boolean = True
 
 End Class
+
+''' <summary>
+''' A DataGrid column whose cell being edited is covered by a DataGridButton; a click raises Click
+''' with the column, its mapping name and the cell's text.
+''' </summary>
+Public Class DataGridButtonColumn
+    Inherits DataGridTextBoxColumn
+
+    Public Event Click(ByVal column As DataGridButtonColumn, ByVal columnName As String, ByVal columnValue As String)
+
+    Private WithEvents Btn As New DataGridButton With {.Text = "...", .Visible = False}
+    Private cellText As String
+
+    Protected Overloads Overrides Sub Edit(ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal bounds As Rectangle, ByVal [readOnly] As Boolean, ByVal instantText As String, ByVal cellIsVisible As Boolean)
+        MyBase.Edit(source, rowNum, bounds, True, instantText, cellIsVisible)
+        If Not cellIsVisible Then Return
+        If Btn.Parent Is Nothing Then DataGridTableStyle.DataGrid.Controls.Add(Btn)
+        cellText = TextBox.Text
+        Btn.Bounds = bounds
+        Btn.Visible = True
+        Btn.BringToFront()
+    End Sub
+
+    Private Sub Btn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Btn.Click
+        RaiseEvent Click(Me, MappingName, cellText)
+    End Sub
+
+    Protected Overrides Sub ConcedeFocus()
+        Btn.Visible = False
+        MyBase.ConcedeFocus()
+    End Sub
+End Class

@@ -365,3 +365,73 @@ Public Class DataGridComboBox
 #End Region
 
 End Class
+
+''' <summary>
+''' A DataGrid column whose cell being edited is covered by a DataGridComboBox listing the rows of
+''' one column of a table; the value picked is written to the cell, even in a read-only grid. With
+''' the extra button, a "..." button beside the box raises ClickExtraButton with the column as sender.
+''' </summary>
+Public Class DataGridComboBoxColumn
+    Inherits DataGridTextBoxColumn
+
+    Public Enum DisplayModes
+        ShowDisplayMember
+        ShowValueMember
+    End Enum
+
+    Public Event ClickExtraButton(ByVal sender As Object, ByVal e As EventArgs)
+
+    Private WithEvents Box As New DataGridComboBox With {.Visible = False}
+    Private WithEvents ExtraButton As New DataGridButton With {.Text = "...", .Visible = False}
+    Private source As CurrencyManager
+    Private rowNumber As Integer
+
+    Public Sub New(ByVal table As DataTable, ByVal displayColumn As Integer, ByVal valueColumn As Integer, ByVal searchInList As Boolean, ByVal caseSensitiveSearch As Boolean, ByVal callDictionary As Boolean, ByVal displayMode As DisplayModes, ByVal allDictionaryColumns As Integer, ByVal showExtraButton As Boolean)
+        With Box
+            .SearchInList = searchInList
+            .CaseSensitiveSearch = caseSensitiveSearch
+            .CallDictionary = callDictionary
+            .allDictionaryColumns = allDictionaryColumns
+            .ShowExtraButton = showExtraButton
+            .BindingContext = New BindingContext
+            .DisplayMember = table.Columns(IIf(displayMode = DisplayModes.ShowValueMember, valueColumn, displayColumn)).ColumnName
+            .ValueMember = table.Columns(valueColumn).ColumnName
+            .DataSource = table
+        End With
+    End Sub
+
+    Protected Overloads Overrides Sub Edit(ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal bounds As Rectangle, ByVal [readOnly] As Boolean, ByVal instantText As String, ByVal cellIsVisible As Boolean)
+        ' The text box under the box only shows the value; the box edits it.
+        MyBase.Edit(source, rowNum, bounds, True, instantText, cellIsVisible)
+        If Not cellIsVisible Then Return
+        Me.source = source
+        rowNumber = rowNum
+        If Box.Parent Is Nothing Then DataGridTableStyle.DataGrid.Controls.AddRange(New Control() {Box, ExtraButton})
+        Dim buttonWidth As Integer = IIf(Box.ShowExtraButton, bounds.Height, 0)
+        Box.SetBounds(bounds.X, bounds.Y, bounds.Width - buttonWidth, bounds.Height)
+        ExtraButton.SetBounds(bounds.Right - buttonWidth, bounds.Y, buttonWidth, bounds.Height)
+        Box.SelectedIndex = Box.FindStringExact(TextBox.Text)
+        Box.Visible = True
+        ExtraButton.Visible = Box.ShowExtraButton
+        Box.BringToFront()
+        ExtraButton.BringToFront()
+        Box.Focus()
+    End Sub
+
+    Private Sub Box_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Box.SelectedIndexChanged
+        If Box.Visible AndAlso Box.SelectedIndex > -1 Then
+            SetColumnValueAtRow(source, rowNumber, Box.SelectedValue)
+            TextBox.Text = Box.Text
+        End If
+    End Sub
+
+    Private Sub ExtraButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ExtraButton.Click
+        RaiseEvent ClickExtraButton(Me, e)
+    End Sub
+
+    Protected Overrides Sub ConcedeFocus()
+        Box.Visible = False
+        ExtraButton.Visible = False
+        MyBase.ConcedeFocus()
+    End Sub
+End Class

@@ -1,16 +1,11 @@
 Public Class frmDGVOptions
 
-    ''' <summary>
-    ''' In this class the instance is used only for colour and string conversion.
-    ''' </summary>
-    Private _frmMain As New frmMain
-
     ' Changed=true if need update UI
     Public Changed As Boolean = False
 
     Private Sub frmDGVOptions_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            btnAltBackColor.BackColor = _frmMain.StringToColor(_DataGridAltBackColor, False)
+            btnAltBackColor.BackColor = frmMain.StringToColor(_DataGridAltBackColor, False)
             chbAlter.Checked = _AlternateColors
             btnAltBackColor.Enabled = _AlternateColors
 
@@ -62,7 +57,7 @@ Public Class frmDGVOptions
 
     Private Sub btnOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOk.Click
         Try
-            _DataGridAltBackColor = _frmMain.ColorToString(btnAltBackColor.BackColor)
+            _DataGridAltBackColor = frmMain.ColorToString(btnAltBackColor.BackColor)
             _AlternateColors = chbAlter.Checked
             btnAltBackColor.Enabled = _AlternateColors
 
@@ -96,7 +91,7 @@ Public Class frmDGVOptions
         Try
 
             ' Reser Color
-            btnAltBackColor.BackColor = _frmMain.StringToColor("-2894893", False)
+            btnAltBackColor.BackColor = frmMain.StringToColor("-2894893", False)
             chbAlter.Checked = True
 
             ' Reset Font
@@ -114,7 +109,7 @@ Public Class frmDGVOptions
             _DGVAllowUserToResizeColumns = True
 
             ' Controls are reloaded from the settings just written, so they show what was saved.
-            btnAltBackColor.BackColor = _frmMain.StringToColor(_DataGridAltBackColor, False)
+            btnAltBackColor.BackColor = frmMain.StringToColor(_DataGridAltBackColor, False)
             chbAlter.Checked = _AlternateColors
             btnAltBackColor.Enabled = _AlternateColors
 

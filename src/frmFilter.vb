@@ -34,8 +34,6 @@ Public Class frmFilter : Inherits System.Windows.Forms.Form
         Me.RichTextBox1.Width = Me.DataGrid1.Width - 4
         Try
 
-            ' This instance is used only for its StringToColor and ColumnDataType helpers.
-            Dim clsMain As New frmMain
             Dim dvwGrid As DataView
             ' When bBtrDGV is False, dGrid's DataSource must be a DataView. Otherwise the caller
             ' must fill tblGrid before the form loads.
@@ -79,8 +77,8 @@ Public Class frmFilter : Inherits System.Windows.Forms.Form
                     ' name, which the clone keeps.
                     .MappingName = tbl.TableName
                     .GridLineColor = Color.MediumSlateBlue
-                    If gblnShowAltRowColors Then
-                        .AlternatingBackColor = clsMain.StringToColor(gColor, False)
+                    If _AlternateColors Then
+                        .AlternatingBackColor = frmMain.StringToColor(_DataGridAltBackColor, False)
                     Else
                         .AlternatingBackColor = .BackColor
                     End If
@@ -98,7 +96,7 @@ Public Class frmFilter : Inherits System.Windows.Forms.Form
                         If Not dbCol.ColumnMapping = MappingType.Hidden And bFlg Then
                             ' Mid from position 8 drops the "System." prefix, so "System.String"
                             ' becomes "String".
-                            Select Case clsMain.ColumnDataType(Mid(dbCol.DataType.ToString, 8))
+                            Select Case frmMain.ColumnDataType(Mid(dbCol.DataType.ToString, 8))
                                 Case 0
                                     Dim dgtb As New DataGridLabelColumn
                                     colStyle.Add(dgtb)
@@ -275,7 +273,6 @@ Public Class frmFilter : Inherits System.Windows.Forms.Form
     End Sub
 
     Private Sub getFilterCriteria()
-        Dim objdata As New frmMain
         Dim strCondition2 As String = ""
         Dim col As DataColumn
         ' This local shadows the field. It reads the one-row pick table bound to DataGrid1, not
@@ -290,7 +287,7 @@ Public Class frmFilter : Inherits System.Windows.Forms.Form
                         Dim Expn As String = col.ColumnName & " = "
                         ' The type code comes from the runtime type of the value, not from the
                         ' column.
-                        Dim index As Integer = objdata.ColumnDataType(Mid(CStr(tblGrid.Rows(0)(col).GetType().ToString), 8))
+                        Dim index As Integer = frmMain.ColumnDataType(Mid(CStr(tblGrid.Rows(0)(col).GetType().ToString), 8))
                         If index < 2 Then
                             ' Single quotes become double quotes, so O'Neil gives Name = 'O"Neil'.
                             Expn &= "'" & Replace(CStr(tblGrid.Rows(0)(col)), "'", """") & "'"

@@ -495,6 +495,18 @@ Partial Public Class frmMain
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "AlternateColors", ValueName)
         _AlternateColors = (ValueName = "1")
 
+        ValueName = GetSetting("PDFConverter", "Options", "DGVFontName")                                    'F. DataGridView options
+        If (ValueName = "") Then ValueName = "Tahoma" : SaveSetting("PDFConverter", "Options", "DGVFontName", ValueName)
+        sFrmFontName = ValueName
+
+        ValueName = GetSetting("PDFConverter", "Options", "DGVFontStyle")                                   'F. DataGridView options
+        If (ValueName = "") Then ValueName = "Regular" : SaveSetting("PDFConverter", "Options", "DGVFontStyle", ValueName)
+        sFrmFontStyle = ValueName
+
+        ValueName = GetSetting("PDFConverter", "Options", "DGVFontSize")                                    'F. DataGridView options
+        If (ValueName = "") Then ValueName = "8" : SaveSetting("PDFConverter", "Options", "DGVFontSize", ValueName)
+        iFrmFontSize = ValueName
+
         'pdf values:
         Dim gf As GlobFunctions
         ' One GlobFunctions and one ColorConverter serve all the colour parses below.

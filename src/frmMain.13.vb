@@ -155,6 +155,9 @@ Partial Public Class frmMain
             SaveSetting("PDFConverter", "Options", "DGVAllowUserToResizeColumns", IIf(_DGVAllowUserToResizeColumns, "1", "0"))
             SaveSetting("PDFConverter", "Options", "DataGridAltBackColor", _DataGridAltBackColor)
             SaveSetting("PDFConverter", "Options", "AlternateColors", IIf(_AlternateColors, "1", "0"))
+            SaveSetting("PDFConverter", "Options", "DGVFontName", sFrmFontName)
+            SaveSetting("PDFConverter", "Options", "DGVFontStyle", sFrmFontStyle)
+            SaveSetting("PDFConverter", "Options", "DGVFontSize", iFrmFontSize)
             SaveSetting("PDFConverter", "Options", My.Resources.mShowv, IIf(_ShowV, "1", "0"))
 
             SaveSetting("PDFConverter", "Options", "fontName", fontName)

@@ -9,7 +9,7 @@ Partial Public Class frmMain
     ''' Type names are matched case-insensitively, and any name not listed falls to 4. CY alone
     ''' gives 9, while ADCURRENCY is grouped with the numbers as 3.
     ''' </summary>
-    Function ColumnDataType(ByVal ColType As String) As Integer
+    Shared Function ColumnDataType(ByVal ColType As String) As Integer
         Dim ifRet As Integer = 4
 
         Select Case UCase(ColType)

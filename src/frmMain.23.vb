@@ -173,7 +173,7 @@ Partial Public Class frmMain
     ''' = 1*16+10 = 26, G = 43, B = 60. Any other length, or a non-hex character, falls back to a
     ''' color name. Otherwise the text must be a decimal ARGB integer, as written by ColorToString.
     ''' </summary>
-    Public Function StringToColor(ByVal [str] As String, Optional ByVal hexadecimal As Boolean = False) As Color
+    Public Shared Function StringToColor(ByVal [str] As String, Optional ByVal hexadecimal As Boolean = False) As Color
         If hexadecimal Then
             If Trim([str]).Length <> 6 Then
                 Return Color.FromName([str])
@@ -191,7 +191,7 @@ Partial Public Class frmMain
             Return Color.FromArgb(CInt([str]))
         End If
     End Function
-    Public Function ColorToString(ByVal color As Color) As String
+    Public Shared Function ColorToString(ByVal color As Color) As String
         ' ToArgb gives a signed Int32, so opaque red becomes "-65536". StringToColor reads that
         ' back with its default non-hex path.
         Return Replace(Replace(color.ToArgb.ToString(), "Color [", ""), "]", "")

@@ -25,7 +25,7 @@ Partial Public Class frmMain
         End If
         Try '----Move Column to first position----
             DataGridView1.Columns(ms).Visible = False
-            DataGridView1.Columns(ms).DisplayIndex = 0
+            MoveColumn(DataGridView1.Columns(ms), 0)
         Catch ex As Exception
         End Try
     End Sub
@@ -34,7 +34,7 @@ Partial Public Class frmMain
         Try '----Move Column to right----
             ' A DisplayIndex past the last column throws, so moving the rightmost column does
             ' nothing.
-            DataGridView1.Columns(ms).DisplayIndex += 1
+            MoveColumn(DataGridView1.Columns(ms), DataGridView1.Columns(ms).DisplayIndex + 1)
 
         Catch ex As Exception
         End Try
@@ -43,10 +43,24 @@ Partial Public Class frmMain
     Private Sub menuColumn3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuColumn3.Click 'Move Left
         Try '----Move Column to left----
             ' A DisplayIndex below 0 throws, so moving the leftmost column does nothing.
-            DataGridView1.Columns(ms).DisplayIndex -= 1
+            MoveColumn(DataGridView1.Columns(ms), DataGridView1.Columns(ms).DisplayIndex - 1)
 
         Catch ex As Exception
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Shows the column at display position target. Mono's grid does not shift the other columns when
+    ''' one's DisplayIndex is set, so there the columns are sent to the end one by one in the new order.
+    ''' </summary>
+    Private Sub MoveColumn(ByVal column As DataGridViewColumn, ByVal target As Integer)
+        column.DisplayIndex = target
+        If column.DisplayIndex = target Then Exit Sub
+        Dim order As List(Of DataGridViewColumn) = DataGridView1.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c IsNot column).OrderBy(Function(c) c.DisplayIndex).ToList()
+        order.Insert(target, column)
+        For Each c As DataGridViewColumn In order
+            c.DisplayIndex = order.Count
+        Next
     End Sub
 
     'Add Freeze menu click event handler
@@ -115,8 +129,8 @@ Partial Public Class frmMain
             ' shows distinct rows.
             If InStr(DataGridView1.Columns.Item(ms).HeaderText, vbLf & "[Unique]") > 0 Then
                 DataGridView1.Columns.Item(ms).HeaderText = Replace(DataGridView1.Columns.Item(ms).HeaderText, vbLf & "[Unique]", "")
-                ' Rebinding to the table from DataGridView1_DataTable replaces the distinct view.
-                DataGridView1.DataSource = DataGridView1_DataTable()
+                ' Rebinding to the table picked in the tree replaces the distinct view.
+                DataGridView1.DataSource = BindingSource1
             Else
                 Dim i As Integer = ms
                 DTDS = New DataTableDistinct
@@ -273,6 +287,11 @@ Partial Public Class frmMain
             End With
         Catch ex As Exception
         End Try
+    End Sub
+
+    ''' <summary>The columns a rebinding makes (unique rows, filter) get the column menu too.</summary>
+    Private Sub DataGridView1_ColumnAdded(ByVal sender As Object, ByVal e As DataGridViewColumnEventArgs) Handles DataGridView1.ColumnAdded
+        e.Column.HeaderCell.ContextMenuStrip = menuColumn
     End Sub
 
     Private Sub DataGridView1_CellMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellMouseEnter

@@ -18,6 +18,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         LoadGlobVars()
+        ApplyDGVOptions()
         CheckLicence()
         Dim imgVar As New ImagingVariables
         lblStatus.Text = "Please open Data Source first"

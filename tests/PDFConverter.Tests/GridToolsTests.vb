@@ -1,0 +1,108 @@
+Imports System.Drawing
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+
+' The data grid's tools on a table with a text, a number and a date column, picked in the tree as a
+' user picks it, and worked through frmMain's own handlers and dialogs.
+Public Class GridToolsTests
+
+    Private Const Members As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public
+    Private Shared ReadOnly Program As Assembly = GetType(PDFConverter.frmMain).Assembly
+
+    Private Shared Function Run(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(name, Members).Invoke(target, args)
+    End Function
+
+    ''' <summary>A field, or a control the designer declares WithEvents.</summary>
+    Private Shared Function Field(ByVal target As Object, ByVal name As String) As Object
+        Dim member As FieldInfo = target.GetType().GetField(name, Members)
+        If member Is Nothing Then Return target.GetType().GetProperty(name, Members).GetValue(target)
+        Return member.GetValue(target)
+    End Function
+
+    Private Shared Sub SetField(ByVal target As Object, ByVal name As String, ByVal value As Object)
+        target.GetType().GetField(name, Members).SetValue(target, value)
+    End Sub
+
+    ''' <summary>When a dialog of type T opens, does what the user does in it.</summary>
+    Private Shared Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   Dim dialog As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                   If dialog IsNot Nothing AndAlso dialog.Visible Then
+                                       timer.Dispose()
+                                       act(dialog)
+                                   End If
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>A main window showing the Sales table of a Jet database, picked in the tree; registered
+    ''' or not, as the licence check leaves it.</summary>
+    Private Shared Function ShowSales(ByVal registered As Boolean) As PDFConverter.frmMain
+        Dim database As String = Path.Combine(Path.GetTempPath(), "gridtools.mdb")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AccessXML.dll"), database, True)
+        Dim connect As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & database
+        Dim connection As Object = Activator.CreateInstance(Program.GetType("System.Data.OleDb.OleDbConnection"), connect)
+        connection.Open()
+        For Each sql As String In {"Create table Sales (City Text(20), Amount Integer, Sold Date)",
+                                   "Insert into Sales values ('Oslo', 10, '2024-01-05')", "Insert into Sales values ('Bergen', 25, '2024-02-10')",
+                                   "Insert into Sales values ('Oslo', 40, '2024-03-15')", "Insert into Sales values ('Tromso', 5, '2024-04-20')",
+                                   "Insert into Sales values ('Bergen', 60, '2024-05-25')", "Insert into Sales values ('Oslo', 70, '2024-01-20')"}
+            Activator.CreateInstance(Program.GetType("System.Data.OleDb.OleDbCommand"), sql, connection).ExecuteNonQuery()
+        Next
+        connection.Close()
+
+        Dim form As New PDFConverter.frmMain
+        SetField(form, "gstrConnectionString", connect)
+        SetField(form, "blnNotRegistered", Not registered)
+        Program.GetType("PDFConverter.LicenseData").GetField("gblnNotRegistered").SetValue(Nothing, Not registered)
+        ' The label that covers the grid while a table loads.
+        If Field(form, "_lblOpenTable") Is Nothing Then form.GetType().GetProperty("lblOpenTable", Members).SetValue(form, New Label)
+        Run(form, "tvwData_AfterSelect", form, New TreeViewEventArgs(New TreeNode("Sales") With {.Tag = "Table"}))
+        Return form
+    End Function
+
+    Private Shared Function Grid(ByVal form As PDFConverter.frmMain) As DataGridView
+        Return Field(form, "DataGridView1")
+    End Function
+
+    ''' <summary>The rows the grid shows, as "City Amount" texts.</summary>
+    Private Shared Function Rows(ByVal form As PDFConverter.frmMain) As String()
+        Return Grid(form).Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) String.Format("{0} {1}", r.Cells(0).Value, r.Cells(1).Value)).ToArray()
+    End Function
+
+    Private Shared Function Shown(ByVal form As PDFConverter.frmMain) As String()
+        Return Grid(form).Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).Select(Function(c) c.Name).ToArray()
+    End Function
+
+    Private Shared Sub Menu(ByVal form As PDFConverter.frmMain, ByVal item As Integer, ByVal column As Integer)
+        SetField(form, "ms", column)
+        Run(form, "menuColumn" & item & "_Click", form, EventArgs.Empty)
+    End Sub
+
+    <Fact>
+    Public Sub ColumnMenuHidesMovesFreezesAndKeepsUniqueRows()
+        Dim form = ShowSales(True)
+        Dim columns = Grid(form).Columns
+        Assert.Same(Field(form, "menuColumn"), columns(2).HeaderCell.ContextMenuStrip)
+        Menu(form, 1, 2)
+        Assert.Equal({"City", "Amount"}, Shown(form))
+        Menu(form, 2, 0)
+        Assert.Equal({"Amount", "City"}, Shown(form))
+        Menu(form, 3, 0)
+        Assert.Equal({"City", "Amount"}, Shown(form))
+        Menu(form, 4, 1)
+        Assert.True(columns(1).Frozen)
+        Assert.True(columns(1).HeaderCell.Style.Font.Italic)
+
+        Menu(form, 5, 0)
+        Assert.Equal({"Bergen 25", "Oslo 10", "Tromso 5"}, Rows(form))
+        Assert.Equal("City" & vbLf & "[Unique]", Grid(form).Columns(0).HeaderText)
+        Assert.Same(Field(form, "menuColumn"), Grid(form).Columns(0).HeaderCell.ContextMenuStrip)
+        Menu(form, 5, 0)
+        Assert.Equal(6, Rows(form).Length)
+    End Sub
+
+End Class
