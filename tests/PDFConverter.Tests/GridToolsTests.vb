@@ -6,6 +6,7 @@ Imports System.Windows.Forms
 ' The data grid's tools on a table with a text, a number and a date column, picked in the tree as a
 ' user picks it, and worked through frmMain's own handlers and dialogs.
 Public Class GridToolsTests
+    Implements IDisposable
 
     Private Const Members As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public
     Private Shared ReadOnly Program As Assembly = GetType(PDFConverter.frmMain).Assembly
@@ -103,6 +104,110 @@ Public Class GridToolsTests
         Assert.Same(Field(form, "menuColumn"), Grid(form).Columns(0).HeaderCell.ContextMenuStrip)
         Menu(form, 5, 0)
         Assert.Equal(6, Rows(form).Length)
+    End Sub
+
+    <Fact>
+    Public Sub UnregisteredHideFreezeUniqueAndFilterShowTheRegisterForm()
+        Dim form = ShowSales(False)
+        Dim asked As Integer = 0
+        Dim dismiss As Action(Of PDFConverter.frmRegister) = Sub(register)
+                                                                 asked += 1
+                                                                 register.Close()
+                                                             End Sub
+        For Each item As Integer In {1, 4, 5}
+            WhenShown(dismiss)
+            Menu(form, item, 0)
+        Next
+        WhenShown(Of PDFConverter.frmFilter)(Sub(filter)
+                                                 WhenShown(dismiss)
+                                                 Run(filter, "btnClose_Click", Field(filter, "btnFilter"), EventArgs.Empty)
+                                             End Sub)
+        Run(form, "btnFilter_Click", form, EventArgs.Empty)
+        Assert.Equal(4, asked)
+        Assert.True(Grid(form).Columns(0).Visible)
+        Assert.False(Grid(form).Columns(0).Frozen)
+        Assert.Equal(6, Rows(form).Length)
+    End Sub
+
+    <Fact>
+    Public Sub DisplayOptionsAreAppliedAndKeptAfterARestart()
+        Dim kept = FrmMainTests.KeepSettings()
+        Try
+            Dim form = ShowSales(True)
+            Run(form, "LoadGlobVars")
+            WhenShown(Of PDFConverter.frmDGVOptions)(Sub(options)
+                                                         ' What the font dialog leaves.
+                                                         GridOption("sFrmFontName", "DejaVu Serif")
+                                                         GridOption("iFrmFontSize", 12.0F)
+                                                         Field(options, "chbAlter").Checked = True
+                                                         Field(options, "btnAltBackColor").BackColor = Color.LightGreen
+                                                         Field(options, "btnOk").PerformClick()
+                                                     End Sub)
+            Run(form, "ToolStripMenuItem7_Click", form, EventArgs.Empty)
+            Assert.Equal("DejaVu Serif", Grid(form).Font.Name)
+            Assert.Equal(Color.LightGreen.ToArgb(), Grid(form).AlternatingRowsDefaultCellStyle.BackColor.ToArgb())
+            Run(form, "frmMain_FormClosing", form, New FormClosingEventArgs(CloseReason.UserClosing, False))
+
+            GridOption("sFrmFontName", "Arial")
+            GridOption("_DataGridAltBackColor", "0")
+            Dim again As New PDFConverter.frmMain
+            Run(again, "LoadGlobVars")
+            Run(again, "ApplyDGVOptions")
+            Assert.Equal("DejaVu Serif", Grid(again).Font.Name)
+            Assert.Equal(12, Grid(again).Font.Size)
+            Assert.Equal(Color.LightGreen.ToArgb(), Grid(again).AlternatingRowsDefaultCellStyle.BackColor.ToArgb())
+        Finally
+            FrmMainTests.RestoreSettings(kept)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FilterByTextNumberAndDateShowsOnlyTheMatchingRows()
+        Dim form = ShowSales(True)
+        WhenShown(Of PDFConverter.frmFilter)(
+            Sub(filter)
+                Dim columns = CType(Field(filter, "DataGrid1"), DataGrid).TableStyles(0).GridColumnStyles
+                WhenShown(Of PDFConverter.frmFilterString)(Sub(text) Answer(text, "begins with", "O"))
+                Run(Field(columns("City"), "ExtraButton"), "OnClick", EventArgs.Empty)
+                WhenShown(Of PDFConverter.frmFilterNumeric)(Sub(number) Answer(number, ">", "15"))
+                Run(Field(columns("Amount"), "ExtraButton"), "OnClick", EventArgs.Empty)
+                WhenShown(Of PDFConverter.frmFilterDate)(Sub(day) Answer(day, ">=", "2/1/2024"))
+                Run(Field(columns("Sold"), "Btn"), "OnClick", EventArgs.Empty)
+                Run(filter, "btnClose_Click", Field(filter, "btnFilter"), EventArgs.Empty)
+            End Sub)
+        Run(form, "btnFilter_Click", form, EventArgs.Empty)
+        Assert.Equal({"Oslo 40"}, Rows(form))
+        Assert.Same(Field(form, "menuColumn"), Grid(form).Columns(0).HeaderCell.ContextMenuStrip)
+    End Sub
+
+    <Fact>
+    Public Sub FilterColumnFromTheMenuTakesTheValuePickedInItsList()
+        Dim form = ShowSales(True)
+        WhenShown(Of PDFConverter.frmFilter)(
+            Sub(filter)
+                Dim pick As DataGrid = Field(filter, "DataGrid1")
+                pick.CurrentCell = New DataGridCell(0, 0)
+                Dim list As ComboBox = Field(pick.TableStyles(0).GridColumnStyles("City"), "Box")
+                list.SelectedIndex = list.FindStringExact("Oslo")
+                Run(filter, "btnClose_Click", Field(filter, "btnFilter"), EventArgs.Empty)
+            End Sub)
+        Menu(form, 6, 0)
+        Assert.Equal({"Oslo 10", "Oslo 40", "Oslo 70"}, Rows(form))
+    End Sub
+
+    ''' <summary>Picks the operator, types the value and presses Filter in a condition dialog.</summary>
+    Private Shared Sub Answer(ByVal dialog As Form, ByVal condition As String, ByVal value As String)
+        Field(dialog, "ComboBox1").Text = condition
+        Field(dialog, "TextBox1").Text = value
+        Field(dialog, "btnFilter").PerformClick()
+    End Sub
+
+    Private Shared Sub GridOption(ByVal name As String, ByVal value As Object)
+        Program.GetType("PDFConverter.GridOptions").GetField(name).SetValue(Nothing, value)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Program.GetType("PDFConverter.LicenseData").GetField("gblnNotRegistered").SetValue(Nothing, True)
     End Sub
 
 End Class
