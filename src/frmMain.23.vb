@@ -105,6 +105,8 @@ Partial Public Class frmMain
                 ' rounding) and 11.5 becomes 12.
                 .ColumnHeadersDefaultCellStyle.Font = New Font(sFrmFontName, CInt(iFrmFontSize), XMLVw.Utils.FontValue(sFrmFontStyle))
                 .Font = New Font(sFrmFontName, CInt(iFrmFontSize), XMLVw.Utils.FontValue(sFrmFontStyle))
+                ' Mono's grid keeps the font it was made with in its cell style.
+                .DefaultCellStyle.Font = .Font
 
                 If _AlternateColors Then
                     .AlternatingRowsDefaultCellStyle.BackColor = StringToColor(_DataGridAltBackColor)

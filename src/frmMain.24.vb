@@ -9,6 +9,7 @@ Partial Public Class frmMain
     ''' empty Catch blocks make the click do nothing.
     ''' </summary>
     Dim ms As Integer
+    Dim bindingSizeMode As DataGridViewAutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
 
     Private Sub menuColumn1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuColumn1.Click 'Move to first
         ' Move-first, freeze and unique are gated on registration. Move right, move left and
@@ -51,16 +52,19 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Shows the column at display position target. Mono's grid does not shift the other columns when
-    ''' one's DisplayIndex is set, so there the columns are sent to the end one by one in the new order.
+    ''' one's DisplayIndex is set, nor repaint, so there the columns are sent to the end one by one in the
+    ''' new order and the grid is repainted.
     ''' </summary>
     Private Sub MoveColumn(ByVal column As DataGridViewColumn, ByVal target As Integer)
         column.DisplayIndex = target
-        If column.DisplayIndex = target Then Exit Sub
-        Dim order As List(Of DataGridViewColumn) = DataGridView1.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c IsNot column).OrderBy(Function(c) c.DisplayIndex).ToList()
-        order.Insert(target, column)
-        For Each c As DataGridViewColumn In order
-            c.DisplayIndex = order.Count
-        Next
+        If column.DisplayIndex <> target Then
+            Dim order As List(Of DataGridViewColumn) = DataGridView1.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c IsNot column).OrderBy(Function(c) c.DisplayIndex).ToList()
+            order.Insert(target, column)
+            For Each c As DataGridViewColumn In order
+                c.DisplayIndex = order.Count
+            Next
+        End If
+        DataGridView1.Invalidate()
     End Sub
 
     'Add Freeze menu click event handler
@@ -289,9 +293,29 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    ''' <summary>The columns a rebinding makes (unique rows, filter) get the column menu too.</summary>
+    ''' <summary>
+    ''' The columns a rebinding makes (unique rows, filter) get the column menu too. While Mono's grid
+    ''' makes the columns of a new source, its row for new records lacks their cells, so sizing the
+    ''' columns by their cells fails: the saved sizing waits until the binding is complete.
+    ''' </summary>
     Private Sub DataGridView1_ColumnAdded(ByVal sender As Object, ByVal e As DataGridViewColumnEventArgs) Handles DataGridView1.ColumnAdded
         e.Column.HeaderCell.ContextMenuStrip = menuColumn
+        If DataGridView1.AutoSizeColumnsMode <> DataGridViewAutoSizeColumnsMode.None Then
+            bindingSizeMode = DataGridView1.AutoSizeColumnsMode
+            DataGridView1.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
+        End If
+    End Sub
+
+    ''' <summary>Mono's grid shows no header's ContextMenuStrip, so a right click on a header opens the column menu here.</summary>
+    Private Sub DataGridView1_ColumnHeaderMouseClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles DataGridView1.ColumnHeaderMouseClick
+        If e.Button = MouseButtons.Right AndAlso Not menuColumn.Visible Then menuColumn.Show(Cursor.Position)
+    End Sub
+
+    Private Sub DataGridView1_DataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs) Handles DataGridView1.DataBindingComplete
+        If bindingSizeMode <> DataGridViewAutoSizeColumnsMode.None Then
+            DataGridView1.AutoSizeColumnsMode = bindingSizeMode
+            bindingSizeMode = DataGridViewAutoSizeColumnsMode.None
+        End If
     End Sub
 
     Private Sub DataGridView1_CellMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellMouseEnter

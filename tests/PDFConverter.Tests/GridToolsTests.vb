@@ -144,7 +144,7 @@ Public Class GridToolsTests
                                                          Field(options, "btnOk").PerformClick()
                                                      End Sub)
             Run(form, "ToolStripMenuItem7_Click", form, EventArgs.Empty)
-            Assert.Equal("DejaVu Serif", Grid(form).Font.Name)
+            Assert.Equal("DejaVu Serif", Grid(form).DefaultCellStyle.Font.Name)
             Assert.Equal(Color.LightGreen.ToArgb(), Grid(form).AlternatingRowsDefaultCellStyle.BackColor.ToArgb())
             Run(form, "frmMain_FormClosing", form, New FormClosingEventArgs(CloseReason.UserClosing, False))
 
@@ -153,7 +153,7 @@ Public Class GridToolsTests
             Dim again As New PDFConverter.frmMain
             Run(again, "LoadGlobVars")
             Run(again, "ApplyDGVOptions")
-            Assert.Equal("DejaVu Serif", Grid(again).Font.Name)
+            Assert.Equal("DejaVu Serif", Grid(again).DefaultCellStyle.Font.Name)
             Assert.Equal(12, Grid(again).Font.Size)
             Assert.Equal(Color.LightGreen.ToArgb(), Grid(again).AlternatingRowsDefaultCellStyle.BackColor.ToArgb())
         Finally
