@@ -131,10 +131,10 @@ Public Class GridToolsTests
 
     <Fact>
     Public Sub DisplayOptionsAreAppliedAndKeptAfterARestart()
+        Dim form = ShowSales(True)
+        Run(form, "LoadGlobVars")
         Dim kept = FrmMainTests.KeepSettings()
         Try
-            Dim form = ShowSales(True)
-            Run(form, "LoadGlobVars")
             WhenShown(Of PDFConverter.frmDGVOptions)(Sub(options)
                                                          ' What the font dialog leaves.
                                                          GridOption("sFrmFontName", "DejaVu Serif")
