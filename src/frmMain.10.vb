@@ -214,7 +214,7 @@ Partial Public Class frmMain
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Positions", "XlsConvertMode", ValueName)
         ' This key lives in the Positions section although it feeds an option flag. Moving it
         ' would leave existing stored values unread.
-        _XlsConvertMode = (ValueName = "1")                                                                     'B. Positions 
+        showDialogOnXlsConvert = (ValueName = "1")                                                                     'B. Positions 
 
         ' Despite the trailing comment, this key and the next three are stored in the Options
         ' section.
@@ -228,7 +228,7 @@ Partial Public Class frmMain
 
         ValueName = GetSetting("PDFConverter", "Options", "FastXls")                                       'B. Positions 
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "FastXls", ValueName)
-        _FastXLS = (ValueName = "1")
+        fastMode = (ValueName = "1")
 
         ValueName = GetSetting("PDFConverter", "Options", "UTF8")                                           'B. Positions 
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "UTF8", ValueName)

@@ -54,7 +54,7 @@ Partial Public Class frmMain
             ' to a new name, and a load that reads the old name will no longer find it.
             SaveSetting("PDFConverter", "Options", My.Resources.mOptsTblGrpDbg, IIf(_GroupTbl, "1", "0"))
             SaveSetting("PDFConverter", "Options", "OfficeWord", IIf(_UseMsWord, "1", "0"))
-            SaveSetting("PDFConverter", "Options", "FastXls", IIf(_FastXLS, "1", "0"))
+            SaveSetting("PDFConverter", "Options", "FastXls", IIf(fastMode, "1", "0"))
             SaveSetting("PDFConverter", "Options", "UTF8", IIf(_UseUTF8, "1", "0"))
             SaveSetting("PDFConverter", "Options", "WordWdth", _LineWidth)
             '---------------------------------------------------------------------------
@@ -80,7 +80,7 @@ Partial Public Class frmMain
             SaveSetting("PDFConverter", "Positions", "WindState", CStr(iFromState))
             SaveSetting("PDFConverter", "Positions", "WindTop", CStr(Me.Top))
             SaveSetting("PDFConverter", "Positions", "WindLeft", CStr(Me.Left))
-            SaveSetting("PDFConverter", "Positions", "XlsConvertMode", IIf(_XlsConvertMode, "1", "0"))
+            SaveSetting("PDFConverter", "Positions", "XlsConvertMode", IIf(showDialogOnXlsConvert, "1", "0"))
             '---------------------------------------------------------------------------
 
             '------------------- Save Preferred XSL Setup Options ----------------------

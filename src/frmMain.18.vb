@@ -5,8 +5,8 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Loads ExportFileName into a new table of TEMP_XLS.mdb under pdf_output and returns False on
-    ''' any failure. If doShowBar or ODBC is set, fields are split into typed columns; otherwise
+    ''' Loads strFileName into a new table of TEMP_XLS.mdb in the temporary folder and returns False on
+    ''' any failure. If _Delimited or ODBC is set, fields are split into typed columns; otherwise
     ''' each line goes into one Text(255) column. ODBC mode always splits on "^|^".
     ''' </summary>
     Public Function Txt2Mdb(Optional ByVal ODBC As Boolean = False) As Boolean
@@ -48,9 +48,9 @@ Partial Public Class frmMain
         Dim XONE As Long
         Dim xx As Long
 
-        ' Without ODBC the table is named from TableName. With ODBC it uses ODBCTableName, or
+        ' Without ODBC the table is named after the source file. With ODBC it uses ODBCTableName, or
         ' "Query" when that is empty.
-        sName = IIf(ODBC = False, TableName, IIf(ODBCTableName = "", "Query", ODBCTableName))
+        sName = IIf(ODBC = False, m_DataSourceName, IIf(ODBCTableName = "", "Query", ODBCTableName))
 
         ' Drops everything from the last dot, so "report.csv" becomes "report".
         xx = InStrRev(sName, ".")
@@ -359,7 +359,7 @@ Partial Public Class frmMain
                                 ' measured after escaping, and header values are not counted.
                                 If Len(Ifield) > CInt(ArrLen(iCol)) Then ArrLen(iCol) = Len(Ifield)
 
-                                ' With doSaveFirst, row 0 stays empty, which is why inserting
+                                ' With _AllowHdr, row 0 stays empty, which is why inserting
                                 ' starts at row 2.
                                 ArrFieldValues(iRow - 1, iCol) = Ifield
                             End If
@@ -453,9 +453,9 @@ Partial Public Class frmMain
                             Exit Function
                         End Try
                     Else
-                        ' Wraps long lines into TelWidth chunks. A chunk not ending at a space is
+                        ' Wraps long lines into _LineWidth chunks. A chunk not ending at a space is
                         ' cut after its last space, unless that space lies before half the width.
-                        ' With TelWidth 10, "hello world again" first stores "hello ".
+                        ' With _LineWidth 10, "hello world again" first stores "hello ".
                         LenAdd = 1
                         LenDsp = _LineWidth
                         Do While (True)

@@ -21,7 +21,7 @@ Partial Public Class frmMain
 		Dim marker As String
 		Dim LenX As Long
 
-		hd = ToDoc
+		hd = m_DataSourceName
 		Dim poc As Long
 		marker = ""
 		poc = InStrRev(hd, ".")
@@ -41,7 +41,8 @@ Partial Public Class frmMain
 					Try
 						oDoc = oApp.Documents.Open(strFileName)
 						oDoc.Activate()
-						fromwhere = Trim(oDoc.Range(0).Text)
+						' Word ends each paragraph with a CR; as in the binary reading below, each becomes a line.
+						fromwhere = Replace(Trim(oDoc.Range(0).Text), vbCr, vbLf)
 						oDoc.Close()
 
 					Catch ex As Exception

@@ -7,9 +7,9 @@ Partial Public Class frmMain
     ' Options, read at start and saved on close under the same keys.
     Friend _RidDBTagsIfOrphan As Boolean
     Private _Advrt, _AllowAllTagsFromXSL, _AllowHdr As Boolean
-    Private _Delimited, _EncodeLowBit, _FastXLS, _GroupTbl, _IncludeMultiTablesOnFly, _MppngMthdEPdf As Boolean
+    Private _Delimited, _EncodeLowBit, _GroupTbl, _IncludeMultiTablesOnFly, _MppngMthdEPdf As Boolean
     Private _ReplaceChrMnemCode, _Scenario, _SetTransX, _ShowV, _SkipEmptyTags, _StopFromDisp As Boolean
-    Private _UseMsWord, _UseUTF8, _XlsConvertMode, _dbSaveInfo As Boolean
+    Private _UseMsWord, _UseUTF8, _dbSaveInfo As Boolean
     Private _DBWritingMethod, _DateTimeFormat, _MappingMethod, _PanelFixedWidth, _PanelSizeMode, _dbODBCidx As Integer
     Private _dbType As Integer
     Private _DelimitedChar As String = ""
@@ -71,7 +71,7 @@ Partial Public Class frmMain
     ' The opened source.
     Private strFileName, strConnect, strDbTitle, strTblName, strTblnQry, strDatabase As String
     Private iFileNumber, iFilterIndexIn As Integer
-    Private bNew, bFastConvertMode, bOLEDBPassed, bNoHdrXLS, bExIgnoreHdr, bFieldNamesChanged, bTableExists As Boolean
+    Private bNew, bExIgnoreHdr, bFieldNamesChanged, bTableExists As Boolean
     Private SheetNames() As String
     Private TableName, ODBCTableName As String
     Private g_connection, g_SelectedTable As String
