@@ -4,7 +4,7 @@ Option Explicit On
 Partial Public Class ᡂ
     Inherits System.Windows.Forms.UserControl
 
-    Public ᤆᙂ As String
+    Public ᤆᙂ As String = "NewDataSet"
 
     Private Sub ជᙃ()
         Try

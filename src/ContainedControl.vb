@@ -1,31 +1,23 @@
-Partial Public Class ContainedControl : Inherits System.Windows.Forms.UserControl
-    Public ImgFileInfo As String
-    Private Schema As Xml.Schema.XmlSchema
-    Private myDataSet As System.Data.DataSet
-    Private FileType As Integer
-    Private ShowRoughXMLnotTree As Boolean
+Partial Public Class ᡂ : Inherits System.Windows.Forms.UserControl
     Private myFrame As Integer
     Private VisibleCodeBase, VisibleBase As String
     Private VisibleLineAnchor As Integer
     Private VisibleColAnchor As Integer
-    Private Gif1 As PDFConverter.ImagingVariables
 
     ''' <summary>
     ''' opens a file into this instance
     ''' </summary>
     ''' <param name="filename">full pathed file name</param>
     ''' <param name="Except">0=all; 1=no RichTextBox; 2=no dataset; 3=no grid</param>
-    Public Sub OpenFile(ByVal filename As String, Optional ByVal Except As Integer = 0, Optional FileExtn As String = "")
+    Public Sub ᡖᙂ(ByVal filename As String, Optional ByVal Except As Integer = 0, Optional FileExtn As String = "")
         Dim sr As System.IO.StreamReader = Nothing
         Try
-            PDFFrame()
-            AssemblyAndExecute()
-            sbPrgrssBar.Width = PDFview.Width
-            sbPrgrssBar.Value = 10
+            ᡏᙂ()
+            ᣝᙂ.Value = 10
             Me.Refresh()
 
             If FileExtn <> "" Then
-                Dim tempFile As String = gTempDirectory & "TempFile." & FileExtn
+                Dim tempFile As String = ᙂ.kh & "TempFile." & FileExtn
                 Try
                     ' Binary mode does not cut an existing file short, so an older and longer
                     ' TempFile would keep its trailing bytes. A failed delete, as when no file
@@ -45,74 +37,52 @@ Partial Public Class ContainedControl : Inherits System.Windows.Forms.UserContro
                     FileClose(handle)
                     filename = tempFile
                 Catch ex As Exception
-                    ThrowProgramError(ex.Message, 0, 0)
+                    ᡊ(ex.Message, 0, 0)
                 End Try
             End If
 
-            sbPrgrssBar.Value = 20
+            ᣝᙂ.Value = 20
             Me.Refresh()
-            ImageFIleWindow.Visible = False
+            ᤇᙂ.Visible = False
             If Except = 0 Then
                 Try
-                    DataGrid1.Visible = False
-                    PanelSchTree.Visible = False
-                    Try
-                        PanelBottom.SelectedTab = PanelBottom.TabPages(gOutput)
-                    Catch ex As Exception
-                    End Try
-                    ImageFIleWindow.DBtrVw.Nodes.Clear()
+                    azh.Visible = False
+                    Panel1.Visible = False
+                    ᤇᙂ.DBtrVw.Nodes.Clear()
                     ' The tag list and edit table are reset to single-slot arrays, so no data from
                     ' the last file remains.
-                    ImageFIleWindow.TopStrings = New String(0) {}
-                    ImageFIleWindow.TopStringsEdit = New String(0, 3) {}
-                    Dim newFontVal As New Font(gnrlFont, CInt(gnrlFntSz), ImageFIleWindow.FontValue(gnrlFntWht))
-                    txtBox.Font = newFontVal
-                    newFontVal = New Font(tvwFont, CInt(tvwFntSz), ImageFIleWindow.FontValue(tvwFntWht))
-                    ImageFIleWindow.DBtrVw.Font = newFontVal
+                    ᤇᙂ.TopStrings = New String(0) {}
+                    ᤇᙂ.TopStringsEdit = New String(0, 3) {}
+                    Dim newFontVal As New Font(MainForm.ValueFontName, CInt(MainForm.ValueFontSize), ᤇᙂ.FontValue(MainForm.ValueFontStyle))
+                    ᣡᙂ.Font = newFontVal
+                    newFontVal = New Font(MainForm.TreeFontName, CInt(MainForm.TreeFontSize), ᤇᙂ.FontValue(MainForm.TreeFontStyle))
+                    ᤇᙂ.DBtrVw.Font = newFontVal
                 Catch ex As Exception
                 End Try
             End If
             'zero out the status bar informtion
-            LineStatus.Text = "Ln 1"
-            ColStatus.Text = "Col 0"
-            Frmt.Text = "ASCII"
-            Count.Text = "Rows 0"
-            sbPrgrssBar.Value = 30
-            TabBottom.Visible = False
-            TabSchemaAndData.Visible = False
-            TabXmlDisplay.Visible = False
+            ᥲ.Text = "Ln 1"
+            ᥬ.Text = "Col 0"
+            ᥦ.Text = "ASCII"
+            ᙆᙂ.Text = "Rows 0"
+            ᣝᙂ.Value = 30
             Me.Refresh()
 
             If Strings.Right(UCase(Trim(filename)), 4) = ".XML" Then
-                TabBottom.Visible = True
-                TabSchemaAndData.Visible = True
-                TabXmlDisplay.Visible = True
 
-                FileType = 0
-                If Not Me.PanelBottom.Controls.Contains(Panel4) Then
-                    Me.PanelBottom.Controls.Add(Panel4)
-                End If
-                If Not Me.PanelBottom.Controls.Contains(Panel3) Then
-                    Me.PanelBottom.Controls.Add(Panel3)
-                End If
-                If Not Me.PanelBottom.Controls.Contains(DesignPanel) Then
-                    Me.PanelBottom.Controls.Add(DesignPanel)
-                End If
-                If Not Me.PanelBottom.Controls.Contains(TabControl2) Then
-                    Me.PanelBottom.Controls.Add(TabControl2)
-                End If
+                តᙃ = 0
                 Try
-                    WebBrowser1.Navigate(filename)
-                    btnRun.Enabled = True
-                    ShowRoughXMLnotTree = True
-                    PanelSchTree.Visible = True
-                    PanelSchTree.Controls.Add(ImageFIleWindow)
-                    ImageFIleWindow.cSize = PanelSchTree.Size
-                    TreeView1.Visible = True
+                    ᥠ.Navigate(filename)
+                    azi.Enabled = True
+                    ផᙃ = True
+                    Panel1.Visible = True
+                    Panel1.Controls.Add(ᤇᙂ)
+                    ᤇᙂ.cSize = Panel1.Size
+                    ᤅᙂ.Visible = True
                 Catch ex As Exception
-                    ThrowProgramError(ex.Message, 0, 0)
+                    ᡊ(ex.Message, 0, 0)
                 End Try
-                sbPrgrssBar.Value = 40
+                ᣝᙂ.Value = 40
                 Me.Refresh()
                 ' If the file has no prolog nodes, TopStrings still gets one entry, left as
                 ' Nothing.
@@ -165,20 +135,20 @@ Partial Public Class ContainedControl : Inherits System.Windows.Forms.UserContro
                                                 ' When the XML file is itself in the temp folder,
                                                 ' source and target are the same file, so no copy is
                                                 ' made.
-                                                If Replace(filename, Dir(filename), xslFileName) <> gTempDirectory & xslFileName Then
+                                                If Replace(filename, Dir(filename), xslFileName) <> ᙂ.kh & xslFileName Then
                                                     Try
                                                         'in case of overwrite
                                                         Dim xslSource As String = Replace(filename, Dir(filename), xslFileName)
-                                                        Dim xslTarget As String = gTempDirectory & xslFileName
+                                                        Dim xslTarget As String = ᙂ.kh & xslFileName
                                                         ' The copy runs only if the stylesheet path resolves
                                                         ' inside the XML file's folder and the target
                                                         ' resolves inside the temp folder. A name holding
                                                         ' ".." that leaves either folder is not copied.
-                                                        If IsInFolderOf(filename, xslSource) AndAlso IsInFolderOf(gTempDirectory & "TempFile", xslTarget) Then
+                                                        If IsInFolderOf(filename, xslSource) AndAlso IsInFolderOf(ᙂ.kh & "TempFile", xslTarget) Then
                                                             FileCopy(xslSource, xslTarget)
                                                         End If
                                                     Catch exc As Exception
-                                                        ThrowProgramError(exc.Message, 0, 0)
+                                                        ᡊ(exc.Message, 0, 0)
                                                     End Try
                                                 End If
                                             End If
@@ -188,10 +158,10 @@ Partial Public Class ContainedControl : Inherits System.Windows.Forms.UserContro
                                 x += 1
                         End Select
                     Loop
-                    ImageFIleWindow.TopStrings = New String(localTags.Length - 1) {}
-                    localTags.CopyTo(ImageFIleWindow.TopStrings, 0)
+                    ᤇᙂ.TopStrings = New String(localTags.Length - 1) {}
+                    localTags.CopyTo(ᤇᙂ.TopStrings, 0)
                 Catch ex As Exception
-                    ThrowProgramError(ex.Message, 0, 0)
+                    ᡊ(ex.Message, 0, 0)
                 Finally
                     Try
                         ' XMLReader is still Nothing if its constructor failed, and that close
@@ -200,37 +170,37 @@ Partial Public Class ContainedControl : Inherits System.Windows.Forms.UserContro
                     Catch ex As Exception
                     End Try
                 End Try
-                sbPrgrssBar.Value = 50
+                ᣝᙂ.Value = 50
                 Me.Refresh()
                 If Except <> 1 Then
-                    txtBox.LoadFile(filename, RichTextBoxStreamType.PlainText)
+                    ᣡᙂ.LoadFile(filename, RichTextBoxStreamType.PlainText)
                 End If
                 ' The text box is marked unmodified even when Except = 1 skipped the load.
-                txtBox.Modified = False
-                myDataSet = New System.Data.DataSet
-                myDataSet.DataSetName = ImgFileInfo
-                sbPrgrssBar.Value = 60
+                ᣡᙂ.Modified = False
+                ណᙃ = New System.Data.DataSet
+                ណᙃ.DataSetName = ᤆᙂ
+                ᣝᙂ.Value = 60
                 Me.Refresh()
 
                 ' The stream is closed in Finally whether ReadXml succeeds or not.
                 Dim fs As New System.IO.FileStream(filename, System.IO.FileMode.Open, System.IO.FileAccess.Read)
                 Try
-                    myDataSet.ReadXml(fs)
+                    ណᙃ.ReadXml(fs)
                     If Except <> 2 Then
-                        ImageFIleWindow.DataSet = myDataSet
+                        ᤇᙂ.DataSet = ណᙃ
                     End If
                 Catch ex As Exception
-                    ThrowProgramError(ex.Message, 0, 0)
+                    ᡊ(ex.Message, 0, 0)
                 Finally
                     fs.Close()
                     fs.Dispose()
                 End Try
-                sbPrgrssBar.Value = 70
+                ᣝᙂ.Value = 70
                 Me.Refresh()
                 If Except <> 3 Then
-                    With DataGrid1
+                    With azh
                         .Visible = True
-                        .DataSource = myDataSet
+                        .DataSource = ណᙃ
                         'Set the color of the DataGrid control.
                         .BackgroundColor = Color.Lavender
                         .CaptionBackColor = Color.SlateBlue
@@ -246,11 +216,11 @@ Partial Public Class ContainedControl : Inherits System.Windows.Forms.UserContro
                         .Expand(0)
                     End With
                 End If
-                sbPrgrssBar.Value = 80
+                ᣝᙂ.Value = 80
                 Me.Refresh()
                 'add xsd schema data to an existing but empty dataset
                 Dim XSDschema As New DataSet
-                Dim XSDfilename As String = gTempDirectory & "TempXSD.xsd"
+                Dim XSDfilename As String = ᙂ.kh & "TempXSD.xsd"
                 ' The schema the DataSet reads from the XML file is saved as TempXSD.xsd and
                 ' reread as an XmlSchema. This way a plain XML file also gets a schema tree.
                 XSDschema.ReadXmlSchema(filename)
@@ -262,160 +232,133 @@ Partial Public Class ContainedControl : Inherits System.Windows.Forms.UserContro
                 End Try
                 XSDschema.WriteXmlSchema(XSDfilename)
                 XSDschema.Dispose()
-                sbPrgrssBar.Value = 90
+                ᣝᙂ.Value = 90
                 Me.Refresh()
 
                 sr = New IO.StreamReader(XSDfilename, System.Text.Encoding.UTF8)
-                Dim customErrorHandler As New Xml.Schema.ValidationEventHandler(AddressOf Me.ErrorHandler)
+                Dim customErrorHandler As New Xml.Schema.ValidationEventHandler(AddressOf Me.ᢗᙂ)
                 ' Schema problems are reported through ErrorHandler and do not throw, so loading
                 ' goes on.
-                Schema = Xml.Schema.XmlSchema.Read(sr, customErrorHandler)
-                CompileSchemaAndRefreshTreeViewNode(False)
+                ញᙃ = Xml.Schema.XmlSchema.Read(sr, customErrorHandler)
+                ᤑᙂ(False)
 
             Else
                 If Strings.Right(UCase(Trim(filename)), 4) = ".XSD" Then
-                    FileType = 1
-                    If Not Me.PanelBottom.Controls.Contains(Panel4) Then
-                        Me.PanelBottom.Controls.Add(Panel4)
-                    End If
-                    If Not Me.PanelBottom.Controls.Contains(Panel3) Then
-                        Me.PanelBottom.Controls.Add(Panel3)
-                    End If
-                    If Me.PanelBottom.Controls.Contains(DesignPanel) Then
-                        Me.PanelBottom.Controls.Remove(DesignPanel)
-                    End If
-                    If Me.PanelBottom.Controls.Contains(TabControl2) Then
-                        Me.PanelBottom.Controls.Remove(TabControl2)
-                    End If
-                    sbPrgrssBar.Value = 50
+                    តᙃ = 1
+                    ᣝᙂ.Value = 50
                     Me.Refresh()
 
                     Try
-                        WebBrowser1.Navigate(filename)
+                        ᥠ.Navigate(filename)
                     Catch ex As Exception
-                        ThrowProgramError(ex.Message, 0, 0)
+                        ᡊ(ex.Message, 0, 0)
                     End Try
 
                     Try
-                        btnRun.Enabled = True
-                        ShowRoughXMLnotTree = True
+                        azi.Enabled = True
+                        ផᙃ = True
 
-                        TreeView1.Visible = True
+                        ᤅᙂ.Visible = True
                         sr = New IO.StreamReader(filename, System.Text.Encoding.UTF8)
-                        sbPrgrssBar.Value = 75
+                        ᣝᙂ.Value = 75
                         Me.Refresh()
-                        Dim customErrorHandler As New Xml.Schema.ValidationEventHandler(AddressOf Me.ErrorHandler)
-                        Schema = Xml.Schema.XmlSchema.Read(sr, customErrorHandler)
+                        Dim customErrorHandler As New Xml.Schema.ValidationEventHandler(AddressOf Me.ᢗᙂ)
+                        ញᙃ = Xml.Schema.XmlSchema.Read(sr, customErrorHandler)
                         ' With ShowText True, the text box holds the compiled schema as written
                         ' back out, not the raw file text.
-                        CompileSchemaAndRefreshTreeViewNode(True)
-                        RefreshDataGrid(True)
-                        MakeTreeViewNodes(False)
-                        RefreshDataGrid(False)
+                        ᤑᙂ(True)
                     Catch exc As Exception
                         'failed to open file as XSD
-                        PDFFrame()
-                        TreeView1.Nodes.Clear()
-                        TreeView1.Refresh()
-                        txtBox.LoadFile(filename, RichTextBoxStreamType.PlainText)
-                        ThrowProgramError(exc.Message, 0, 0)
+                        ads(Me, EventArgs.Empty)
+                        ᤅᙂ.Nodes.Clear()
+                        ᤅᙂ.Refresh()
+                        ᣡᙂ.LoadFile(filename, RichTextBoxStreamType.PlainText)
+                        ᡊ(exc.Message, 0, 0)
                         Exit Sub
                     End Try
                 Else
                     ' Plain files leave through Exit Sub before the schema tree and toolbar setup.
                     ' Those steps need a loaded Schema.
-                    FileType = 2
-                    If Me.PanelBottom.Controls.Contains(Panel4) Then
-                        Me.PanelBottom.Controls.Remove(Panel4)
-                    End If
-                    If Not Me.PanelBottom.Controls.Contains(Panel3) Then
-                        Me.PanelBottom.Controls.Add(Panel3)
-                    End If
-                    If Me.PanelBottom.Controls.Contains(DesignPanel) Then
-                        Me.PanelBottom.Controls.Remove(DesignPanel)
-                    End If
-                    If Me.PanelBottom.Controls.Contains(TabControl2) Then
-                        Me.PanelBottom.Controls.Remove(TabControl2)
-                    End If
-                    sbPrgrssBar.Value = 50
+                    តᙃ = 2
+                    ᣝᙂ.Value = 50
                     Me.Refresh()
 
-                    btnRun.Enabled = False
-                    TreeView1.Visible = False
+                    azi.Enabled = False
+                    ᤅᙂ.Visible = False
 
-                    txtBox.LoadFile(filename, RichTextBoxStreamType.PlainText)
-                    sbPrgrssBar.Value = 75
+                    ᣡᙂ.LoadFile(filename, RichTextBoxStreamType.PlainText)
+                    ᣝᙂ.Value = 75
                     Me.Refresh()
 
-                    ShowRoughXMLnotTree = False
+                    ផᙃ = False
                     myFrame = 1
 
                     'add a pixel on to the form width so it paints the form with the inner info
                     'since the rich text box is a child of the MDI parent, it does not refresh right on load
                     Me.Width = Me.Width + 1
-                    PDFFrame()
-                    ImageFIleWindow.Visible = True
+                    ads(Me, EventArgs.Empty)
+                    ᤇᙂ.Visible = True
                     Exit Sub
                 End If
             End If
 
             ' Only the XML and XSD paths reach this point.
-            sbPrgrssBar.Value = 100
+            ᣝᙂ.Value = 100
             Me.Refresh()
-            ImageFIleWindow.Visible = True
-            VisibleCodeBase = txtBox.Text
-            VisibleBase = txtBox.Text
+            ᤇᙂ.Visible = True
+            VisibleCodeBase = ᣡᙂ.Text
+            VisibleBase = ᣡᙂ.Text
             VisibleLineAnchor = 1
             VisibleColAnchor = 1
-            MakeNewSchemaTree()
+            ᤓᙂ()
             ' This relies on the root node that MakeNewSchemaTree has just added.
-            PopulateFile(Schema, TreeView1.Nodes(0))
-            TreeView1.ExpandAll()
+            ᤔᙂ(ញᙃ, ᤅᙂ.Nodes(0))
+            ᤅᙂ.ExpandAll()
             sr.Close()
             'Item icons for tool strip menu buttons
-            cpyBtn.Image = Gif1.StringImage(Gif1.gif1)
-            cpyBtn.Tag = "1"
-            cutBtn.Image = Gif1.StringImage(Gif1.gif2)
-            cutBtn.Tag = "1"
-            pstBtn.Image = Gif1.StringImage(Gif1.gif3)
-            pstBtn.Tag = "1"
-            undoBtn.Image = Gif1.StringImage(Gif1.gif4)
-            undoBtn.Tag = "1"
-            cutBtnXML.Image = Gif1.StringImage(Gif1.gifCut0)
-            cutBtnXML.Tag = ""
-            CpyBtnXML.Image = Gif1.StringImage(Gif1.gifCopy0)
-            CpyBtnXML.Tag = ""
-            pstBtnXML.Image = Gif1.StringImage(Gif1.gifPaste0)
-            pstBtnXML.Tag = ""
-            cutBtnImage.Image = Gif1.StringImage(Gif1.gifCut0)
-            CpyBtnImage.Image = Gif1.StringImage(Gif1.gifCopy0)
-            pstBtnImage.Image = Gif1.StringImage(Gif1.gifPaste0)
-            PrprtBtnImage.Image = Gif1.StringImage(Gif1.PrprtGif0)
-            UndoBtnImage.Image = Gif1.StringImage(Gif1.gifUndo0)
-            UndoBtnImage.Tag = ""
-            sbtn.Image = Gif1.StringImage(Gif1.gifFind)
-            sbtn.Tag = "1"
-            rbtn.Image = Gif1.StringImage(Gif1.gifReplace)
-            rbtn.Tag = "1"
-            fBtn.Image = Gif1.StringImage(Gif1.gifFont)
-            fBtn.Tag = "1"
+            ᢖ.Image = ឤᙃ.StringImage(ឤᙃ.gif1)
+            ᢖ.Tag = "1"
+            ᡀ.Image = ឤᙃ.StringImage(ឤᙃ.gif2)
+            ᡀ.Tag = "1"
+            ᡪ.Image = ឤᙃ.StringImage(ឤᙃ.gif3)
+            ᡪ.Tag = "1"
+            ᢊ.Image = ឤᙃ.StringImage(ឤᙃ.gif4)
+            ᢊ.Tag = "1"
+            ᡤ.Image = ឤᙃ.StringImage(ឤᙃ.gifCut0)
+            ᡤ.Tag = ""
+            ᡞ.Image = ឤᙃ.StringImage(ឤᙃ.gifCopy0)
+            ᡞ.Tag = ""
+            ᣂ.Image = ឤᙃ.StringImage(ឤᙃ.gifPaste0)
+            ᣂ.Tag = ""
+            ᣠ.Image = ឤᙃ.StringImage(ឤᙃ.gifCut0)
+            ᣚ.Image = ឤᙃ.StringImage(ឤᙃ.gifCopy0)
+            ᣦ.Image = ឤᙃ.StringImage(ឤᙃ.gifPaste0)
+            ᣬ.Image = ឤᙃ.StringImage(ឤᙃ.PrprtGif0)
+            azj.Image = ឤᙃ.StringImage(ឤᙃ.gifUndo0)
+            azj.Tag = ""
+            ᡰ.Image = ឤᙃ.StringImage(ឤᙃ.gifFind)
+            ᡰ.Tag = "1"
+            ᣎ.Image = ឤᙃ.StringImage(ឤᙃ.gifReplace)
+            ᣎ.Tag = "1"
+            ᢄ.Image = ឤᙃ.StringImage(ឤᙃ.gifFont)
+            ᢄ.Tag = "1"
 
-            cutBtnTree.Image = Gif1.StringImage(Gif1.gifCut0)
-            CpyBtnTree.Image = Gif1.StringImage(Gif1.gifCopy0)
-            pstBtnTree.Image = Gif1.StringImage(Gif1.gifPaste0)
-            NewRowBtnTree.Image = Gif1.StringImage(Gif1.TreeEdit)
-            sbtnTree.Image = Gif1.StringImage(Gif1.gifFind)
-            sbtnTree.Tag = "1"
-            rbtnTree.Image = Gif1.StringImage(Gif1.gifReplace)
-            rbtnTree.Tag = "1"
-            fBtnTree.Image = Gif1.StringImage(Gif1.gifFont)
-            fBtnTree.Tag = "1"
+            ᤘ.Image = ឤᙃ.StringImage(ឤᙃ.gifCut0)
+            ᤆ.Image = ឤᙃ.StringImage(ឤᙃ.gifCopy0)
+            azk.Image = ឤᙃ.StringImage(ឤᙃ.gifPaste0)
+            ᤒ.Image = ឤᙃ.StringImage(ឤᙃ.TreeEdit)
+            ᤀ.Image = ឤᙃ.StringImage(ឤᙃ.gifFind)
+            ᤀ.Tag = "1"
+            azl.Image = ឤᙃ.StringImage(ឤᙃ.gifReplace)
+            azl.Tag = "1"
+            ᤞ.Image = ឤᙃ.StringImage(ឤᙃ.gifFont)
+            ᤞ.Tag = "1"
 
-            Count.Text = "Rows " & ImageFIleWindow.DataSetRecordsCount(myDataSet)
-            ImageFIleWindow.lblRows.Text = Count.Text
+            ᙆᙂ.Text = "Rows " & ᤇᙂ.DataSetRecordsCount(ណᙃ)
+            ᤇᙂ.lblRows.Text = ᙆᙂ.Text
 
         Catch ex As Exception
-            ThrowProgramError(ex.Message, 0, 0)
+            ᡊ(ex.Message, 0, 0)
         Finally
             Try
                 ' sr is Nothing on some paths and was already closed on the normal one, so errors
@@ -425,15 +368,15 @@ Partial Public Class ContainedControl : Inherits System.Windows.Forms.UserContro
             Catch ex As Exception
             End Try
         End Try
-        PDFFrame()
+        adj()
     End Sub
 
     ''' <summary>
     ''' This is passed as the validation callback when a schema is read. Every message is forwarded
     ''' to ThrowProgramError.
     ''' </summary>
-    Public Sub ErrorHandler(ByVal sender As Object, ByVal args As Xml.Schema.ValidationEventArgs)
-        ThrowProgramError(args.Message, 0, 0)
+    Public Sub ᢗᙂ(ByVal sender As Object, ByVal args As Xml.Schema.ValidationEventArgs)
+        ᡊ(args.Message, 0, 0)
     End Sub
 
     Private Shared Function IsInFolderOf(ByVal siblingPath As String, ByVal candidate As String) As Boolean
@@ -446,35 +389,35 @@ Partial Public Class ContainedControl : Inherits System.Windows.Forms.UserContro
         Return IO.Path.GetFullPath(candidate).StartsWith(root, StringComparison.OrdinalIgnoreCase)
     End Function
 
-    Private Sub CompileSchemaAndRefreshTreeViewNode(ByVal ShowText As Boolean)
+    Private Sub ᤑᙂ(ByVal ShowText As Boolean)
         ' Compile errors go to ErrorHandlerWhileMaking. The schema is still written out afterward.
-        Schema.Compile(New Xml.Schema.ValidationEventHandler(AddressOf ErrorHandlerWhileMaking))
+        ញᙃ.Compile(New Xml.Schema.ValidationEventHandler(AddressOf ᤒᙂ))
         Dim sw As New System.IO.StringWriter
-        Schema.Write(sw)
+        ញᙃ.Write(sw)
         If ShowText Then
-            txtBox.Text = sw.ToString
-            txtBox.Modified = False
+            ᣡᙂ.Text = sw.ToString
+            ᣡᙂ.Modified = False
         End If
 
     End Sub
 
-    Private Sub ErrorHandlerWhileMaking(ByVal sender As Object, ByVal args As Xml.Schema.ValidationEventArgs)
+    Private Sub ᤒᙂ(ByVal sender As Object, ByVal args As Xml.Schema.ValidationEventArgs)
         'Called on error
-        ThrowProgramError(args.Message, 0, 0)
+        ᡊ(args.Message, 0, 0)
     End Sub
 
-    Private Sub MakeNewSchemaTree()
-        TreeView1.Nodes.Clear()
+    Private Sub ᤓᙂ()
+        ᤅᙂ.Nodes.Clear()
         Dim node As New TreeNode("Schema:")
         ' The root node's tag is the schema object itself, with its line position set to zero.
-        Schema.LineNumber = 0
-        Schema.LinePosition = 0
-        node.Tag = Schema
-        TreeView1.Nodes.Add(node)
+        ញᙃ.LineNumber = 0
+        ញᙃ.LinePosition = 0
+        node.Tag = ញᙃ
+        ᤅᙂ.Nodes.Add(node)
     End Sub
 
     Public Sub RefreshTextRichEdit(ByVal tempXMLfileName As String)
-        With txtBox
+        With ᣡᙂ
             .LoadFile(tempXMLfileName, RichTextBoxStreamType.PlainText)
             .Refresh()
             .Modified = False
@@ -487,7 +430,7 @@ Partial Public Class ContainedControl : Inherits System.Windows.Forms.UserContro
         ' col 3 and fld "Name", the search keys are "Item^A!" and "^B!2^C!3^D!Name".
         Dim fndTbl As String = Mid(tbl, CInt(IIf(InStrRev(tbl, ".") > 0, InStrRev(tbl, ".") + 1, 1))) & "^A!"
         fnd = "^B!" & row & "^C!" & col & "^D!" & fld
-        TaggedTreeNode(ImageFIleWindow.DBtrVw.Nodes, fndTbl, fnd, val)
+        TaggedTreeNode(ᤇᙂ.DBtrVw.Nodes, fndTbl, fnd, val)
     End Sub
 
     Public Function TaggedTreeNode(ByVal TestNode As TreeNodeCollection, ByVal findTbl As String, ByVal findTag As String, ByVal val As String) As Boolean
@@ -513,7 +456,7 @@ Partial Public Class ContainedControl : Inherits System.Windows.Forms.UserContro
         End Try
     End Function
 
-    Private Sub PopulateFile(ByVal schem As Xml.Schema.XmlSchema, ByVal MainNode As TreeNode)
+    Private Sub ᤔᙂ(ByVal schem As Xml.Schema.XmlSchema, ByVal MainNode As TreeNode)
         Try
             DecodeSchema2(schem, MainNode, "")
         Catch ex As Exception

@@ -13,7 +13,7 @@ Imports System.Reflection
 Imports System.Xml.Schema
 
 
-Partial Public Class CustomerParameters
+Partial Public Class ᡂ
     Inherits System.Windows.Forms.UserControl
 
     ''' <summary>

@@ -7,6 +7,7 @@ Public Class DBTreeView
 
     Private ds As DataSet = Nothing
     Private strFullPath As String = ""
+    Private editNode As TreeNode
     ''' <summary>
     ''' 0 means nothing copied, 1 a field text, 2 a row.
     ''' </summary>
@@ -383,7 +384,7 @@ Public Class DBTreeView
                     currNode.Remove()
                 End If
                 Me.Modified = True
-                MainForm.Modified = True
+                ᙂ.jz = True
             Catch ex As Exception
 
             End Try
@@ -635,7 +636,7 @@ Public Class DBTreeView
                     ds.AcceptChanges()
                 End If
                 Me.Modified = True
-                MainForm.Modified = True
+                ᙂ.jz = True
 
             Catch ex As Exception
 
@@ -652,7 +653,7 @@ Public Class DBTreeView
         Try
             Dim ncnt As Integer
             If eNode.GetNodeCount(True) = 0 Then
-                strFullPath = eNode.Tag
+                strFullPath = eNode.Tag : editNode = eNode
                 TextBoxLabel.Visible = True
 
                 Dim iWidth As Integer = eNode.Bounds.Width + 10
@@ -769,15 +770,14 @@ Public Class DBTreeView
 
             If .Modified Then
                 Try
-                    Dim HierarchicalNode As Object = CType(sender, System.Windows.Forms.TreeView)
-                    intPosA = InStr(HierarchicalNode.SelectedNode.Tag, "^A!")
-                    intPosB = InStr(HierarchicalNode.SelectedNode.Tag, "^B!")
-                    intPosC = InStr(HierarchicalNode.SelectedNode.Tag, "^C!")
-                    intPosD = InStr(HierarchicalNode.SelectedNode.Tag, "^D!")
+                    intPosA = InStr(editNode.Tag, "^A!")
+                    intPosB = InStr(editNode.Tag, "^B!")
+                    intPosC = InStr(editNode.Tag, "^C!")
+                    intPosD = InStr(editNode.Tag, "^D!")
 
-                    currTbl = Mid(HierarchicalNode.SelectedNode.Tag, intPosA + 3, intPosB - intPosA - 3)
-                    currRow = CInt(Mid(HierarchicalNode.SelectedNode.Tag, intPosB + 3, intPosC - intPosB - 3))
-                    currFld = CInt(Mid(HierarchicalNode.SelectedNode.Tag, intPosC + 3, intPosD - intPosC - 3))
+                    currTbl = Mid(editNode.Tag, intPosA + 3, intPosB - intPosA - 3)
+                    currRow = CInt(Mid(editNode.Tag, intPosB + 3, intPosC - intPosB - 3))
+                    currFld = CInt(Mid(editNode.Tag, intPosC + 3, intPosD - intPosC - 3))
                     ' Top-string edits rebuild only the markup in TopStringsEdit. TopStrings
                     ' itself is unchanged, so a later rebuild of the tree regenerates the
                     ' markup from it.
@@ -793,30 +793,30 @@ Public Class DBTreeView
 
                             End Try
                         End While
-                        Me.DBtrVw.SelectedNode.Text = .Text
-                        If Mid(HierarchicalNode.SelectedNode.Tag, 1, intPosA - 1) = "DTD Reference" Then
+                        editNode.Text = .Text
+                        If Mid(editNode.Tag, 1, intPosA - 1) = "DTD Reference" Then
                             ' A reference edit keeps the subset stored in column 2, and a
                             ' declaration edit keeps the reference in column 1, so both edits
                             ' combine. Example: "<!DOCTYPE doc new.dtd [<!ELEMENT doc ANY>]>".
                             TopStringsEdit(currRow, 0) = "<!DOCTYPE " & Mid(TopStrings(currRow), ii + 3, ij - ii - 3) & " " + .Text + IIf(TopStringsEdit(currRow, 2) <> "", " [" & TopStringsEdit(currRow, 2) & "]", "") & ">"
                             TopStringsEdit(currRow, 1) = .Text
-                        ElseIf Mid(HierarchicalNode.SelectedNode.Tag, 1, intPosA - 1) = "DTD Declaration" Then
+                        ElseIf Mid(editNode.Tag, 1, intPosA - 1) = "DTD Declaration" Then
                             TopStringsEdit(currRow, 0) = "<!DOCTYPE " & Mid(TopStrings(currRow), ii + 3, ij - ii - 3) & " " + TopStringsEdit(currRow, 1) + IIf(.Text <> "", " [" & .Text & "]", "") & ">"
                             TopStringsEdit(currRow, 2) = .Text
-                        ElseIf Mid(HierarchicalNode.SelectedNode.Tag, 1, intPosA - 1) = "Comment" Then
+                        ElseIf Mid(editNode.Tag, 1, intPosA - 1) = "Comment" Then
                             TopStringsEdit(currRow, 0) = "<!--" & Mid(TopStrings(currRow), ii + 3, ij - ii - 3) & " " & .Text & "-->"
-                        ElseIf Mid(HierarchicalNode.SelectedNode.Tag, 1, intPosA - 1) = "CDATA" Then
+                        ElseIf Mid(editNode.Tag, 1, intPosA - 1) = "CDATA" Then
                             TopStringsEdit(currRow, 0) = "<![" & Mid(TopStrings(currRow), ii + 3, ij - ii - 3) & " [" & .Text + "]]>"
                         Else
                             TopStringsEdit(currRow, 0) = "<?" & Mid(TopStrings(currRow), ii + 3, ij - ii - 3) & " " & .Text + "?>"
                         End If
                     Else
-                        Me.DBtrVw.SelectedNode.Text = .Text
+                        editNode.Text = .Text
                         ds.Tables(currTbl).Rows(currRow)(currFld) = .Text
                         ds.AcceptChanges()
                     End If
                     Me.Modified = True
-                    MainForm.Modified = True
+                    ᙂ.jz = True
                 Catch ex As Exception
 
                 End Try
@@ -881,7 +881,7 @@ Public Class DBTreeView
                         Case "Find"
                             mnui.Enabled = True
                         Case "Find Next"
-                            mnui.Enabled = Not MainForm.FindString = String.Empty
+                            mnui.Enabled = Not ImagingVariables.FindStr = String.Empty
                         Case "Replace"
                             mnui.Enabled = True
                         Case "Font"
@@ -971,7 +971,7 @@ Public Class DBTreeView
                 End If
             End If
             Me.Modified = True
-            MainForm.Modified = True
+            ᙂ.jz = True
         Catch ex As Exception
 
         End Try
@@ -1021,7 +1021,7 @@ Public Class DBTreeView
                     ds.AcceptChanges()
                     BuildNodes(cNode)
                     Modified = True
-                    MainForm.Modified = True
+                    ᙂ.jz = True
                 End If
             End If
         Catch ex As Exception
@@ -1068,12 +1068,12 @@ Public Class DBTreeView
 
     Private Sub MenuEditFindNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuEditFindNext.Click
         Try
-            If MainForm.FindString = String.Empty Then Exit Sub
+            If ImagingVariables.FindStr = String.Empty Then Exit Sub
             ' The hit list is rebuilt only when the search text changes. Edits made in
             ' between, or a changed MatchCase, are not reflected until then.
-            If Me.lastFindString <> MainForm.FindString Then
+            If Me.lastFindString <> ImagingVariables.FindStr Then
                 MainForm.FoundResult = False
-                Me.lastFindString = MainForm.FindString
+                Me.lastFindString = ImagingVariables.FindStr
                 ' FindStrings(0) stays empty and hits occupy 1..UBound. So positions start at
                 ' 1 going down or at UBound going up, and 0 or UBound+1 mark the end. With 3
                 ' hits, going down visits 1, 2, 3; reaching 4 shows the "searched up to
@@ -1086,7 +1086,7 @@ Public Class DBTreeView
                             For i As Integer = 0 To tbl.Columns.Count - 1
                                 Dim fnd As Integer
                                 If Not rw.Table.Columns(i).ColumnMapping = MappingType.Hidden Then
-                                    fnd = IIf(MainForm.MatchCase, InStr(rw(i).ToString, MainForm.FindString), InStr(LCase(rw(i).ToString), LCase(MainForm.FindString)))
+                                    fnd = IIf(ImagingVariables.MatchCase, InStr(rw(i).ToString, ImagingVariables.FindStr), InStr(LCase(rw(i).ToString), LCase(ImagingVariables.FindStr)))
                                     If fnd > 0 Then
                                         MainForm.FoundResult = True
                                         ReDim Preserve FindStrings(FindStrings.GetUpperBound(0) + 1)
@@ -1104,15 +1104,15 @@ Public Class DBTreeView
                         Next
                     End If
                 Next
-                currentReplacePosition = IIf(MainForm.FindUp, FindStrings.GetUpperBound(0), 1)
+                currentReplacePosition = IIf(ImagingVariables.SearchUp, FindStrings.GetUpperBound(0), 1)
             End If
             If Not MainForm.FoundResult Then
                 MessageBox.Show("The specified text was not found", "Find", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
-            If currentReplacePosition = IIf(MainForm.FindUp, 0, FindStrings.GetUpperBound(0) + 1) Then
-                MessageBox.Show("The document has been searched up to " + IIf(MainForm.FindUp, "top", "bottom"), "Find", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                currentReplacePosition = IIf(MainForm.FindUp, FindStrings.GetUpperBound(0), 1)
+            If currentReplacePosition = IIf(ImagingVariables.SearchUp, 0, FindStrings.GetUpperBound(0) + 1) Then
+                MessageBox.Show("The document has been searched up to " + IIf(ImagingVariables.SearchUp, "top", "bottom"), "Find", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                currentReplacePosition = IIf(ImagingVariables.SearchUp, FindStrings.GetUpperBound(0), 1)
                 Exit Sub
             End If
             ' Each step walks from the root through visible nodes, all of which are visible
@@ -1121,11 +1121,11 @@ Public Class DBTreeView
             Dim Node As TreeNode = DBtrVw.Nodes(0)
             Try
                 Do
-                    If IIf(MainForm.MatchCase, Node.Tag = FindStrings(currentReplacePosition), LCase(Node.Tag) = LCase(FindStrings(currentReplacePosition))) Then
-                        If MainForm.ReplaceOrFind = FindReplaceEnum.Replace Then
+                    If IIf(ImagingVariables.MatchCase, Node.Tag = FindStrings(currentReplacePosition), LCase(Node.Tag) = LCase(FindStrings(currentReplacePosition))) Then
+                        If ImagingVariables.ReplType = FindReplaceEnum.Replace Then
                             ' CompareMethod.Binary replaces every case-exact occurrence in the
                             ' node text, independent of MatchCase.
-                            Node.Text = Replace(Node.Text, MainForm.FindString, MainForm.ReplaceString, 1, , CompareMethod.Binary)
+                            Node.Text = Replace(Node.Text, ImagingVariables.FindStr, ImagingVariables.ReplStr, 1, , CompareMethod.Binary)
                             Dim intPosA As Integer = InStr(Node.Tag, "^A!")
                             Dim intPosB As Integer = InStr(Node.Tag, "^B!")
                             Dim intPosC As Integer = InStr(Node.Tag, "^C!")
@@ -1136,15 +1136,15 @@ Public Class DBTreeView
                             ds.Tables(currTbl).Rows(currRow)(currFld) = Node.Text
                             ds.AcceptChanges()
                             Modified = True
-                            MainForm.Modified = True
-                        ElseIf MainForm.ReplaceOrFind = FindReplaceEnum.ReplaceAll Then
+                            ᙂ.jz = True
+                        ElseIf ImagingVariables.ReplType = FindReplaceEnum.ReplaceAll Then
                             ' Replace All restarts from the root and rewrites the hits in list
                             ' order, stopping once the hit at UBound is done.
                             Dim i As Integer = 1
                             Node = DBtrVw.Nodes(0)
                             Do
-                                If IIf(MainForm.MatchCase, Node.Tag = FindStrings(i), LCase(Node.Tag) = LCase(FindStrings(i))) Then
-                                    Node.Text = Replace(Node.Text, MainForm.FindString, MainForm.ReplaceString, 1, , CompareMethod.Binary)
+                                If IIf(ImagingVariables.MatchCase, Node.Tag = FindStrings(i), LCase(Node.Tag) = LCase(FindStrings(i))) Then
+                                    Node.Text = Replace(Node.Text, ImagingVariables.FindStr, ImagingVariables.ReplStr, 1, , CompareMethod.Binary)
                                     Dim intPosA As Integer = InStr(Node.Tag, "^A!")
                                     Dim intPosB As Integer = InStr(Node.Tag, "^B!")
                                     Dim intPosC As Integer = InStr(Node.Tag, "^C!")
@@ -1160,10 +1160,10 @@ Public Class DBTreeView
                                 Node = Node.NextVisibleNode
                             Loop
                             Modified = True
-                            MainForm.Modified = True
+                            ᙂ.jz = True
                         End If
                         DBtrVw.SelectedNode = Node
-                        If MainForm.FindUp Then
+                        If ImagingVariables.SearchUp Then
                             currentReplacePosition = currentReplacePosition - 1
                         Else
                             currentReplacePosition = currentReplacePosition + 1
@@ -1175,16 +1175,16 @@ Public Class DBTreeView
             Catch ex As Exception
 
             End Try
-            ' When MainForm.ReplaceAll is set, the dialog is shown again and the flag is then
+            ' When ImagingVariables.FocusFind is set, the dialog is shown again and the flag is then
             ' cleared.
-            If MainForm.ReplaceAll Then
+            If ImagingVariables.FocusFind Then
                 With New frmFind
-                    .Text = IIf(MainForm.ReplaceOrFind = FindReplaceEnum.Find, "Find", "Replace")
+                    .Text = IIf(ImagingVariables.ReplType = FindReplaceEnum.Find, "Find", "Replace")
                     .ShowDialog()
                     If .Result Then Me.MenuEditFindNext.PerformClick()
                 End With
             End If
-            MainForm.ReplaceAll = False
+            ImagingVariables.FocusFind = False
         Catch ex As Exception
 
         End Try
@@ -1204,7 +1204,7 @@ Public Class DBTreeView
                     For fldIndex As Integer = 0 To row.ItemArray.Length - 1
                         If Not row.Table.Columns(fldIndex).ColumnMapping = MappingType.Hidden Then
                             ' Child rows are matched case-sensitively whatever MatchCase says.
-                            Dim fnd As Integer = InStr(row(fldIndex).ToString, MainForm.FindString)
+                            Dim fnd As Integer = InStr(row(fldIndex).ToString, ImagingVariables.FindStr)
                             If fnd > 0 Then
                                 MainForm.FoundResult = True
                                 ReDim Preserve FindStrings(FindStrings.GetUpperBound(0) + 1)
@@ -1308,7 +1308,7 @@ Public Class DBTreeView
     ''' Reads a style string by substring, ignoring case: "Bold, Italic" gives Bold Or Italic,
     ''' and text with neither word gives Regular.
     ''' </summary>
-    Public Function FontValue(ByVal FontName As String) As FontStyle
+    Public Shared Function FontValue(ByVal FontName As String) As FontStyle
         If InStr(UCase(FontName), "BOLD") > 0 And InStr(UCase(FontName), "ITALIC") > 0 Then
             Return FontStyle.Bold Or FontStyle.Italic
         ElseIf InStr(UCase(FontName), "ITALIC") > 0 Then

@@ -1,4 +1,4 @@
-Partial Public Class PDFControl
+Partial Public Class ᡂ
     Inherits System.Windows.Forms.UserControl
 
     ' Size parameters for the control
@@ -8,7 +8,7 @@ Partial Public Class PDFControl
 
     Dim currentText As String = String.Empty
 
-    Public WithEvents DBTree As New PDFConverter.DBTreeView
+    Friend WithEvents ᤇᙂ As New PDFConverter.DBTreeView
 
     Private WithEvents textContextMenu As New ContextMenu
     Private WithEvents treeContextMenu As New ContextMenu
@@ -24,7 +24,6 @@ Partial Public Class PDFControl
     Private isDirty As Boolean = False
     Private isUpdating As Boolean = False
     Private controlWidth As Integer
-    Private leftPanelWidth As Integer
     Private rightPanelWidth As Integer
     Private fileName As String
     Private filePath As String
@@ -35,8 +34,6 @@ Partial Public Class PDFControl
     Private textChanging As Boolean = False
     Private treeChanging As Boolean = False
     Private gridChanging As Boolean = False
-    Private imagingVars As New PDFConverter.ImagingVariables
-    Private propertiesForm As New PDFConverter.frmProperties
     Private components As System.ComponentModel.Container = Nothing
 
     Public Sub New(Optional ByVal noBtns As Boolean = False)
@@ -64,9 +61,10 @@ Partial Public Class PDFControl
             SaveSetting("XMLView", "Positions", "pnlLWidth", widthSetting)
         End If
         ' CInt rounds a fractional saved value to a whole number, so "51.72..." becomes 52.
-        leftPanelWidth = CInt(widthSetting)
-        propertiesForm.SchemaChanged = False
+        ឳᙃ = CInt(widthSetting)
+        ឥᙃ.SchemaChanged = False : ឝᙃ = ""
         adc()
+        Panel1.Controls.Add(ᤇᙂ)
 
         Me.Size = ControlSize
         ' Each item is cloned because a MenuItem belongs to only one menu. Adding the original
@@ -74,12 +72,12 @@ Partial Public Class PDFControl
         For Each objMenuItem As MenuItem In Me.azm.MenuItems
             Me.textContextMenu.MenuItems.Add(objMenuItem.CloneMenu)
         Next
-        Me.XmlTextBox.ContextMenu = Me.textContextMenu
+        Me.ᣡᙂ.ContextMenu = Me.textContextMenu
 
         For Each objMenuItem As MenuItem In Me.ពᙂ.MenuItems
             Me.treeContextMenu.MenuItems.Add(objMenuItem.CloneMenu)
         Next
-        Me.XmlTree.ContextMenu = Me.treeContextMenu
+        Me.ᤅᙂ.ContextMenu = Me.treeContextMenu
         ' When noBtns is set, six controls are hidden and five others move 132 pixels left so no
         ' gap is left behind. Every shifted control must move by the same amount.
         If noBtns Then
@@ -103,7 +101,7 @@ Partial Public Class PDFControl
     ''' setting the constructor reads.
     ''' </summary>
     Private Sub SaveLeftPanelWidth(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
-        SaveSetting("XMLView", "Positions", "pnlLWidth", CStr(leftPanelWidth))
+        SaveSetting("XMLView", "Positions", "pnlLWidth", CStr(ឳᙃ))
     End Sub
 
     ' Dispose of the control's components
@@ -123,32 +121,32 @@ Partial Public Class PDFControl
 
 #Region " Windows Form Designer generated code "
 
-    Friend WithEvents XmlTree As System.Windows.Forms.TreeView
-    Friend WithEvents OpenDialog As System.Windows.Forms.OpenFileDialog
-    Friend WithEvents TitleLabel As System.Windows.Forms.Label
-    Friend WithEvents ViewTabs As System.Windows.Forms.TabControl
-    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
-    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
-    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
-    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents ᤅᙂ As System.Windows.Forms.TreeView
+    Friend WithEvents ᣙᙂ As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents ᥚ As System.Windows.Forms.Label
+    Friend WithEvents ᤃᙂ As System.Windows.Forms.TabControl
+    Friend WithEvents Tab1 As System.Windows.Forms.TabPage
+    Friend WithEvents Tab2 As System.Windows.Forms.TabPage
+    Friend WithEvents Tab3 As System.Windows.Forms.TabPage
+    Friend WithEvents Tab4 As System.Windows.Forms.TabPage
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
-    Friend WithEvents DataGrid1 As System.Windows.Forms.DataGrid
-    Friend WithEvents XmlTextBox As PDFConverter.RSRichTextBox
-    Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents Label4 As System.Windows.Forms.Label
-    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents azh As System.Windows.Forms.DataGrid
+    Friend WithEvents ᣡᙂ As PDFConverter.RSRichTextBox
+    Friend WithEvents ᥬ As System.Windows.Forms.Label
+    Friend WithEvents ᥲ As System.Windows.Forms.Label
+    Friend WithEvents ᥦ As System.Windows.Forms.Label
+    Friend WithEvents ᙆᙂ As System.Windows.Forms.Label
+    Friend WithEvents ᙘᙂ As System.Windows.Forms.Label
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
-    Friend WithEvents Button1 As PDFConverter.Button
-    Friend WithEvents Button2 As PDFConverter.Button
-    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
-    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
-    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
-    Friend WithEvents PictureBox4 As System.Windows.Forms.PictureBox
-    Friend WithEvents PictureBox5 As System.Windows.Forms.PictureBox
-    Friend WithEvents PictureBox6 As System.Windows.Forms.PictureBox
-    Friend WithEvents PictureBox7 As System.Windows.Forms.PictureBox
+    Friend WithEvents azi As PDFConverter.Button
+    Friend WithEvents btnLegend As PDFConverter.Button
+    Friend WithEvents ᢖ As System.Windows.Forms.PictureBox
+    Friend WithEvents ᡀ As System.Windows.Forms.PictureBox
+    Friend WithEvents ᡪ As System.Windows.Forms.PictureBox
+    Friend WithEvents ᢊ As System.Windows.Forms.PictureBox
+    Friend WithEvents ᡤ As System.Windows.Forms.PictureBox
+    Friend WithEvents ᡞ As System.Windows.Forms.PictureBox
+    Friend WithEvents ᣂ As System.Windows.Forms.PictureBox
 
 #End Region
 End Class

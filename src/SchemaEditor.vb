@@ -9,7 +9,7 @@ Partial Public Class ᡂ
     Private កᙃ As Integer
     Private ឳᙃ As Integer     'Set to store the width of the treeview when it is resized
 
-    Private Sub ads(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ads(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         If Me.Visible Then
 
             Me.ᤄᙂ.Height = Me.Height - Me.ᡄ.Height

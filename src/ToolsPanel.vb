@@ -1,7 +1,7 @@
 Imports System.Xml
 Imports System.Xml.Schema
 
-Partial Public Class ToolsPanel
+Partial Public Class ᡂ
     Inherits System.Windows.Forms.UserControl
 
     ''' <summary>
@@ -13,7 +13,7 @@ Partial Public Class ToolsPanel
     Private Sub UpdateContextMenu(ByVal menu As Menu)
 
         Try
-            Dim tree As TreeView = (SchemaTreeView)
+            Dim tree As TreeView = (ᤅᙂ)
 
             ' Only top-level items are matched here. The Add item's sub-items are handled in the
             ' inner loop.
@@ -21,26 +21,26 @@ Partial Public Class ToolsPanel
 
                 ' With editing off, every top-level item is disabled, listed or not. Sub-item
                 ' Visible states are left as they were.
-                If m_EditEnabled Then
+                If ឡᙃ Then
 
                     Select Case menuItem.Text
                         Case "Properties"
                             ' Not x Is Nothing reads as Not (x Is Nothing). And does not
                             ' short-circuit, so every operand is evaluated even with no selection.
-                            menuItem.Enabled = (Not tree.SelectedNode Is Nothing) And m_EditMode = 1
+                            menuItem.Enabled = (Not tree.SelectedNode Is Nothing) And តᙃ = 1
                         Case "Cut"
-                            menuItem.Enabled = (Not tree.SelectedNode Is Nothing) And m_EditMode = 1
+                            menuItem.Enabled = (Not tree.SelectedNode Is Nothing) And តᙃ = 1
                         Case "Copy"
-                            menuItem.Enabled = (Not tree.SelectedNode Is Nothing) And m_EditMode = 1
+                            menuItem.Enabled = (Not tree.SelectedNode Is Nothing) And តᙃ = 1
                         Case "Paste"
                             ' Because And evaluates both sides, m_ClipboardData.Length is read on
                             ' every call. An exception there ends the loop through the outer
                             ' Catch.
-                            menuItem.Enabled = (Not tree.SelectedNode Is Nothing) And m_EditMode = 1 And m_ClipboardData.Length > 0
+                            menuItem.Enabled = (Not tree.SelectedNode Is Nothing) And តᙃ = 1 And ឝᙃ.Length > 0
                         Case "Delete"
                             ' IsNot compares references, so Delete is blocked only for the exact
                             ' node object that TopNode returns.
-                            menuItem.Enabled = (Not tree.SelectedNode Is Nothing) And m_EditMode = 1 And tree.SelectedNode IsNot tree.TopNode
+                            menuItem.Enabled = (Not tree.SelectedNode Is Nothing) And តᙃ = 1 And tree.SelectedNode IsNot tree.TopNode
                         Case "Add"
 
                             '
@@ -48,7 +48,7 @@ Partial Public Class ToolsPanel
                             '
 
                             'The add menu should be active if the previos condition is satisfied
-                            menuItem.Enabled = (Not tree.SelectedNode Is Nothing) And m_EditMode = 1
+                            menuItem.Enabled = (Not tree.SelectedNode Is Nothing) And តᙃ = 1
 
                             ' Sub-items are only recomputed while Add is enabled. Otherwise they
                             ' keep the states from the last run.
@@ -68,7 +68,7 @@ Partial Public Class ToolsPanel
                                     ' A Tag of another class makes CType throw. A Tag of Nothing
                                     ' gives Nothing, and the GetType below then throws. Both end
                                     ' in the Catch that exits the method.
-                                    Dim schemaObject As XmlSchemaObject = CType(SchemaTreeView.SelectedNode.Tag, XmlSchemaObject)
+                                    Dim schemaObject As XmlSchemaObject = CType(ᤅᙂ.SelectedNode.Tag, XmlSchemaObject)
                                     ' GetType.ToString returns the namespace-qualified runtime
                                     ' type name, so a subclass of one of these types matches no
                                     ' exact Case below.
@@ -89,7 +89,7 @@ Partial Public Class ToolsPanel
                                         Case "System.Xml.Schema.XmlSchemaElement"
                                             nodeType = 2
                                             Dim element As XmlSchemaElement = CType(schemaObject, XmlSchemaElement)
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                             Dim elementSimpleType As XmlSchemaSimpleType = Nothing
                                             Dim elementComplexType As XmlSchemaComplexType = Nothing
@@ -126,7 +126,7 @@ Partial Public Class ToolsPanel
                                         Case "System.Xml.Schema.XmlSchemaAttribute"
                                             nodeType = 3
                                             Dim attribute As XmlSchemaAttribute = CType(schemaObject, XmlSchemaAttribute)
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                             Dim attributeSimpleType As XmlSchemaSimpleType = Nothing
 
@@ -158,7 +158,7 @@ Partial Public Class ToolsPanel
                                         Case "System.Xml.Schema.XmlSchemaComplexType"
                                             nodeType = 4
                                             Dim complexType As XmlSchemaComplexType = CType(schemaObject, XmlSchemaComplexType)
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                             Dim complexAnyAttribute As XmlSchemaAnyAttribute = complexType.AnyAttribute
                                             ' Any value but 0 hides New AnyAttribute. The count is
@@ -238,7 +238,7 @@ Partial Public Class ToolsPanel
                                         Case "System.Xml.Schema.XmlSchemaSimpleType"
                                             nodeType = 5
                                             Dim simpleType As XmlSchemaSimpleType = CType(schemaObject, XmlSchemaSimpleType)
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                             Dim restriction As XmlSchemaSimpleTypeRestriction = Nothing
                                             Try
@@ -278,7 +278,7 @@ Partial Public Class ToolsPanel
                                         Case "System.Xml.Schema.XmlSchemaGroup"
                                             nodeType = 6
                                             Dim group As XmlSchemaGroup = CType(schemaObject, XmlSchemaGroup)
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                             Dim groupSequence As XmlSchemaSequence = Nothing
                                             Dim groupChoice As XmlSchemaChoice = Nothing
@@ -321,7 +321,7 @@ Partial Public Class ToolsPanel
                                                 'If the attribute group has an anyattribute element do not add another one
                                                 anyAttributeCount = 1
                                             End If
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         ' The Case expression yields typeName itself when the name
                                         ' contains "Facet", so it matches every facet class, for
@@ -332,37 +332,37 @@ Partial Public Class ToolsPanel
                                         Case If(InStr(typeName, "Facet") > 0, typeName, Nothing)
                                             'All the facets must have the same behavior
                                             nodeType = 8
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaSequence"
                                             'Sequence
                                             nodeType = 9
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaChoice"
                                             'Choice
                                             nodeType = 10
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaAll"
                                             'All
                                             nodeType = 11
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaSimpleTypeRestriction"
                                             'Restriction of SimpleType Element
                                             nodeType = 12
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaSimpleTypeUnion"
                                             'Union of SimpleType Element
                                             nodeType = 13
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaSimpleTypeList"
                                             'List of SimpleType Element
                                             nodeType = 14
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         ' An annotation cannot take another annotation.
                                         Case "System.Xml.Schema.XmlSchemaAnnotation"
@@ -384,52 +384,52 @@ Partial Public Class ToolsPanel
                                         Case "System.Xml.Schema.XmlSchemaAny"
                                             'Any
                                             nodeType = 18
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaAnyAttribute"
                                             'AnyAttribute
                                             nodeType = 19
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaSimpleContent"
                                             'SimpleContent of Complex Type 
                                             nodeType = 20
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaComplexContent"
                                             'ComplexContent of Complex Type 
                                             nodeType = 21
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaSimpleContentExtension"
                                             'SimpleContent Extension of Complex Type 
                                             nodeType = 22
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaComplexContentExtension"
                                             'Complex Content Extension of Complex Type 
                                             nodeType = 23
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaSimpleContentRestriction"
                                             'Restriction of Simple Content of Complex Type 
                                             nodeType = 24
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaComplexContentRestriction"
                                             'Restriction of Complex Content of Complex Type 
                                             nodeType = 25
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaGroupRef"
                                             'Group Reference
                                             nodeType = 26
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaAttributeGroupRef"
                                             'Attribute Group Reference
                                             nodeType = 27
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaUnique"
                                             'Unique
@@ -442,7 +442,7 @@ Partial Public Class ToolsPanel
                                                 'If the unique of key has a selector then it have to be just ONE in the child node
                                                 selectorCount = 1
                                             End If
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaKey"
                                             'Key
@@ -453,7 +453,7 @@ Partial Public Class ToolsPanel
                                                 'If the unique of key has a selector then it have to be just ONE in the child node
                                                 selectorCount = 1
                                             End If
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaKeyref"
                                             'KeyRef
@@ -464,27 +464,27 @@ Partial Public Class ToolsPanel
                                                 'If there are selector or field, then it has to be just ONE In the child node
                                                 selectorCount = 1
                                             End If
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaXPath"
                                             'Selector or field
                                             nodeType = 31
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaImport"
                                             'Import
                                             nodeType = 32
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaInclude"
                                             'Include
                                             nodeType = 33
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaNotation"
                                             'Notation
                                             nodeType = 34
-                                            canAnnotate = CanAddAnnotation(schemaObject)
+                                            canAnnotate = aez(schemaObject)
 
                                         Case "System.Xml.Schema.XmlSchemaRedefine"
                                             'Redefine

@@ -336,12 +336,12 @@ Partial Public Class ᡂ
             Dim schemaString As New PDFConverter.XmlSchemaObjectAsString(selectedObject, ᣡᙂ)
             previousNode = ᤅᙂ.SelectedNode.PrevNode
 
-            ShowBusyPanel()
+            adf()
 
 
             schemaString.Delete()
             ᢖᙂ(False) : ᢖᙂ(False)
-            ShowBusyPanel(False)
+            adf(False)
 
 
         Catch ex As Exception
@@ -351,9 +351,9 @@ Partial Public Class ᡂ
 
     ''' <summary>
     ''' Puts a panel over the tree's bounds in place of the tree. Refresh paints it at once because
-    ''' the caller keeps the UI thread busy until ShowBusyPanel(False).
+    ''' the caller keeps the UI thread busy until adf(False).
     ''' </summary>
-    Private Sub ShowBusyPanel(Optional ByVal show As Boolean = True)
+    Private Sub adf(Optional ByVal show As Boolean = True)
         Try
             If show Then
                 ᤅᙂ.Visible = False

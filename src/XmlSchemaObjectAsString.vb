@@ -91,7 +91,7 @@ Adjust:
                     Length = Length + (J1 + K - 1)
                     NoSchema = False
                     S2 = Mid(Rch.Text, 1, Start - 1) & Mid(Rch.Text, Start + Length)
-                    AppPh = MDIParentPdfCnv.AppPath
+                    AppPh = ᙂ.kh
                     AppFname = "Temp" & _
                         Replace(Replace(Now.TimeOfDay.ToString, ":", ""), ".", "") & ".xsd"
 

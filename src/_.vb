@@ -28,8 +28,8 @@ Partial Public Class ᡂ
     Private សᙃ As Integer
     Private ឣᙃ As Boolean
 
-    Private ឤᙃ As PDFConverter.ImagingVariables
-    Private ឥᙃ As PDFConverter.frmProperties
+    Private ឤᙃ As New PDFConverter.ImagingVariables
+    Private ឥᙃ As New PDFConverter.frmProperties
 #End Region
 
     Public Function ᢖᙂ(Optional ByVal showCorrect As Boolean = True) As Boolean

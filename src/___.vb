@@ -355,11 +355,11 @@ Partial Class ᡂ
             ' "<b>te" becomes the prefix. For example, with text "ab" & vbLf & "<di" and the caret
             ' at 6, tagStart is 4 and lineStart is 3, so the prefix is Mid(text, 4, 3) = "<di".
             If tagStart > lineStart And tagStart > 0 Then prefix = Mid(.Text, tagStart, .SelectionStart - tagStart + 1)
-            ShowAutoComplete(prefix)
+            aef(prefix)
         End With
     End Sub
 
-    Private Sub ShowAutoComplete(Optional ByVal prefix As String = "")
+    Private Sub aef(Optional ByVal prefix As String = "")
 
 
         ' `And` does not short-circuit, so both conditions are always evaluated. Nothing is shown

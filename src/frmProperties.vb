@@ -68,7 +68,7 @@ Partial Public Class frmProperties
 
     Private Sub PrprtGrid_PropertyValueChanged(ByVal s As Object, ByVal e As System.Windows.Forms.PropertyValueChangedEventArgs) Handles PrprtGrid.PropertyValueChanged
         SchemaChanged = True
-        DocumentChanged = True
+        ᙂ.jz = True
     End Sub
 
     Private Sub cbTypes_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbTypes.SelectedValueChanged
@@ -77,7 +77,7 @@ Partial Public Class frmProperties
                 PrevDataType = cbTypes.SelectedItem
             End If
             SchemaChanged = True
-            DocumentChanged = True
+            ᙂ.jz = True
             ' TypeNameIndex picks the target property: 0 is SchemaTypeName, 1 is BaseTypeName and
             ' 2 is ItemTypeName. Other values change nothing, though the flags above are already
             ' set.

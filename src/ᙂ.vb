@@ -1,5 +1,5 @@
 Module ᙂ
-    Public kh As String
+    Public kh As String = IO.Path.GetTempPath()
     Public ឨ As Integer
     Public jz As Boolean
     Public ᙀ As Boolean = True
