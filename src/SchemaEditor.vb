@@ -97,6 +97,8 @@ Partial Public Class ᡂ
     Private Sub ady(ByVal sender As Object, ByVal e As MouseEventArgs) Handles ᣡᙂ.MouseDown
         Me.ᙒᙂ.Visible = False
         If ᙂ.ᙀ Then
+            ' The text box holds the mouse from this press; it lets go so the dialog gets it.
+            ᣡᙂ.Capture = False
             Dim registerForm As New PDFConverter.frmRegister
             With registerForm
                 .curAppName = "PDF Converter"
