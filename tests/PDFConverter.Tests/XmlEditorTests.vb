@@ -1,0 +1,153 @@
+Imports System.Drawing
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports PDFConverter
+
+''' <summary>The XML editor control's jobs, run as its host runs them: a shown form holding it.</summary>
+Public Class XmlEditorTests
+    Implements IDisposable
+
+    Private Const Books As String = "<?xml version=""1.0""?>" & vbLf & "<Library>" & vbLf & "  <Book>" & vbLf &
+        "    <Title>Learning XML</Title>" & vbLf & "    <Author>Ray</Author>" & vbLf & "  </Book>" & vbLf &
+        "  <Book>" & vbLf & "    <Title>XML Schema</Title>" & vbLf & "    <Author>Walmsley</Author>" & vbLf & "  </Book>" & vbLf & "</Library>" & vbLf
+    Private Const BooksSchema As String = "<?xml version=""1.0""?>" & vbLf & "<xs:schema xmlns:xs=""http://www.w3.org/2001/XMLSchema"">" & vbLf &
+        "  <xs:element name=""Book"">" & vbLf & "    <xs:complexType>" & vbLf & "      <xs:sequence>" & vbLf &
+        "        <xs:element name=""Title"" type=""xs:string"" />" & vbLf & "        <xs:element name=""Author"" type=""xs:string"" />" & vbLf &
+        "      </xs:sequence>" & vbLf & "    </xs:complexType>" & vbLf & "  </xs:element>" & vbLf & "</xs:schema>" & vbLf
+
+    Private ReadOnly host As New Form With {.Width = 1000, .Height = 600}
+    Private ReadOnly editor As New ᡂ With {.Dock = DockStyle.Fill}
+
+    Public Sub New()
+        host.Controls.Add(editor)
+        host.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        host.Dispose()
+    End Sub
+
+    Private Sub Open(ByVal name As String, ByVal text As String)
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), name)
+        IO.File.WriteAllText(path, text)
+        editor.ᡖᙂ(path)
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub Raise(ByVal control As Control, ByVal handler As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, New Object() {e})
+    End Sub
+
+    Private Function SchemaNode(ByVal text As String) As TreeNode
+        Dim found As TreeNode = Nothing
+        Dim walk As Action(Of TreeNodeCollection) = Sub(nodes)
+                                                        For Each node As TreeNode In nodes
+                                                            If node.Text = text AndAlso found Is Nothing Then found = node
+                                                            walk(node.Nodes)
+                                                        Next
+                                                    End Sub
+        walk(editor.ᤅᙂ.Nodes)
+        Return found
+    End Function
+
+    <Fact>
+    Public Sub OpeningAnXmlFileFillsEveryView()
+        Open("books.xml", Books)
+        Assert.Contains("<Title>Learning XML</Title>", editor.ᣡᙂ.Text)
+        Assert.Equal(2, editor.ᤇᙂ.DataSet.Tables("Book").Rows.Count)
+        Assert.Same(editor.ᤇᙂ.DataSet, editor.azh.DataSource)
+        Assert.Equal("Schema:", editor.ᤅᙂ.Nodes(0).Text)
+        Assert.NotNull(SchemaNode("Author"))
+    End Sub
+
+    <Fact>
+    Public Sub EditedTextReachesTheDataTreeOnTheNextTab()
+        Open("books.xml", Books)
+        editor.ᤃᙂ.SelectedIndex = 1
+        editor.ᣡᙂ.Text = editor.ᣡᙂ.Text.Replace("<Author>Ray</Author>", "<Author>Erik Ray</Author>")
+        editor.ᣡᙂ.Modified = True
+        editor.ᤃᙂ.SelectedIndex = 2
+        Assert.Equal("Erik Ray", editor.ᤇᙂ.DataSet.Tables("Book").Rows(0)("Author"))
+    End Sub
+
+    <Fact>
+    Public Sub ValidatingABrokenFileListsTheErrorAndMarksItsLine()
+        Open("books.xml", Books)
+        editor.ᣡᙂ.Text = Books.Replace("</Author>" & vbLf & "  </Book>" & vbLf & "  <Book>", "</Writer>" & vbLf & "  </Book>" & vbLf & "  <Book>")
+        Assert.False(editor.ᢖᙂ(False))
+        Assert.Contains("Author", CStr(editor.ᥔ.Items(0)))
+        Assert.StartsWith("5|", CStr(editor.ᥔ.Tag))
+        Assert.Equal(4, editor.ᣡᙂ.GetLineFromCharIndex(editor.ᣡᙂ.SelectionStart))
+        Assert.Equal(Color.Red.ToArgb(), editor.ᣡᙂ.SelectionBackColor.ToArgb())
+    End Sub
+
+    <Fact>
+    Public Sub FindAndReplaceStateOutlivesTheDialog()
+        Dim dialog As New frmFind With {.Text = "Replace"}
+        dialog.Show()
+        dialog.cbxFind.Text = "Walmsley"
+        dialog.cbxReplace.Text = "P. Walmsley"
+        dialog.btnReplace.PerformClick()
+        Assert.True(dialog.Result)
+        Dim again As New frmFind With {.Text = "Find"}
+        again.Show()
+        Assert.Equal("Walmsley", again.cbxFind.Text)
+        Assert.Equal("P. Walmsley", again.cbxReplace.Text)
+        again.Close()
+
+        ' Find Next in the text does the replace the dialog asked for (the test does not reopen it).
+        ImagingVariables.FocusFind = False
+        Open("books.xml", Books)
+        editor.ᝀᙂ.PerformClick()
+        Assert.Contains("<Author>P. Walmsley</Author>", editor.ᣡᙂ.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ATreeEditIsWrittenToTheEditedNodeNotTheClickedOne()
+        Open("books.xml", Books)
+        editor.ᤃᙂ.SelectedIndex = 2
+        Dim book As TreeNode = editor.ᤇᙂ.DBtrVw.Nodes(0).Nodes(1)
+        Dim title As TreeNode = book.Nodes(0), author As TreeNode = book.Nodes(1)
+        Assert.True(editor.ᤇᙂ.StartNodeEdit(title))
+        editor.ᤇᙂ.TreeTextBox.Text = "XML in a Nutshell"
+        editor.ᤇᙂ.TreeTextBox.Modified = True
+        editor.ᤇᙂ.DBtrVw.SelectedNode = author
+        Raise(editor.ᤇᙂ.DBtrVw, "OnClick", EventArgs.Empty)
+        Assert.Equal("XML in a Nutshell", editor.ᤇᙂ.DataSet.Tables("Book").Rows(0)("Title"))
+        Assert.Equal("Ray", editor.ᤇᙂ.DataSet.Tables("Book").Rows(0)("Author"))
+        Assert.Equal("Ray", author.Text)
+    End Sub
+
+    <Fact>
+    Public Sub AddingAnElementFromTheAddMenuWritesItIntoTheSchema()
+        Open("books.xsd", BooksSchema)
+        editor.ᤅᙂ.SelectedNode = SchemaNode("Sequence")
+        Raise(editor.ᤅᙂ, "OnGotFocus", EventArgs.Empty)
+        editor.azq.PerformClick()
+        Assert.Matches("<xs:sequence>\s*<xs:element name=""New_Element"" />", editor.ᣡᙂ.Text)
+        Assert.NotNull(SchemaNode("New_Element"))
+    End Sub
+
+    <Fact>
+    Public Sub ChangingATypeInPropertiesRewritesTheSchemaText()
+        Open("books.xsd", BooksSchema)
+        editor.ᤅᙂ.SelectedNode = SchemaNode("Author")
+        Raise(editor.ᤅᙂ, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Dim properties As frmProperties = Application.OpenForms.OfType(Of frmProperties)().First()
+        properties.cbTypes.SelectedItem = "xs:date"
+        editor.ᤃᙂ.SelectedIndex = 1
+        Assert.Contains("<xs:element name=""Author"" type=""xs:date"" />", editor.ᣡᙂ.Text)
+        properties.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SavingWritesTheEditedText()
+        Open("books.xml", Books)
+        editor.ᣡᙂ.Text = Books.Replace("Ray", "Erik Ray")
+        Dim saved As String = IO.Path.Combine(IO.Path.GetTempPath(), "saved-books.xml")
+        editor.ᡛᙂ(saved)
+        Assert.Contains("<Author>Erik Ray</Author>", IO.File.ReadAllText(saved))
+    End Sub
+
+End Class
