@@ -187,9 +187,10 @@ Partial Public Class ᡂ
     Public Sub ᡊ(ByVal Message As String, Optional ByVal LineNumber As Integer = 0, Optional ByVal LinePosition As Integer = 0)
         Try
             Dim progress As System.Windows.Forms.ProgressBar = Me.ᣝᙂ
+            ' A collapsed panel reads 1 where the windowing system keeps every window at least 1 px high.
             ' The panel is resized only when collapsed, too short for the list plus a visible
             ' progress bar, or taller than the list while the bar is hidden.
-            If ᡄ.Height = 0 Or ( _
+            If ᡄ.Height <= 1 Or ( _
                 ( _
                     progress.Visible And ᡄ.Height < ᥔ.Height + progress.Height _
                 ) Or ( _
@@ -216,7 +217,7 @@ Partial Public Class ᡂ
     End Sub
     Public Sub ᡏᙂ()
         Try
-            If ᡄ.Height = 0 Then
+            If ᡄ.Height <= 1 Then
                 ᡄ.Height = ᣝᙂ.Height + 2
                 ᤄᙂ.Height = Me.Height - ᣝᙂ.Height - 2
                 Me.Height += 1 : Me.Height -= 1
@@ -231,7 +232,7 @@ Partial Public Class ᡂ
         Try
             ᣝᙂ.Visible = False
             ' If the panel is already collapsed, the list is left as it is.
-            If ᡄ.Height = 0 Then Exit Sub
+            If ᡄ.Height <= 1 Then Exit Sub
             ᡄ.Height = 0 : ᤄᙂ.Height = Me.Height
             Me.Height += 1 : Me.Height -= 1
             ᥔ.Items.Clear()
@@ -401,7 +402,7 @@ Partial Public Class ᡂ
             ' at the very start, Mid with 0 throws and the catch leaves plain "ASCII".
             With ᣡᙂ
                 'paste button
-                If Clipboard.GetDataObject().GetDataPresent(DataFormats.Text) Then
+                If Clipboard.ContainsText() Then
                     ᣂ.Image = ឤᙃ.StringImage(ឤᙃ.gifPaste)
                     ᣂ.Tag = "1"
                 Else

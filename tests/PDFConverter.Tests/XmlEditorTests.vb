@@ -74,9 +74,12 @@ Public Class XmlEditorTests
     <Fact>
     Public Sub ValidatingABrokenFileListsTheErrorAndMarksItsLine()
         Open("books.xml", Books)
+        Assert.True(editor.ᢖᙂ(False))
+        Application.DoEvents()
         editor.ᣡᙂ.Text = Books.Replace("</Author>" & vbLf & "  </Book>" & vbLf & "  <Book>", "</Writer>" & vbLf & "  </Book>" & vbLf & "  <Book>")
         Assert.False(editor.ᢖᙂ(False))
         Assert.Contains("Author", CStr(editor.ᥔ.Items(0)))
+        Assert.Equal(editor.ᥔ.Height, editor.ᡄ.Height)
         Assert.StartsWith("5|", CStr(editor.ᥔ.Tag))
         Assert.Equal(4, editor.ᣡᙂ.GetLineFromCharIndex(editor.ᣡᙂ.SelectionStart))
         Assert.Equal(Color.Red.ToArgb(), editor.ᣡᙂ.SelectionBackColor.ToArgb())
