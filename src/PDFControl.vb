@@ -9,6 +9,10 @@ Partial Public Class ᡂ
     Dim currentText As String = String.Empty
 
     Friend WithEvents ᤇᙂ As New PDFConverter.DBTreeView
+    ''' <summary>
+    ''' The font style helpers a host reads through the control; DBTreeView.FontValue does the work.
+    ''' </summary>
+    Public Shared Utils, FontHelper As PDFConverter.DBTreeView
 
     Private WithEvents textContextMenu As New ContextMenu
     Private WithEvents treeContextMenu As New ContextMenu
