@@ -8,7 +8,7 @@ Partial Public Class frmMain
     ' Utilized in Main File 
 
     '------------------------------ APPLICATION  EVENTS --------------------------------------------
-    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.FormClosing
         ' Event: Form/Application exit
         Try
             ' Saves options, layout, styles, connection and tag settings with SaveSetting, which
@@ -65,13 +65,13 @@ Partial Public Class frmMain
                 ' at it. The other panel gets the rest of the active form's width; with a width of
                 ' 1000 and a fixed width of 250, that is 750.
                 pnlLeft.Width = _PanelFixedWidth
-                pnlRight.Width = Form.ActiveForm.Width - _PanelFixedWidth
+                pnlRight.Width = Me.Width - _PanelFixedWidth
             ElseIf _PanelSizeMode = 2 Then
                 pnlRight.Width = _PanelFixedWidth
-                pnlLeft.Width = Form.ActiveForm.Width - _PanelFixedWidth
+                pnlLeft.Width = Me.Width - _PanelFixedWidth
             End If
-            SaveSetting("PDFConverter", "Positions", My.Resources.mOMaxHght, CStr(Form.ActiveForm.Height))
-            SaveSetting("PDFConverter", "Positions", My.Resources.mOMaxWdth, CStr(Form.ActiveForm.Width))
+            SaveSetting("PDFConverter", "Positions", My.Resources.mOMaxHght, CStr(Me.Height))
+            SaveSetting("PDFConverter", "Positions", My.Resources.mOMaxWdth, CStr(Me.Width))
             SaveSetting("PDFConverter", "Positions", "pnlLHeight", CStr(pnlLeft.Height))
             SaveSetting("PDFConverter", "Positions", "pnlLWidth", CStr(pnlLeft.Width))
             SaveSetting("PDFConverter", "Positions", "pnlRWidth", CStr(pnlRight.Width))
@@ -154,6 +154,7 @@ Partial Public Class frmMain
             SaveSetting("PDFConverter", "Options", "DGVAutoSizeColumnsMode", _DGVAutoSizeColumnsMode)
             SaveSetting("PDFConverter", "Options", "DGVAllowUserToResizeColumns", IIf(_DGVAllowUserToResizeColumns, "1", "0"))
             SaveSetting("PDFConverter", "Options", "DataGridAltBackColor", _DataGridAltBackColor)
+            SaveSetting("PDFConverter", "Options", "AlternateColors", IIf(_AlternateColors, "1", "0"))
             SaveSetting("PDFConverter", "Options", My.Resources.mShowv, IIf(_ShowV, "1", "0"))
 
             SaveSetting("PDFConverter", "Options", "fontName", fontName)
@@ -173,7 +174,7 @@ Partial Public Class frmMain
             SaveSetting("PDFConverter", "Options", "pdf_gridWidth", pdf_gridWidth)
             SaveSetting("PDFConverter", "Options", "pdf_gridColor", IIf(Mid(pdf_gridColor.Name, 1, 2) = "ff", Mid(pdf_gridColor.Name, 3), pdf_gridColor.Name))
             SaveSetting("PDFConverter", "Options", "pdf_FirstRowIsHeaders", IIf(pdf_FirstRowIsHeaders = True, "1", "0"))
-            SaveSetting("PDFConverter", "Options", "pdf_HeadersOnEachPage", IIf(pdf_FirstRowIsHeaders = True, "1", "0"))
+            SaveSetting("PDFConverter", "Options", "pdf_HeadersOnEachPage", IIf(pdf_HeadersOnEachPage = True, "1", "0"))
             SaveSetting("PDFConverter", "Options", "HeadersFontName", HeadersFontName)
             SaveSetting("PDFConverter", "Options", "pdf_HeadersTextColor", IIf(Mid(pdf_HeadersTextColor.Name, 1, 2) = "ff", Mid(pdf_HeadersTextColor.Name, 3), pdf_HeadersTextColor.Name))
             SaveSetting("PDFConverter", "Options", "pdf_Title", pdf_Title)
@@ -201,10 +202,10 @@ Partial Public Class frmMain
             ' next remaining match. A file that cannot be deleted would be returned again and
             ' again, so a failure ends the loop and leaves the rest of the files in place.
             Do
-                myFile = Dir(_ApplPath & "temp*.*", FileAttribute.Normal)
+                myFile = Dir(g_strTempDirectory & "temp*.*", FileAttribute.Normal)
                 If myFile <> "" Then
                     Try
-                        Kill(_ApplPath & myFile)
+                        Kill(g_strTempDirectory & myFile)
                     Catch ex As Exception
                         Exit Do
                     End Try

@@ -1,0 +1,19 @@
+' TEMPORARY (start branch only): the members of dialogs that frmMain uses, copied from their own
+' .vb files, until those files compile in the forms branch. Delete each part when its form's
+' own file is in the build.
+Partial Class frmFilter
+    Public Title, tableName, strCondition, ColumnName As String
+    Public tblGrid, tbl, tblXtra As New DataTable
+    Public Filtered, bBtrDGV As Boolean
+End Class
+Public Class frmOptions : Inherits Form
+End Class
+Public Class frmScenario : Inherits Form
+    Public frmReturn As Boolean = True
+End Class
+Partial Class DataGridViewPrintPreview
+    Public Sub New(ByVal pr As Object, ByVal dg As DataGridView)
+        MyBase.New()
+    End Sub
+    Public Document As Printing.PrintDocument
+End Class
