@@ -213,8 +213,9 @@ Partial Public Class ᡂ
                     Exit Sub
                 End Try
                 If selectedObject IsNot Nothing Then
-                    ' Reuses the open properties window. If that access throws, a new window is
-                    ' created and given the object.
+                    ' Reuses the open properties window; a closed one is replaced. If that access
+                    ' throws, a new window is created and given the object.
+                    If ឥᙃ.IsDisposed Then ឥᙃ = New PDFConverter.frmProperties
                     Try
                         ឥᙃ.PrprtGrid.SelectedObject = selectedObject
                     Catch ex As Exception

@@ -142,6 +142,10 @@ Public Class XmlEditorTests
         editor.ᤃᙂ.SelectedIndex = 1
         Assert.Contains("<xs:element name=""Author"" type=""xs:date"" />", editor.ᣡᙂ.Text)
         properties.Close()
+        ' A closed properties window opens again on the next Enter.
+        Raise(editor.ᤅᙂ, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Assert.Single(Application.OpenForms.OfType(Of frmProperties)())
+        Application.OpenForms.OfType(Of frmProperties)().First().Close()
     End Sub
 
     <Fact>
