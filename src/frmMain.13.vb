@@ -62,7 +62,7 @@ Partial Public Class frmMain
             '------------ Save current main frame positions on screen ------------------
             If _PanelSizeMode = 1 Then
                 ' Mode 1 keeps the left panel at the fixed width and mode 2 keeps the right panel
-                ' at it. The other panel gets the rest of the active form's width; with a width of
+                ' at it. The other panel gets the rest of the form's width; with a width of
                 ' 1000 and a fixed width of 250, that is 750.
                 pnlLeft.Width = _PanelFixedWidth
                 pnlRight.Width = Me.Width - _PanelFixedWidth
