@@ -11,37 +11,10 @@ Partial Class DBTreeView
         Return XmlViewControl.Utils.FontValue(FontName)
     End Function
 End Class
-Partial Class frmNewView
-    Public frmReturn As Boolean
-    Public NewViewName As String
-End Class
-Partial Class frmNewTable
-    Public frmReturn As Boolean
-    Public NewTableScript As String
-End Class
-Partial Class frmSecureCode
-    Public curAppName, frmNumber As String
-End Class
-Partial Class frmRegister
-    Public curAppName, frmNumber As String
-    Public frmHeight As Integer
-End Class
-Partial Class frmPrint
-    Public bTitle, bBlackWhite As Boolean
-    Public Result As Integer
-    Public Title As String
-End Class
-Public Class frmMicros : Inherits Form
-End Class
 Public Class frmOptions : Inherits Form
-End Class
-Public Class frmXlsConvertMode : Inherits Form
 End Class
 Public Class frmScenario : Inherits Form
     Public frmReturn As Boolean = True
-End Class
-Public Class frmOpenDB : Inherits Form
-    Public ReturnCode As Boolean = False
 End Class
 Partial Class DataGridViewPrintPreview
     Public Sub New(ByVal pr As Object, ByVal dg As DataGridView)
@@ -49,20 +22,3 @@ Partial Class DataGridViewPrintPreview
     End Sub
     Public Document As Printing.PrintDocument
 End Class
-Namespace Scripting
-    Public Enum DriveTypeConst
-        UnknownType
-        Removable
-        Fixed
-    End Enum
-    Public Class FileSystemObject
-        Public ReadOnly Drives As New Dictionary(Of String, Drive)(StringComparer.OrdinalIgnoreCase)
-    End Class
-    Public Class Drive
-        Public DriveLetter As String
-        Public IsReady As Boolean
-        Public DriveType As DriveTypeConst
-        Public TotalSize As Long
-        Public SerialNumber As Integer
-    End Class
-End Namespace

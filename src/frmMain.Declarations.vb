@@ -194,11 +194,6 @@ Partial Public Class frmMain
         If ds.Tables.Contains(_selectedTableName) Then DataGrid1.SetDataBinding(ds, _selectedTableName)
     End Sub
 
-    ' MINIMAL, to be replaced by the pdf helper's PDF writer, which writes the grid to txbxOut.Text.
-    Private Sub mg_PDFSaveCMD()
-        MessageBox.Show("The PDF writer is not in this build yet.", "Save PDF")
-    End Sub
-
     ''' <summary>The one licence check, run at start: with no valid installation key the program runs unregistered.</summary>
     Private Sub CheckLicence()
         blnNotRegistered = Not (LicenseData.InstallKey <> "" AndAlso IsInstallationValid())
