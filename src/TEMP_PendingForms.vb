@@ -11,11 +11,6 @@ Partial Class DBTreeView
         Return XmlViewControl.Utils.FontValue(FontName)
     End Function
 End Class
-Public Class frmOptions : Inherits Form
-End Class
-Public Class frmScenario : Inherits Form
-    Public frmReturn As Boolean = True
-End Class
 Partial Class DataGridViewPrintPreview
     Public Sub New(ByVal pr As Object, ByVal dg As DataGridView)
         MyBase.New()

@@ -54,7 +54,7 @@ Partial Public Class frmMain
             ' to a new name, and a load that reads the old name will no longer find it.
             SaveSetting("PDFConverter", "Options", My.Resources.mOptsTblGrpDbg, IIf(_GroupTbl, "1", "0"))
             SaveSetting("PDFConverter", "Options", "OfficeWord", IIf(_UseMsWord, "1", "0"))
-            SaveSetting("PDFConverter", "Options", "FastXls", IIf(_FastXLS, "1", "0"))
+            SaveSetting("PDFConverter", "Options", "FastXls", IIf(fastMode, "1", "0"))
             SaveSetting("PDFConverter", "Options", "UTF8", IIf(_UseUTF8, "1", "0"))
             SaveSetting("PDFConverter", "Options", "WordWdth", _LineWidth)
             '---------------------------------------------------------------------------
@@ -80,7 +80,7 @@ Partial Public Class frmMain
             SaveSetting("PDFConverter", "Positions", "WindState", CStr(iFromState))
             SaveSetting("PDFConverter", "Positions", "WindTop", CStr(Me.Top))
             SaveSetting("PDFConverter", "Positions", "WindLeft", CStr(Me.Left))
-            SaveSetting("PDFConverter", "Positions", "XlsConvertMode", IIf(_XlsConvertMode, "1", "0"))
+            SaveSetting("PDFConverter", "Positions", "XlsConvertMode", IIf(showDialogOnXlsConvert, "1", "0"))
             '---------------------------------------------------------------------------
 
             '------------------- Save Preferred XSL Setup Options ----------------------
@@ -115,15 +115,15 @@ Partial Public Class frmMain
             '---------------------------------------------------------------------------
 
             '------------------- Save Connect to DB Options ----------------------
-            SaveSetting("PDFConverter", "ConnectDB", "dbType", CStr(_dbType))
-            SaveSetting("PDFConverter", "ConnectDB", "db_UserName", _dbUsrName)
-            SaveSetting("PDFConverter", "ConnectDB", "db_Password", _dbPwd)
-            SaveSetting("PDFConverter", "ConnectDB", "db_ConnStr", _dbConStr)
-            SaveSetting("PDFConverter", "ConnectDB", "db_InitCtlg", _dbInitCat)
-            SaveSetting("PDFConverter", "ConnectDB", "db_ODBCidx", CStr(_dbODBCidx))
-            SaveSetting("PDFConverter", "ConnectDB", "db_SQLstr", _dbSQLstr)
-            SaveSetting("PDFConverter", "ConnectDB", "db_ExtProps", _dbExtProps)
-            SaveSetting("PDFConverter", "ConnectDB", "dbSaveInfo", IIf(_dbSaveInfo, "1", "0"))
+            SaveSetting("PDFConverter", "ConnectDB", "dbType", CStr(DatabaseType))
+            SaveSetting("PDFConverter", "ConnectDB", "db_UserName", LastUsername)
+            SaveSetting("PDFConverter", "ConnectDB", "db_Password", LastPassword)
+            SaveSetting("PDFConverter", "ConnectDB", "db_ConnStr", LastConnectionString)
+            SaveSetting("PDFConverter", "ConnectDB", "db_InitCtlg", LastInitialCatalog)
+            SaveSetting("PDFConverter", "ConnectDB", "db_ODBCidx", CStr(LastSelectedTable))
+            SaveSetting("PDFConverter", "ConnectDB", "db_SQLstr", LastStrProperties)
+            SaveSetting("PDFConverter", "ConnectDB", "db_ExtProps", LastExtProperties)
+            SaveSetting("PDFConverter", "ConnectDB", "dbSaveInfo", IIf(SaveConn, "1", "0"))
             '---------------------------------------------------------------------------
 
             '------------------- Save User XML Tags Options ----------------------------

@@ -90,7 +90,7 @@ Partial Public Class frmMain
                     strConnect = "Provider=Microsoft.JET.OLEDB.4.0;Data Source = " & strFileName
                 ElseIf strTempExt = "XLS" Then
                     iFileNumber = 2 'This is Excel
-                    If bFastConvertMode Then
+                    If showDialogOnXlsConvert Then
                         ShowProgress(0, "Open " & m_DataSourceName)
                         frmConvMode = New frmXlsConvertMode
                         frmConvMode.ShowDialog()
@@ -100,7 +100,7 @@ Partial Public Class frmMain
                     End If
                     ' Only this branch reads the workbook directly. Otherwise it is converted and
                     ' the temporary database is opened instead.
-                    If bOLEDBPassed Then
+                    If fastMode Then
                         strConnect = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strFileName & _
                             ";Extended Properties=" & IIf(bNoHdrXLS, """Excel 8.0;""", """Excel 8.0;hdr=no""")
                     Else
@@ -163,7 +163,7 @@ Partial Public Class frmMain
                 ShowProgress(60, "Define names of Excel spreadsheets")
                 ' The sheet list is needed only when the workbook is read through OLE DB.
                 ' Converted sources are filtered by nothing.
-                If iFileNumber = 2 And bOLEDBPassed Then
+                If iFileNumber = 2 And fastMode Then
                     m_XlsSheets = SheetsList()
                 End If
                 Me.Refresh()
@@ -219,7 +219,7 @@ Partial Public Class frmMain
 
                     'Check if at least 1 xls spreadsheet from iSheets is check in list
                     pos = 0
-                    If iFileNumber = 2 And bOLEDBPassed Then
+                    If iFileNumber = 2 And fastMode Then
                         ' With a sheet list, a table is shown only if its name matches one of the
                         ' m_XlsSheets entries in sSheets_ once the surrounding quotes and trailing
                         ' "$" are removed, e.g. "'My Sheet$'" becomes "My Sheet".

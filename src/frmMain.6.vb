@@ -63,10 +63,10 @@ Partial Public Class frmMain
             For k = 0 To i - 1
                 Dim sQuery As String
                 If FileIni.iMode Then
-                    FileIni.strTable = kp(k)
+                    strTableName = kp(k)
                 End If
 
-                sQuery = "SELECT * FROM " & IIf(FileIni.Provider <> 5 And FileIni.Provider <> 7, "[", "") & FileIni.strTable & IIf(FileIni.Provider <> 5 And FileIni.Provider <> 7, "]", "")
+                sQuery = "SELECT * FROM " & IIf(FileIni.Provider <> 5 And FileIni.Provider <> 7, "[", "") & strTableName & IIf(FileIni.Provider <> 5 And FileIni.Provider <> 7, "]", "")
                 Dim cnData As New OleDbConnection(FileIni.strConn)
                 Dim cmd As New OleDbCommand(sQuery, cnData)
                 Dim dr As OleDbDataReader
@@ -81,9 +81,9 @@ Partial Public Class frmMain
                 ' The table name is passed through XmlConvert.EncodeName, so "Order Details"
                 ' becomes "Order_x0020_Details". The .table element wraps one or more row
                 ' elements.
-                sFile = "<!ELEMENT  " & XmlConvert.EncodeName(FileIni.strTable) & ".table (" & XmlConvert.EncodeName(FileIni.strTable) & ")+ > " & vbNewLine
+                sFile = "<!ELEMENT  " & XmlConvert.EncodeName(strTableName) & ".table (" & XmlConvert.EncodeName(strTableName) & ")+ > " & vbNewLine
 
-                sFile = sFile & "<!ELEMENT  " & XmlConvert.EncodeName(FileIni.strTable) & "  ("
+                sFile = sFile & "<!ELEMENT  " & XmlConvert.EncodeName(strTableName) & "  ("
 
 
                 For Each iRow In tbl.Rows
@@ -177,7 +177,7 @@ Partial Public Class frmMain
                     ' The encoded table name is replaced everywhere in the module, not only in the
                     ' table elements. For example, "Sheet1$" encodes to "Sheet1_x0024_" and is
                     ' written as "Sheet1".
-                    sFile = Replace(sFile, XmlConvert.EncodeName(FileIni.strTable), XmlConvert.EncodeName(Replace(Replace(FileIni.strTable, "$", ""), "'", "")))
+                    sFile = Replace(sFile, XmlConvert.EncodeName(strTableName), XmlConvert.EncodeName(Replace(Replace(strTableName, "$", ""), "'", "")))
                 End If
 
                 strDtd = strDtd + sFile
@@ -294,26 +294,26 @@ Partial Public Class frmMain
 
             Dim llVfp As String
             ' SchePath is joined directly to the file name, so it must end with a path separator.
-            llVfp = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & FileIni.SchePath & "TableSet.mdb"
+            llVfp = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strPgPath & "TableSet.mdb"
 
             Dim ac As New OleDbConnection(llVfp)
             Dim sSQL As String
             sSQL = "Select * from Sets"
 
             If FileIni.iGetOrCreate Then
-                Dim fl As New FileInfo(FileIni.SchePath & "TableSet.mdb")
+                Dim fl As New FileInfo(strPgPath & "TableSet.mdb")
 
                 If Not fl.Exists Then
                     ' A missing settings database is made by copying AccessXML.dll to
                     ' TableSet.mdb. The copy is then opened through Jet, so that file has to be a
                     ' Jet database.
-                    Dim flSou As New FileInfo(FileIni.SchePath & "AccessXML.dll")
+                    Dim flSou As New FileInfo(strPgPath & "AccessXML.dll")
                     If Not flSou.Exists Then
                         MessageBox.Show("The 'AccessXML.dll' library does not exist!", "PDF Converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Exit Sub
                     End If
 
-                    flSou.CopyTo(FileIni.SchePath & "TableSet.mdb", True)
+                    flSou.CopyTo(strPgPath & "TableSet.mdb", True)
 
                 End If
 
@@ -399,12 +399,12 @@ Partial Public Class frmMain
                 Dim sQuery As String
 
                 If FileIni.iMode Then
-                    FileIni.strTable = kp(k)
+                    strTableName = kp(k)
                 End If
 
                 ' Only providers 5 and 7 get the table name without square brackets. Every other
                 ' provider gets it bracketed, so names with spaces or symbols still parse.
-                sQuery = "SELECT * FROM " & IIf(FileIni.Provider <> 5 And FileIni.Provider <> 7, "[", "") & FileIni.strTable & IIf(FileIni.Provider <> 5 And FileIni.Provider <> 7, "]", "")
+                sQuery = "SELECT * FROM " & IIf(FileIni.Provider <> 5 And FileIni.Provider <> 7, "[", "") & strTableName & IIf(FileIni.Provider <> 5 And FileIni.Provider <> 7, "]", "")
                 Dim cnData As New OleDbConnection(FileIni.strConn)
                 Dim booHas As Boolean = True
 
@@ -439,7 +439,7 @@ Partial Public Class frmMain
                             ' Single quotes in the table name are stored and looked up as double
                             ' quotes. The same replacement appears in every query on Sets and must
                             ' stay identical or saved settings will not be found.
-                            cmdD.Parameters.AddWithValue("tableName", Replace(FileIni.strTable, "'", """"))
+                            cmdD.Parameters.AddWithValue("tableName", Replace(strTableName, "'", """"))
 
                             cmdD.CommandType = CommandType.Text
                             .SelectCommand = cmdD
@@ -472,7 +472,7 @@ Partial Public Class frmMain
                             sSQL = "Insert into TempSet Select ColumnName, Type, Constant, Virtual, Translate_, LookUpKey, Query from Sets where fileName=? and tableName=?"
                             Dim cmd1 As New OleDbCommand(sSQL, ac)
                             cmd1.Parameters.AddWithValue("fileName", FileIni.strCurr & "")
-                            cmd1.Parameters.AddWithValue("tableName", Replace(FileIni.strTable, "'", """"))
+                            cmd1.Parameters.AddWithValue("tableName", Replace(strTableName, "'", """"))
                             cmd1.ExecuteNonQuery()
                             cmd1.Cancel()
                         Catch ex As Exception
@@ -569,7 +569,7 @@ Partial Public Class frmMain
                             sSQL = "Select * from Sets where fileName=? and tableName=?"
                             Dim cmdD As New OleDbCommand(sSQL, ac)
                             cmdD.Parameters.AddWithValue("fileName", FileIni.strCurr & "")
-                            cmdD.Parameters.AddWithValue("tableName", Replace(FileIni.strTable, "'", """"))
+                            cmdD.Parameters.AddWithValue("tableName", Replace(strTableName, "'", """"))
 
                             cmdD.CommandType = CommandType.Text
                             .SelectCommand = cmdD
@@ -724,7 +724,7 @@ Partial Public Class frmMain
                 If FileIni.Provider = 2 Then
                     ' Same renaming as in the DTD module: $ and ' are removed from the encoded
                     ' table name throughout the schema text.
-                    iXl1 = Replace(iXl1, XmlConvert.EncodeName(FileIni.strTable), XmlConvert.EncodeName(Replace(Replace(FileIni.strTable, "$", ""), "'", "")))
+                    iXl1 = Replace(iXl1, XmlConvert.EncodeName(strTableName), XmlConvert.EncodeName(Replace(Replace(strTableName, "$", ""), "'", "")))
                 End If
 
                 strTransXSchema = strTransXSchema & iXl1

@@ -359,7 +359,7 @@ Partial Public Class frmMain
                             OraCommand = New OleDbCommand(strSQL, OraConnection)
                             OraCommand.CommandType = CommandType.Text
                             OraCommand.Parameters.AddWithValue("?", gstrTableName)
-                            OraCommand.Parameters.AddWithValue("?", gstrUSER)
+                            OraCommand.Parameters.AddWithValue("?", LastUsername)
                             .SelectCommand = OraCommand
                             .Fill(EquipResDS)
                             .Dispose()
@@ -485,7 +485,7 @@ Partial Public Class frmMain
                             OraCommand = New OleDbCommand(strSQL, OraConnection)
                             OraCommand.CommandType = CommandType.Text
                             OraCommand.Parameters.AddWithValue("?", gstrTableName)
-                            OraCommand.Parameters.AddWithValue("?", gstrUSER)
+                            OraCommand.Parameters.AddWithValue("?", LastUsername)
                             .SelectCommand = OraCommand
                             .Fill(EquipResDS)
                             .Dispose()

@@ -6,13 +6,17 @@ Partial Public Class frmMain
 
     ' Options, read at start and saved on close under the same keys.
     Friend _RidDBTagsIfOrphan As Boolean
-    Private _Advrt, _AllowAllTagsFromXSL, _AllowHdr As Boolean
-    Private _Delimited, _EncodeLowBit, _FastXLS, _GroupTbl, _IncludeMultiTablesOnFly, _MppngMthdEPdf As Boolean
+    Private _Advrt, _AllowAllTagsFromXSL As Boolean
+    Friend _AllowHdr As Boolean
+    Private _EncodeLowBit, _GroupTbl, _MppngMthdEPdf As Boolean
+    Friend _IncludeMultiTablesOnFly As Boolean
+    Friend _Delimited As Boolean
     Private _ReplaceChrMnemCode, _Scenario, _SetTransX, _ShowV, _SkipEmptyTags, _StopFromDisp As Boolean
-    Private _UseMsWord, _UseUTF8, _XlsConvertMode, _dbSaveInfo As Boolean
-    Private _DBWritingMethod, _DateTimeFormat, _MappingMethod, _PanelFixedWidth, _PanelSizeMode, _dbODBCidx As Integer
-    Private _dbType As Integer
-    Private _DelimitedChar As String = ""
+    Private _UseUTF8 As Boolean
+    Friend _UseMsWord As Boolean
+    Private _DBWritingMethod, _MappingMethod, _PanelFixedWidth, _PanelSizeMode As Integer
+    Friend _DateTimeFormat As Integer
+    Friend _DelimitedChar As String = ""
     Private _EditFont As String = "Courier New"
     Private _EditSize As String = "10"
     Private _EditStyle As String = "Regular"
@@ -54,13 +58,7 @@ Partial Public Class frmMain
     Friend _XML_Record_id As String = ""
     Friend _XML_Table As String = "table"
     Friend _XML_Table_id As String = ""
-    Private _dbConStr As String = ""
-    Private _dbExtProps As String = ""
-    Private _dbInitCat As String = ""
-    Private _dbPwd As String = ""
-    Private _dbSQLstr As String = ""
-    Private _dbUsrName As String = ""
-    Private _LineWidth As Integer = 80
+    Friend _LineWidth As Integer = 80
     Private DIO_out As Integer
 
     ' Folders: the temporary folder (converted sources, TEMP_XLS.mdb) and the XSL output folder.
@@ -69,9 +67,9 @@ Partial Public Class frmMain
     Private libPath As String = g_strTempDirectory
 
     ' The opened source.
-    Private strFileName, strConnect, strDbTitle, strTblName, strTblnQry, strDatabase As String
+    Private strConnect, strDbTitle, strTblName, strTblnQry, strDatabase As String
     Private iFileNumber, iFilterIndexIn As Integer
-    Private bNew, bFastConvertMode, bOLEDBPassed, bNoHdrXLS, bExIgnoreHdr, bFieldNamesChanged, bTableExists As Boolean
+    Private bNew, bNoHdrXLS, bExIgnoreHdr, bFieldNamesChanged, bTableExists As Boolean
     Private SheetNames() As String
     Private TableName, ODBCTableName As String
     Private g_connection, g_SelectedTable As String
@@ -91,9 +89,8 @@ Partial Public Class frmMain
     End Property
 
     ' The open database: frmOpenDB's choice, the tree's database objects.
-    Private ServerName, Password, DBName, ExtProp As String
-    Private SourceType, nTables As Integer
-    Private gstrTableName, gstrConnectionString, gstrUSER As String
+    Private nTables As Integer
+    Private gstrTableName, gstrConnectionString As String
     Private gstrView(), gstrPack(), gstrTgger(), _scpt_txt() As String
     Private glngDatabase, glngUseSqlFlg, _tdb_id, DirePozitio As Integer
     Private _sdb_nam As String = ""
@@ -122,14 +119,6 @@ Partial Public Class frmMain
     Friend exitAll As Boolean
     Private blnNotRegistered As Boolean = True
 
-    ''' <summary>The data-source settings the DTD and TransX builders read.</summary>
-    Private Class SourceIni
-        Public iMode, iGetOrCreate As Boolean
-        Public strTable, strConn, strCurr As String
-        Public Provider As Integer
-        Public SchePath As String
-    End Class
-    Private FileIni As New SourceIni With {.SchePath = g_strTempDirectory}
 
     ''' <summary>Fits the saved window to this screen and sets the split that frmMain_Resize keeps.</summary>
     Private Sub AdjstScr()
@@ -240,4 +229,13 @@ Module GridOptions
     Public _DGVAllowUserToResizeColumns, _DGVAllowUserToResizeRows, _DGVRowsWrapMode, _AlternateColors As Boolean
     Public sFrmFontName As String = "Arial", sFrmFontStyle As String = "Regular"
     Public iFrmFontSize As Single = 9
+End Module
+
+''' <summary>The source the DTD, TransX and scenario builders work on: its connection, its kind (5 and 7 take
+''' table names without brackets), the table list mode, and whether the scenario reads the table through the
+''' connection rather than from the grid.</summary>
+Module FileIni
+    Public iMode, iGetOrCreate, g_blnScSqlConn As Boolean
+    Public strConn As String = "", strCurr As String = ""
+    Public Provider As Integer
 End Module

@@ -24,19 +24,19 @@ Public Class frmOptions
 #Region "Catches"
     Private Sub frmOptions_Load(ByVal sender As System.Object, _
                                 ByVal e As System.EventArgs) Handles MyBase.Load
-        txbxWordWdth.Text = CStr(AppSettings.wordWdth)
-        txbxDelimit.Text = AppSettings.CSVdelimiter
+        txbxWordWdth.Text = CStr(frmMain._LineWidth)
+        txbxDelimit.Text = frmMain._DelimitedChar
         ' Valid values are -1 to 4. Anything else throws.
-        cbxDateTime.SelectedIndex = AppSettings.DateDisplayIndex
-        chbDelimit.Checked = AppSettings.DelimitedSource
+        cbxDateTime.SelectedIndex = frmMain._DateTimeFormat
+        chbDelimit.Checked = frmMain._Delimited
         ' Set directly because CheckedChanged does not fire when the stored value equals the
         ' current state.
         txbxDelimit.Enabled = chbDelimit.Checked
-        chbAllowHdr.Checked = AppSettings.AllowHdr
-        chbxOffice.Checked = AppSettings.UseDOCAutomation
-        rbFastXls1.Checked = AppSettings.FastXLSConvert
-        rbFastXls2.Checked = Not AppSettings.FastXLSConvert
-        If AppSettings.FastXLSConvert Then
+        chbAllowHdr.Checked = frmMain._AllowHdr
+        chbxOffice.Checked = frmMain._UseMsWord
+        rbFastXls1.Checked = fastMode
+        rbFastXls2.Checked = Not fastMode
+        If fastMode Then
             TextBox1.Text = msgFast
         Else : TextBox1.Text = msgDetail
         End If
@@ -46,12 +46,12 @@ Public Class frmOptions
         ' Any exception in this block is swallowed, so the remaining settings are skipped and the
         ' dialog stays open.
         Try
-            ' The main view follows AppSettings.hideHdr, which no control on this form sets. It is
+            ' The main view follows the multiple-tables option, which no control on this form sets. It is
             ' applied before the new choices below are saved.
-            frmMain.tvwData.CheckBoxes = AppSettings.hideHdr
-            frmMain.DataGridView1.Visible = Not AppSettings.hideHdr
-            frmMain.BindingNavigator1.Visible = Not AppSettings.hideHdr
-            If AppSettings.hideHdr = True Then
+            frmMain.tvwData.CheckBoxes = frmMain._IncludeMultiTablesOnFly
+            frmMain.DataGridView1.Visible = Not frmMain._IncludeMultiTablesOnFly
+            frmMain.BindingNavigator1.Visible = Not frmMain._IncludeMultiTablesOnFly
+            If frmMain._IncludeMultiTablesOnFly = True Then
                 frmMain.DataGrid1.Dock = DockStyle.Fill
                 frmMain.DataGridView1.Dock = DockStyle.None
             Else
@@ -64,13 +64,13 @@ Public Class frmOptions
                 frmMain.tvwData.Nodes.Item(0).Expand()
             Catch xe As Exception
             End Try
-            AppSettings.AllowHdr = chbAllowHdr.Checked
-            AppSettings.UseDOCAutomation = chbxOffice.Checked
-            AppSettings.FastXLSConvert = rbFastXls1.Checked
-            AppSettings.DelimitedSource = chbDelimit.Checked
+            frmMain._AllowHdr = chbAllowHdr.Checked
+            frmMain._UseMsWord = chbxOffice.Checked
+            fastMode = rbFastXls1.Checked
+            frmMain._Delimited = chbDelimit.Checked
             ' The stored value is a position in cbxDateTime's list. Reordering its items changes
             ' what saved values mean.
-            AppSettings.DateDisplayIndex = cbxDateTime.SelectedIndex
+            frmMain._DateTimeFormat = cbxDateTime.SelectedIndex
             Me.Close()
         Catch ex As Exception
         End Try
@@ -96,12 +96,12 @@ Public Class frmOptions
         Try
             ' Accepts 10 to 255 inclusive. "300" or "abc" restores the stored width.
             If CInt(txbxWordWdth.Text) > 255 Or CInt(txbxWordWdth.Text) < 10 Then
-                txbxWordWdth.Text = CStr(AppSettings.wordWdth)
+                txbxWordWdth.Text = CStr(frmMain._LineWidth)
             Else
-                AppSettings.wordWdth = CInt(txbxWordWdth.Text)
+                frmMain._LineWidth = CInt(txbxWordWdth.Text)
             End If
         Catch ex As Exception
-            txbxWordWdth.Text = CStr(AppSettings.wordWdth)
+            txbxWordWdth.Text = CStr(frmMain._LineWidth)
         End Try
     End Sub
 
@@ -121,11 +121,11 @@ Public Class frmOptions
         Try
             ' Surrounding spaces are removed. A blank entry restores the stored delimiter.
             If Trim(txbxDelimit.Text) = String.Empty Then
-                txbxDelimit.Text = AppSettings.CSVdelimiter
-            Else : AppSettings.CSVdelimiter = Trim(txbxDelimit.Text)
+                txbxDelimit.Text = frmMain._DelimitedChar
+            Else : frmMain._DelimitedChar = Trim(txbxDelimit.Text)
             End If
         Catch ex As Exception
-            txbxDelimit.Text = AppSettings.CSVdelimiter
+            txbxDelimit.Text = frmMain._DelimitedChar
         End Try
     End Sub
 

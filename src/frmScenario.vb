@@ -11,7 +11,7 @@ Public Class frmScenario
     ''' Built when the form is created, so g_sqlTableName and g_intScConnType must already be set.
     ''' Connection types 5 and 7 get the table name without square brackets.
     ''' </summary>
-    Public conSQLStr As String = "SELECT * FROM " + IIf(g_intScConnType <> 5 And g_intScConnType <> 7, "[", "") + g_sqlTableName + IIf(g_intScConnType <> 5 And g_intScConnType <> 7, "]", "")
+    Public conSQLStr As String = "SELECT * FROM " + IIf(FileIni.Provider <> 5 And FileIni.Provider <> 7, "[", "") + strTableName + IIf(FileIni.Provider <> 5 And FileIni.Provider <> 7, "]", "")
 
     Private dsTableSet As New DataSet
     Private adpTable As New OleDb.OleDbDataAdapter
@@ -19,7 +19,7 @@ Public Class frmScenario
     ''' <summary>
     ''' g_apppath is concatenated directly with the file name, so it must end with a path separator.
     ''' </summary>
-    Private scConSTR As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & g_apppath & "TableSet.mdb"
+    Private scConSTR As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strPgPath & "TableSet.mdb"
     Private scConnection As New OleDb.OleDbConnection(scConSTR)
 
     ''' <summary>
@@ -39,8 +39,8 @@ Public Class frmScenario
     ''' Nothing into an empty string.
     ''' </summary>
     Private Sub AddScenarioKeys(ByVal cmd As OleDb.OleDbCommand)
-        cmd.Parameters.AddWithValue("@fileName", g_xmlName & "")
-        cmd.Parameters.AddWithValue("@tableName", Replace(g_sqlTableName, "'", """") & "")
+        cmd.Parameters.AddWithValue("@fileName", strFileName & "")
+        cmd.Parameters.AddWithValue("@tableName", Replace(strTableName, "'", """") & "")
     End Sub
 
     Private Sub Fill_frmScenario()
@@ -49,17 +49,17 @@ Public Class frmScenario
             '********** Create schema or run SQL statement
             SQLstr = "Select * from ScnrSets"
 
-            Dim file As New System.IO.FileInfo(g_apppath & "TableSet.mdb")
+            Dim file As New System.IO.FileInfo(strPgPath & "TableSet.mdb")
 
             ' A missing TableSet.mdb is created by copying AccessXML.dll. If neither file exists,
             ' the dialog stays open with no data.
             If Not file.Exists Then
-                Dim fileLibr As New System.IO.FileInfo(g_apppath & "AccessXML.dll")
+                Dim fileLibr As New System.IO.FileInfo(strPgPath & "AccessXML.dll")
                 If Not fileLibr.Exists Then
                     MessageBox.Show("The 'AccessXML.dll' library does not exist!", "PDF Converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Return
                 Else
-                    fileLibr.CopyTo(g_apppath & "TableSet.mdb", True)
+                    fileLibr.CopyTo(strPgPath & "TableSet.mdb", True)
                 End If
             End If
 
@@ -92,7 +92,7 @@ Public Class frmScenario
 
 
             '********** Create schema table
-            Dim tableSetConnection As New System.Data.OleDb.OleDbConnection(g_appcon)
+            Dim tableSetConnection As New System.Data.OleDb.OleDbConnection(FileIni.strConn)
             Dim IsScnrSetExist As Boolean = True
             Dim tableSetCommand2 As System.Data.OleDb.OleDbCommand
             Dim dbReader As OleDbDataReader
@@ -221,7 +221,7 @@ Public Class frmScenario
                 .ParentRowsBackColor = Color.Lavender
                 .ParentRowsForeColor = Color.SlateBlue
                 '********* Display the selected table
-                .CaptionText = "Scenario for table:" & g_sqlTableName
+                .CaptionText = "Scenario for table:" & strTableName
 
                 '********* Remove styles
                 .TableStyles.Clear()

@@ -11,12 +11,13 @@ Module gbl
     Public DatabaseType As Integer
     ''' <summary>Keep the connection details between openings of frmOpenDB.</summary>
     Public SaveConn As Boolean
-    Public LastUsername, LastPassword, LastConnectionString, LastInitialCatalog, LastStrProperties, LastExtProperties, LastDSN As String
+    Public LastUsername As String = "", LastPassword As String = "", LastConnectionString As String = "", LastInitialCatalog As String = ""
+    Public LastStrProperties As String = "", LastExtProperties As String = "", LastDSN As String
     ''' <summary>The DSN list index chosen last in frmOpenDB, -1 for none.</summary>
     Public LastSelectedTable As Integer = -1
     Public NotEnoughMemory As Boolean
     ''' <summary>frmMicros shows its tutorial line.</summary>
     Public g_bShowTutorialLinks As Boolean
     ''' <summary>frmTransXSetTbl's table: the folder of TableSet.mdb (ending in a separator), and the source file and table its rows belong to. Set before the dialog is created.</summary>
-    Public strPgPath, strFileName, strTableName As String
+    Public strPgPath As String = strAssemblyPath, strFileName As String, strTableName As String
 End Module
