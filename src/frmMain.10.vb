@@ -495,6 +495,14 @@ Partial Public Class frmMain
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "AlternateColors", ValueName)
         _AlternateColors = (ValueName = "1")
 
+        LoadPdfVars()
+        ' Called only after every setting above has been read.
+        CheckPrntrs()                                                                                       'pdf values
+    End Sub
+
+    ''' <summary>Reads the PDF settings, each with its first-run default where none is stored.</summary>
+    Private Sub LoadPdfVars()
+        Dim ValueName As String
         'pdf values:
         Dim gf As GlobFunctions
         ' One GlobFunctions and one ColorConverter serve all the colour parses below.
@@ -842,8 +850,6 @@ Partial Public Class frmMain
         ValueName = GetSetting("PDFConverter", "Options", "pdf_OpenPDF")
         If (ValueName = "") Then ValueName = "1" : SaveSetting("PDFConverter", "Options", "pdf_OpenPDF", ValueName)
         pdf_OpenPDF = (ValueName = "1")
-        ' Called only after every setting above has been read.
-        CheckPrntrs()                                                                                       'pdf values
     End Sub
 
 End Class

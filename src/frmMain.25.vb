@@ -401,6 +401,44 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    ''' <summary>Defaults: forgets the stored PDF settings, so LoadPdfVars takes its first-run values again, and shows them.</summary>
+    Private Sub btnPDFdefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPDFdefault.Click
+        For Each sKey As String In New String() {"fontName", "pdf_fontSize", "pdf_textColor", "pdf_pageMarginLeft", "pdf_pageMarginRight", _
+                "pdf_pageMarginTop", "pdf_pageMarginBottom", "pdf_pageWidth", "pdf_pageHeight", "pdf_pageLinesCount", "pdf_grid", _
+                "pdf_gridWidth", "pdf_gridColor", "pdf_FirstRowIsHeaders", "pdf_HeadersOnEachPage", "HeadersFontName", _
+                "pdf_HeadersTextColor", "pdf_Title", "TitleFontName", "pdf_TitleFontSize", "pdf_TitleColor", "pdf_Footer", _
+                "FooterFontName", "pdf_FooterFontSize", "pdf_FooterColor", "pdf_printDateTime", "DateTimeFontName", _
+                "pdf_DateTimeFontSize", "pdf_DateTimeColor", "pdf_printPageNumber", "PageNumberFontName", _
+                "pdf_PageNumberFontSize", "pdf_PageNumberColor", "pdf_Landscape", "pdf_OpenPDF"}
+            Try
+                DeleteSetting("PDFConverter", "Options", sKey)
+            Catch ex As Exception
+            End Try
+        Next
+        LoadPdfVars()
+        ShowPdfSettings()
+    End Sub
+
+    Private Sub btnSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSettings.Click, btnSettingsHide.Click
+        pnlSettings.Visible = (sender Is btnSettings)
+    End Sub
+
+    Private Sub cbxDateTimeFontName_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxDateTimeFontName.SelectedIndexChanged
+        Try
+            Me.DateTimeFontName = cbxDateTimeFontName.SelectedItem.ToString()
+            Me.pdf_DateTimeFont = CType([Enum].Parse(GetType(pdfFont), Me.DateTimeFontName.Replace("-", "_")), pdfFont)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub cbxPageNumbersFontName_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxPageNumbersFontName.SelectedIndexChanged
+        Try
+            Me.PageNumberFontName = cbxPageNumbersFontName.SelectedItem.ToString()
+            Me.pdf_PageNumberFont = CType([Enum].Parse(GetType(pdfFont), Me.PageNumberFontName.Replace("-", "_")), pdfFont)
+        Catch ex As Exception
+        End Try
+    End Sub
+
 #End Region
 
 End Class

@@ -82,6 +82,11 @@ Partial Public Class frmMain
         ' items to menuColumn.
         btnSourceTarget.Visible = False
 
+        ShowPdfSettings()
+    End Sub
+
+    ''' <summary>Copies the stored PDF settings into the settings pane's controls.</summary>
+    Private Sub ShowPdfSettings()
         chbGrid.Checked = pdf_grid
         ' The Double is converted to text with the current culture, so 0.5 can show as "0,5".
         ntbxGridWidth.Text = pdf_gridWidth
@@ -102,8 +107,8 @@ Partial Public Class frmMain
         cbxHeadersFontName.SelectedIndex = cbxHeadersFontName.FindStringExact(HeadersFontName)
         cbxTitleFontName.SelectedIndex = cbxTitleFontName.FindStringExact(TitleFontName)
         cbxFooterFontName.SelectedIndex = cbxFooterFontName.FindStringExact(FooterFontName)
-        cbxDateTimeFontName.SelectedIndex = cbxFooterFontName.FindStringExact(DateTimeFontName)
-        cbxPageNumbersFontName.SelectedIndex = cbxFooterFontName.FindStringExact(PageNumberFontName)
+        cbxDateTimeFontName.SelectedIndex = cbxDateTimeFontName.FindStringExact(DateTimeFontName)
+        cbxPageNumbersFontName.SelectedIndex = cbxPageNumbersFontName.FindStringExact(PageNumberFontName)
         nudTop.Text = pdf_pageMarginTop
         nudBottom.Text = pdf_pageMarginBottom
         nudLeft.Text = pdf_pageMarginLeft

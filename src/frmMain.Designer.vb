@@ -241,6 +241,17 @@ Partial Class frmMain
         Me.btnOut.SetBounds(310, 41, 30, 22)
         Me.btnOut.Text = "..."
         grp.Controls.Add(Me.btnOut)
+        Me.btnPDFdefault = New System.Windows.Forms.Button()
+        Me.btnPDFdefault.SetBounds(344, 14, 70, 22)
+        Me.btnPDFdefault.Text = "Defaults"
+        Me.btnSettingsHide = New System.Windows.Forms.Button()
+        Me.btnSettingsHide.SetBounds(344, 41, 70, 22)
+        Me.btnSettingsHide.Text = "Hide"
+        grp.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnPDFdefault, Me.btnSettingsHide})
+        Me.btnSettings = New System.Windows.Forms.Button()
+        Me.btnSettings.SetBounds(770, 56, 68, 18)
+        Me.btnSettings.Text = "Settings"
+        Me.Controls.Add(Me.btnSettings)
     End Sub
 
     ''' <summary>A group of the PDF settings at column x, row y, with a font list and a size box where asked.</summary>
