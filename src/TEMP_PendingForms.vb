@@ -6,11 +6,6 @@ Partial Class frmFilter
     Public tblGrid, tbl, tblXtra As New DataTable
     Public Filtered, bBtrDGV As Boolean
 End Class
-Public Class frmOptions : Inherits Form
-End Class
-Public Class frmScenario : Inherits Form
-    Public frmReturn As Boolean = True
-End Class
 Partial Class DataGridViewPrintPreview
     Public Sub New(ByVal pr As Object, ByVal dg As DataGridView)
         MyBase.New()
