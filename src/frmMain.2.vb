@@ -23,7 +23,7 @@ Partial Public Class frmMain
     ''' XMLVw is Private, unlike the other controls, so only this class can reach it. WithEvents
     ''' still lets its events be bound with Handles clauses.
     ''' </summary>
-    Private WithEvents XMLVw As XmlViewControl
+    Private WithEvents XMLVw As ᡂ
 
     Friend WithEvents lblDGVTitle As System.Windows.Forms.ToolStripLabel
     Friend WithEvents lblOpenTable As System.Windows.Forms.Label
