@@ -7,7 +7,7 @@ Imports System.Drawing.Imaging
 Public Class DataGridViewPrintPreview
 
     'list of controls 
-    Dim imgButtons As New images
+    Dim imgButtons As New ImagingVariables
 
     '================================================
     ' print object of the current printing

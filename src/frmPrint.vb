@@ -63,8 +63,8 @@ Public Class frmPrint
 
             ' This handles all four buttons, and Result is set only when the sender's Name matches
             ' a designer name.
-            Dim btn As Button
-            btn = CType(sender, Button)
+            Dim btn As System.Windows.Forms.Button
+            btn = CType(sender, System.Windows.Forms.Button)
             Title = txbTitle.Text
             Select Case btn.Name
                 Case "btnPrint"
