@@ -256,7 +256,7 @@ Public Class DataGridViewPrintPreview
                     End If
 
                     If imf.Equals(ImageFormat.Bmp) Then
-                        im.Save(filename)
+                        im.Save(filename, imf)
                     Else
                         im.Save(filename, imf)
                     End If
