@@ -1,8 +1,9 @@
 ' Stand-in for SystemXML.exe, the outside helper that frmOpenDB runs in ODBC mode. It reads the
 ' named table, or runs the query, of an ODBC data source (System.Data.Odbc, unixODBC under Mono)
 ' and writes the rows to TEMP.csv in the given folder: a line of column names, then one line a
-' row, each field closed by "^|^" as frmMain.Txt2Mdb(ODBC:=True) reads them. No TEMP.csv is
-' left when the export fails; its absence is the failure frmOpenDB reports.
+' row, each field in double quotes and closed by "^|^", as frmMain.Txt2Mdb(ODBC:=True) reads
+' them (it tells quoted fields by the header line, and cuts the quotes). No TEMP.csv is left
+' when the export fails; its absence is the failure frmOpenDB reports.
 Module SystemXML
 
     ' Arguments as frmOpenDB passes them: DSN, user, password, table name, query, output folder.
@@ -20,12 +21,12 @@ Module SystemXML
                 cn.Open()
                 Using rd As OdbcDataReader = cmd.ExecuteReader()
                     For i As Integer = 0 To rd.FieldCount - 1
-                        csv.Write(rd.GetName(i) & "^|^")
+                        csv.Write(Chr(34) & rd.GetName(i) & Chr(34) & "^|^")
                     Next
                     csv.Write(vbLf)
                     While rd.Read()
                         For i As Integer = 0 To rd.FieldCount - 1
-                            csv.Write(Replace(Replace(rd(i).ToString(), vbCr, " "), vbLf, " ") & "^|^")
+                            csv.Write(Chr(34) & Replace(Replace(rd(i).ToString(), vbCr, " "), vbLf, " ") & Chr(34) & "^|^")
                         Next
                         csv.Write(vbLf)
                     End While
