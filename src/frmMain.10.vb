@@ -356,39 +356,39 @@ Partial Public Class frmMain
         ' than to its current mrt field.
         ValueName = GetSetting("PDFConverter", "ConnectDB", "dbType")                                       'E. Database base
         If (ValueName = "") Then ValueName = "0" : SaveSetting("PDFConverter", "ConnectDB", "dbType", ValueName)
-        _dbType = ValueName
+        DatabaseType = ValueName
 
         ValueName = GetSetting("PDFConverter", "ConnectDB", "db_UserName")                                  'E. Database base
-        If (ValueName = "") Then ValueName = _dbUsrName : SaveSetting("PDFConverter", "ConnectDB", "db_UserName", ValueName)
-        _dbUsrName = ValueName
+        If (ValueName = "") Then ValueName = LastUsername : SaveSetting("PDFConverter", "ConnectDB", "db_UserName", ValueName)
+        LastUsername = ValueName
 
         ValueName = GetSetting("PDFConverter", "ConnectDB", "db_Password")                                 'E. Database base
-        If (ValueName = "") Then ValueName = _dbPwd : SaveSetting("PDFConverter", "ConnectDB", "db_Password", ValueName)
-        _dbPwd = ValueName
+        If (ValueName = "") Then ValueName = LastPassword : SaveSetting("PDFConverter", "ConnectDB", "db_Password", ValueName)
+        LastPassword = ValueName
 
         ValueName = GetSetting("PDFConverter", "ConnectDB", "db_ConnStr")                                   'E. Database base
-        If (ValueName = "") Then ValueName = _dbConStr : SaveSetting("PDFConverter", "ConnectDB", "db_ConnStr", ValueName)
-        _dbConStr = ValueName
+        If (ValueName = "") Then ValueName = LastConnectionString : SaveSetting("PDFConverter", "ConnectDB", "db_ConnStr", ValueName)
+        LastConnectionString = ValueName
 
         ValueName = GetSetting("PDFConverter", "ConnectDB", "db_InitCtlg")                                  'E. Database base
-        If (ValueName = "") Then ValueName = _dbInitCat : SaveSetting("PDFConverter", "ConnectDB", "db_InitCtlg", ValueName)
-        _dbInitCat = ValueName
+        If (ValueName = "") Then ValueName = LastInitialCatalog : SaveSetting("PDFConverter", "ConnectDB", "db_InitCtlg", ValueName)
+        LastInitialCatalog = ValueName
 
         ValueName = GetSetting("PDFConverter", "ConnectDB", "db_ODBCidx")                                   'E. Database base
-        If (ValueName = "") Then ValueName = _dbODBCidx : SaveSetting("PDFConverter", "ConnectDB", "db_ODBCidx", ValueName)
-        _dbODBCidx = ValueName
+        If (ValueName = "") Then ValueName = LastSelectedTable : SaveSetting("PDFConverter", "ConnectDB", "db_ODBCidx", ValueName)
+        LastSelectedTable = ValueName
 
         ValueName = GetSetting("PDFConverter", "ConnectDB", "db_SQLstr")                                    'E. Database base
-        If (ValueName = "") Then ValueName = _dbSQLstr : SaveSetting("PDFConverter", "ConnectDB", "db_SQLstr", ValueName)
-        _dbSQLstr = ValueName
+        If (ValueName = "") Then ValueName = LastStrProperties : SaveSetting("PDFConverter", "ConnectDB", "db_SQLstr", ValueName)
+        LastStrProperties = ValueName
 
         ValueName = GetSetting("PDFConverter", "ConnectDB", "db_ExtProps")                                  'E. Database base
-        If (ValueName = "") Then ValueName = _dbExtProps : SaveSetting("PDFConverter", "ConnectDB", "db_ExtProps", ValueName)
-        _dbExtProps = ValueName
+        If (ValueName = "") Then ValueName = LastExtProperties : SaveSetting("PDFConverter", "ConnectDB", "db_ExtProps", ValueName)
+        LastExtProperties = ValueName
 
         ValueName = GetSetting("PDFConverter", "ConnectDB", "dbSaveInfo")                                   'E. Database base
         If (ValueName = "") Then ValueName = "0" : SaveSetting("PDFConverter", "ConnectDB", "dbSaveInfo", ValueName)
-        _dbSaveInfo = (ValueName = "1")                                                               'E. Database base
+        SaveConn = (ValueName = "1")                                                               'E. Database base
 
         ' XML tag names may legitimately be empty, so "" cannot mean "missing" here. A sentinel
         ' text is passed as GetSetting's default instead, and only a result equal to it triggers

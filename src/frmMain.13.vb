@@ -115,15 +115,15 @@ Partial Public Class frmMain
             '---------------------------------------------------------------------------
 
             '------------------- Save Connect to DB Options ----------------------
-            SaveSetting("PDFConverter", "ConnectDB", "dbType", CStr(_dbType))
-            SaveSetting("PDFConverter", "ConnectDB", "db_UserName", _dbUsrName)
-            SaveSetting("PDFConverter", "ConnectDB", "db_Password", _dbPwd)
-            SaveSetting("PDFConverter", "ConnectDB", "db_ConnStr", _dbConStr)
-            SaveSetting("PDFConverter", "ConnectDB", "db_InitCtlg", _dbInitCat)
-            SaveSetting("PDFConverter", "ConnectDB", "db_ODBCidx", CStr(_dbODBCidx))
-            SaveSetting("PDFConverter", "ConnectDB", "db_SQLstr", _dbSQLstr)
-            SaveSetting("PDFConverter", "ConnectDB", "db_ExtProps", _dbExtProps)
-            SaveSetting("PDFConverter", "ConnectDB", "dbSaveInfo", IIf(_dbSaveInfo, "1", "0"))
+            SaveSetting("PDFConverter", "ConnectDB", "dbType", CStr(DatabaseType))
+            SaveSetting("PDFConverter", "ConnectDB", "db_UserName", LastUsername)
+            SaveSetting("PDFConverter", "ConnectDB", "db_Password", LastPassword)
+            SaveSetting("PDFConverter", "ConnectDB", "db_ConnStr", LastConnectionString)
+            SaveSetting("PDFConverter", "ConnectDB", "db_InitCtlg", LastInitialCatalog)
+            SaveSetting("PDFConverter", "ConnectDB", "db_ODBCidx", CStr(LastSelectedTable))
+            SaveSetting("PDFConverter", "ConnectDB", "db_SQLstr", LastStrProperties)
+            SaveSetting("PDFConverter", "ConnectDB", "db_ExtProps", LastExtProperties)
+            SaveSetting("PDFConverter", "ConnectDB", "dbSaveInfo", IIf(SaveConn, "1", "0"))
             '---------------------------------------------------------------------------
 
             '------------------- Save User XML Tags Options ----------------------------

@@ -261,7 +261,7 @@ Partial Public Class frmMain
 		Try
 			If Not bFlag Then Return
 
-			If DirePozitio < 5 And (tvwData.Nodes(0).Checked And Not chTables _
+			If glngDatabase < 5 And (tvwData.Nodes(0).Checked And Not chTables _
 				Or Not tvwData.Nodes(0).Checked And chTables) Then
 
 

@@ -25,7 +25,7 @@ Partial Public Class frmMain
 				If Not frmODB.ReturnCode Then
 					Exit Sub
 				End If
-				strDatabase = ServerName & "." & gstrUSER
+				strDatabase = LastConnectionString & "." & LastUsername
 			End If
 			prgrBar.Visible = True
 			lblPrg.Visible = True
@@ -34,16 +34,16 @@ Partial Public Class frmMain
 			lblSource.BackColor = System.Drawing.SystemColors.ActiveCaption
 			Me.Refresh()
 			Call ShowProgress(10, "Open Database")
-			' SourceType 0 is Oracle, 1 is SQL Server and 3 is a CSV file. NodeSelected 5 or 6
+			' DatabaseType 0 is Oracle, 1 is SQL Server and 3 is a CSV file. glngDatabase 5 or 6
 			' later picks the caption on the source label.
-			If SourceType = 0 Then
+			If DatabaseType = 0 Then
 				glngDatabase = 5	'Oracle
-				gstrConnectionString = "Provider=MSDAORA; Data Source=" & ServerName & "; User ID=" & gstrUSER & "; Password=" & Password & ";"
-			ElseIf SourceType = 1 Then
+				gstrConnectionString = "Provider=MSDAORA; Data Source=" & LastConnectionString & "; User ID=" & LastUsername & "; Password=" & LastPassword & ";"
+			ElseIf DatabaseType = 1 Then
 				glngDatabase = 6
-				gstrConnectionString = "Provider=SQLOLEDB.1;Password=" & Password & ";Persist Security Info=True;User ID=" & gstrUSER & ";Initial Catalog=" & DBName & ";Data Source=" & ServerName & ";Extended Properties='" & ExtProp & "';"
-				strDatabase += IIf(Mid(strDatabase, 1, 1) = ".", "", ".") + IIf(DBName = "", "Master", DBName)
-			ElseIf SourceType = 3 Then
+				gstrConnectionString = "Provider=SQLOLEDB.1;Password=" & LastPassword & ";Persist Security Info=True;User ID=" & LastUsername & ";Initial Catalog=" & LastInitialCatalog & ";Data Source=" & LastConnectionString & ";Extended Properties='" & LastExtProperties & "';"
+				strDatabase += IIf(Mid(strDatabase, 1, 1) = ".", "", ".") + IIf(LastInitialCatalog = "", "Master", LastInitialCatalog)
+			ElseIf DatabaseType = 3 Then
 				'AS400
 				Dim objFileInfo As FileVersionInfo
 				Dim strNewFileName As String
@@ -79,17 +79,17 @@ Partial Public Class frmMain
 				' The mapping names the filled table, so ds.Tables("all_tables") can find it after
 				' Fill.
 				.TableMappings.Add("Table", "all_tables")
-				If SourceType = 0 Then
+				If DatabaseType = 0 Then
 					' OLE DB binds "?" by position, so parameters must be added in the order the
 					' markers appear.
 					strSQL = "select table_name from all_tables where owner=?"
-				ElseIf SourceType = 1 Then
+				ElseIf DatabaseType = 1 Then
 					strSQL = "select name,id from sysobjects where type='U'"
 				End If
 				cmd = New OleDbCommand(strSQL, cn)
 				cmd.CommandType = CommandType.Text
-				If SourceType = 0 Then
-					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = gstrUSER
+				If DatabaseType = 0 Then
+					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = LastUsername
 				End If
 				.SelectCommand = cmd
 				.Fill(ds)
@@ -127,7 +127,7 @@ Partial Public Class frmMain
 			v.Tag = "DBTables"
 			Me.tvwData.Nodes(0).Nodes.Add(v)
 
-			If SourceType = 0 Then
+			If DatabaseType = 0 Then
 				v = New TreeNode("Synonyms")
 				v.ImageIndex = 4
 				v.SelectedImageIndex = 4
@@ -135,13 +135,13 @@ Partial Public Class frmMain
 				Me.tvwData.Nodes(0).Nodes.Add(v)
 			End If
 
-			v = New TreeNode(IIf(SourceType = 2, "SQL", "") + "Views")
+			v = New TreeNode(IIf(DatabaseType = 2, "SQL", "") + "Views")
 			v.ImageIndex = 4
 			v.SelectedImageIndex = 4
 			v.Tag = "DBViews"
 			Me.tvwData.Nodes(0).Nodes.Add(v)
 
-			If SourceType = 0 Then
+			If DatabaseType = 0 Then
 				v = New TreeNode("Stored Procedures")
 				v.ImageIndex = 6
 				v.SelectedImageIndex = 6
@@ -168,7 +168,7 @@ Partial Public Class frmMain
 			End If
 
 			'DB Type
-			v = New TreeNode("DataBase Type=" + IIf(SourceType = 0, "Oracle", "SQL Server"))
+			v = New TreeNode("DataBase Type=" + IIf(DatabaseType = 0, "Oracle", "SQL Server"))
 			v.Tag = "DBType"
 			v.ImageIndex = 1
 			v.SelectedImageIndex = 1
@@ -194,9 +194,9 @@ Partial Public Class frmMain
 			Dim strNodeName As String
 			For Each rw In objTable.Rows
 				With Me.tvwData
-					strNodeName = rw.Item(IIf(SourceType = 0, "TABLE_NAME", "NAME"))
+					strNodeName = rw.Item(IIf(DatabaseType = 0, "TABLE_NAME", "NAME"))
 					v = New TreeNode(strNodeName)
-					If SourceType = 1 Then
+					If DatabaseType = 1 Then
 						' SQL Server tags carry the object id, e.g. id 1234 gives "Table1234".
 						' Oracle tags are just "Table".
 						v.Tag = "Table" & rw.Item("id")
@@ -216,7 +216,7 @@ Partial Public Class frmMain
 					.Nodes(0).Nodes(1).Nodes(i).Nodes.Add(v)
 
 					' SQL Server tables get only Fields and Properties children.
-					If SourceType <> 1 Then
+					If DatabaseType <> 1 Then
 						'Constraints
 						v = New TreeNode("Constraints")
 						v.Tag = "Constraints_" & strNodeName
@@ -225,7 +225,7 @@ Partial Public Class frmMain
 						.Nodes(0).Nodes(1).Nodes(i).Nodes.Add(v)
 
 						'Indexes
-						v = New TreeNode("Index" + IIf(SourceType = 0, "es", ""))
+						v = New TreeNode("Index" + IIf(DatabaseType = 0, "es", ""))
 						v.Tag = "Indexes_" & strNodeName
 						v.ImageIndex = 3
 						v.SelectedImageIndex = 3
@@ -248,14 +248,14 @@ Partial Public Class frmMain
 			' nTables ends as the table count plus the view count.
 			nTables = objTable.Rows.Count
 
-			If SourceType = 0 Then
+			If DatabaseType = 0 Then
 				'Get Synonyms
 				With da
 					.TableMappings.Add("Table", "all_synonyms")
 					strSQL = "select * from all_synonyms where owner='PUBLIC' or owner=? order by synonym_name"
 					cmd = New OleDbCommand(strSQL, cn)
 					cmd.CommandType = CommandType.Text
-					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = gstrUSER
+					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = LastUsername
 					.SelectCommand = cmd
 					.Fill(ds)
 					.Dispose()
@@ -284,7 +284,7 @@ Partial Public Class frmMain
 
 			With da
 				.TableMappings.Add("Table", "all_views")
-				If SourceType = 0 Then
+				If DatabaseType = 0 Then
 					strSQL = "select * from all_views where owner=? order by view_name"
 				Else
 					'SQL SERVER
@@ -292,8 +292,8 @@ Partial Public Class frmMain
 				End If
 				cmd = New OleDbCommand(strSQL, cn)
 				cmd.CommandType = CommandType.Text
-				If SourceType = 0 Then
-					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = gstrUSER
+				If DatabaseType = 0 Then
+					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = LastUsername
 				End If
 				.SelectCommand = cmd
 				.Fill(ds)
@@ -307,14 +307,14 @@ Partial Public Class frmMain
 			ReDim gstrView(0 To objTable.Rows.Count)
 			For Each rw In objTable.Rows
 				With Me.tvwData
-					strNodeName = rw.Item(IIf(SourceType = 0, "VIEW_NAME", "name"))
+					strNodeName = rw.Item(IIf(DatabaseType = 0, "VIEW_NAME", "name"))
 					v = New TreeNode(strNodeName)
 					v.Tag = "View" & j
 					v.ImageIndex = 8
 					v.SelectedImageIndex = 8
-					.Nodes(0).Nodes(IIf(SourceType = 0, 3, 2)).Nodes.Add(v)
+					.Nodes(0).Nodes(IIf(DatabaseType = 0, 3, 2)).Nodes.Add(v)
 					gstrView(j) = rw.Item("Text")
-					If SourceType > 0 Then
+					If DatabaseType > 0 Then
 						' Drops the first 12 characters, so the text must start with exactly
 						' "CREATE VIEW ". For example, "CREATE VIEW v AS ..." becomes "ALTER VIEW
 						' v AS ...".
@@ -328,7 +328,7 @@ Partial Public Class frmMain
 
 			Me.Refresh()
 			Call ShowProgress(80, "Open Database stored procedures, functions and packages")
-			If SourceType = 0 Then
+			If DatabaseType = 0 Then
 				'Packages, Stored Procedures and Functions
 				With da
 					.TableMappings.Add("Table", "all_packs")
@@ -337,7 +337,7 @@ Partial Public Class frmMain
 					strSQL = "select * from all_source where owner=? order by type,name,line"
 					cmd = New OleDbCommand(strSQL, cn)
 					cmd.CommandType = CommandType.Text
-					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = gstrUSER
+					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = LastUsername
 					.SelectCommand = cmd
 					.Fill(ds)
 					.Dispose()

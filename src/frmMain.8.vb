@@ -33,7 +33,7 @@ Partial Public Class frmMain
                 If glngDatabase = 5 And clickNodeTag = "Table" Then
                     Call bind_Tables()
                 Else
-                    Call bind_Tables()
+                    Call dataGridFilling()
                 End If
                 If clickNodeTag = "Table" Or Mid(clickNodeTag, 1, 4) = "View" Then
                     pnlScript.Visible = True
@@ -267,14 +267,14 @@ Partial Public Class frmMain
                         ' Flag 0 reads user_tab_columns. Any other value reads syscolumns joined
                         ' to systypes, where b.xtype=b.xusertype keeps one systypes row per type
                         ' so each column joins once.
-                        If glngUseSqlFlg = 0 Then
+                        If DatabaseType = 0 Then
                             strSQL = "select * from user_tab_columns where table_name=? order by column_id"
                         Else
                             strSQL = "select a.colid, a.name, a.xtype as typeID, b.name as typeName, a.length, a.prec, a.scale, a.isnullable, a.cdefault as defaultID, a.domain as domainID, a.offset, a.status, a.iscomputed from syscolumns a, systypes b where a.id=? and a.xtype=b.xtype and b.xtype=b.xusertype order by a.colid"
                         End If
                         OraCommand = New OleDbCommand(strSQL, OraConnection)
                         OraCommand.CommandType = CommandType.Text
-                        If glngUseSqlFlg = 0 Then
+                        If DatabaseType = 0 Then
                             OraCommand.Parameters.AddWithValue("?", gstrTableName)
                         Else
                             ' The object id is taken from the parent node's tag, starting at
@@ -294,7 +294,7 @@ Partial Public Class frmMain
                             Dim clickNodeTag2 As String
                             ' The column name field is COLUMN_NAME for flag 0 and "name"
                             ' otherwise.
-                            node = New TreeNode(row.Item(IIf(glngUseSqlFlg = 0, "COLUMN_", "") & "NAME"))
+                            node = New TreeNode(row.Item(IIf(DatabaseType = 0, "COLUMN_", "") & "NAME"))
                             node.ImageIndex = 7
                             node.SelectedImageIndex = 7
                             e.Node.Nodes.Add(node)
@@ -347,9 +347,9 @@ Partial Public Class frmMain
             Try
                 If e.Node.Nodes.Count = 0 Then
                     ' The table name starts at character 13, after "Constraints" and one
-                    ' separator. Constraints and indexes are listed only when glngUseSqlFlg is 0.
+                    ' separator. Constraints and indexes are listed only when DatabaseType is 0.
                     gstrTableName = Mid(e.Node.Tag, 13)
-                    If glngUseSqlFlg = 0 Then
+                    If DatabaseType = 0 Then
                         Dim OraConnection As OleDbConnection = New OleDbConnection(gstrConnectionString)
                         OraConnection.Open()
                         Dim EquipResDS As DataSet = New DataSet
@@ -359,7 +359,7 @@ Partial Public Class frmMain
                             OraCommand = New OleDbCommand(strSQL, OraConnection)
                             OraCommand.CommandType = CommandType.Text
                             OraCommand.Parameters.AddWithValue("?", gstrTableName)
-                            OraCommand.Parameters.AddWithValue("?", gstrUSER)
+                            OraCommand.Parameters.AddWithValue("?", LastUsername)
                             .SelectCommand = OraCommand
                             .Fill(EquipResDS)
                             .Dispose()
@@ -475,7 +475,7 @@ Partial Public Class frmMain
                 If e.Node.Nodes.Count = 0 Then
                     ' The table name starts at character 9, after "Indexes" and one separator.
                     gstrTableName = Mid(e.Node.Tag, 9)
-                    If glngUseSqlFlg = 0 Then
+                    If DatabaseType = 0 Then
                         Dim OraConnection As OleDbConnection = New OleDbConnection(gstrConnectionString)
                         OraConnection.Open()
                         Dim EquipResDS As DataSet = New DataSet
@@ -485,7 +485,7 @@ Partial Public Class frmMain
                             OraCommand = New OleDbCommand(strSQL, OraConnection)
                             OraCommand.CommandType = CommandType.Text
                             OraCommand.Parameters.AddWithValue("?", gstrTableName)
-                            OraCommand.Parameters.AddWithValue("?", gstrUSER)
+                            OraCommand.Parameters.AddWithValue("?", LastUsername)
                             .SelectCommand = OraCommand
                             .Fill(EquipResDS)
                             .Dispose()
@@ -559,10 +559,10 @@ Partial Public Class frmMain
                     ' The table name starts at character 12, after "Properties" and one separator.
                     ' The whole table is loaded just to count its rows.
                     gstrTableName = Mid(e.Node.Tag, 12)
-                    If glngDatabase = 4 Then
+                    If glngDatabase = 5 Then
                         Call bind_Tables()
                     Else
-                        Call bind_Tables()
+                        Call dataGridFilling()
                     End If
                     ' The subtraction is evaluated before the concatenation. On database 5, the
                     ' count leaves out the trailing ROWID column.

@@ -9,9 +9,8 @@ Partial Public Class frmMain
     Private _Advrt, _AllowAllTagsFromXSL, _AllowHdr As Boolean
     Private _Delimited, _EncodeLowBit, _FastXLS, _GroupTbl, _IncludeMultiTablesOnFly, _MppngMthdEPdf As Boolean
     Private _ReplaceChrMnemCode, _Scenario, _SetTransX, _ShowV, _SkipEmptyTags, _StopFromDisp As Boolean
-    Private _UseMsWord, _UseUTF8, _XlsConvertMode, _dbSaveInfo As Boolean
-    Private _DBWritingMethod, _DateTimeFormat, _MappingMethod, _PanelFixedWidth, _PanelSizeMode, _dbODBCidx As Integer
-    Private _dbType As Integer
+    Private _UseMsWord, _UseUTF8, _XlsConvertMode As Boolean
+    Private _DBWritingMethod, _DateTimeFormat, _MappingMethod, _PanelFixedWidth, _PanelSizeMode As Integer
     Private _DelimitedChar As String = ""
     Private _EditFont As String = "Courier New"
     Private _EditSize As String = "10"
@@ -54,12 +53,6 @@ Partial Public Class frmMain
     Friend _XML_Record_id As String = ""
     Friend _XML_Table As String = "table"
     Friend _XML_Table_id As String = ""
-    Private _dbConStr As String = ""
-    Private _dbExtProps As String = ""
-    Private _dbInitCat As String = ""
-    Private _dbPwd As String = ""
-    Private _dbSQLstr As String = ""
-    Private _dbUsrName As String = ""
     Private _LineWidth As Integer = 80
     Private DIO_out As Integer
 
@@ -90,14 +83,15 @@ Partial Public Class frmMain
         End Get
     End Property
 
-    ' The open database: frmOpenDB's choice, the tree's database objects.
-    Private ServerName, Password, DBName, ExtProp As String
-    Private SourceType, nTables As Integer
-    Private gstrTableName, gstrConnectionString, gstrUSER As String
+    ' The open database (frmOpenDB's choice is in gbl): the tree's database objects.
+    Private nTables As Integer
+    Private gstrTableName, gstrConnectionString As String
     Private gstrView(), gstrPack(), gstrTgger(), _scpt_txt() As String
-    Private glngDatabase, glngUseSqlFlg, _tdb_id, DirePozitio As Integer
+    Private glngDatabase, _tdb_id As Integer
     Private _sdb_nam As String = ""
-    Private blnDGFiling, bFlag, _fnd_olap As Boolean
+    Private blnDGFiling, _fnd_olap As Boolean
+    ' A check on a tree group reaches its members (tvwData_AfterCheck).
+    Private bFlag As Boolean = True
     Private objDS As New DataSet
     Private clngDGNumbers As Long
     Private arry(255) As Object
@@ -156,8 +150,16 @@ Partial Public Class frmMain
         End Using
     End Sub
 
-    ''' <summary>Loads the selected table or view gstrTableName into objDS.</summary>
+    ''' <summary>Loads the selected Oracle table gstrTableName into objDS with each row's ROWID, which editing finds rows by.</summary>
     Private Sub bind_Tables()
+        If objDS.Tables.Contains(gstrTableName) Then objDS.Tables.Remove(gstrTableName)
+        Using da As New OleDb.OleDbDataAdapter("select t.*, ROWID from " & gstrTableName & " t", gstrConnectionString)
+            da.Fill(objDS, gstrTableName)
+        End Using
+    End Sub
+
+    ''' <summary>Loads the selected table, view or synonym gstrTableName into objDS.</summary>
+    Private Sub dataGridFilling()
         If objDS.Tables.Contains(gstrTableName) Then objDS.Tables.Remove(gstrTableName)
         Using da As New OleDb.OleDbDataAdapter("SELECT * FROM " & gstrTableName, gstrConnectionString)
             da.Fill(objDS, gstrTableName)

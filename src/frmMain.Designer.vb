@@ -88,6 +88,7 @@ Partial Class frmMain
         Me.imgTreeList = New System.Windows.Forms.ImageList(Me.components)
         Me.mnutvwData = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.spltrCenter = New System.Windows.Forms.PictureBox()
+        Me.lblOpenTable = New System.Windows.Forms.Label()
         Me.btnLeft = New System.Windows.Forms.Button()
         Me.btnRght = New System.Windows.Forms.Button()
         Me.btnSourceTarget = New System.Windows.Forms.Button()
@@ -158,6 +159,10 @@ Partial Class frmMain
         Me.tvwData.HideSelection = False
         Me.spltrCenter.SetBounds(395, 74, 3, 545)
         Me.spltrCenter.Cursor = System.Windows.Forms.Cursors.VSplit
+        Me.lblOpenTable.SetBounds(400, 300, 200, 18)
+        Me.lblOpenTable.Text = "Opening the table..."
+        Me.lblOpenTable.Visible = False
+        Me.Controls.Add(Me.lblOpenTable)
         Me.btnLeft.SetBounds(380, 56, 14, 18)
         Me.btnLeft.Text = "<"
         Me.btnRght.SetBounds(840, 56, 14, 18)

@@ -11,7 +11,7 @@ Module gbl
     Public DatabaseType As Integer
     ''' <summary>Keep the connection details between openings of frmOpenDB.</summary>
     Public SaveConn As Boolean
-    Public LastUsername, LastPassword, LastConnectionString, LastInitialCatalog, LastStrProperties, LastExtProperties, LastDSN As String
+    Public LastUsername As String = "", LastPassword As String = "", LastConnectionString As String = "", LastInitialCatalog As String = "", LastStrProperties As String = "", LastExtProperties As String = "", LastDSN As String
     ''' <summary>The DSN list index chosen last in frmOpenDB, -1 for none.</summary>
     Public LastSelectedTable As Integer = -1
     Public NotEnoughMemory As Boolean
