@@ -171,6 +171,26 @@ Public Class DatabaseTreeTests
     End Sub
 
     <Fact>
+    Public Sub TheConnectionIsSavedOnCloseAndOfferedAtTheNextStart()
+        Dim kept = FrmMainTests.KeepSettings()
+        Dim connection = Function(name As String) form.GetType().Assembly.GetType("PDFConverter.gbl").GetField(name)
+        Try
+            OpenDatabase(1, "sa", "localhost", "Shop")
+            Run("frmMain_FormClosing", form, New FormClosingEventArgs(CloseReason.UserClosing, False))
+            For Each name As String In {"LastUsername", "LastConnectionString", "LastInitialCatalog"}
+                connection(name).SetValue(Nothing, "")
+            Next
+            connection("DatabaseType").SetValue(Nothing, 0)
+            Dim second As New PDFConverter.frmMain
+            second.GetType().GetMethod("LoadGlobVars", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(second, Nothing)
+            Assert.Equal(1, connection("DatabaseType").GetValue(Nothing))
+            Assert.Equal({"sa", "localhost", "Shop"}, {"LastUsername", "LastConnectionString", "LastInitialCatalog"}.Select(Function(n) connection(n).GetValue(Nothing)).ToArray())
+        Finally
+            FrmMainTests.RestoreSettings(kept)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CheckingAGroupChecksItsMembers()
         OpenDatabase(0, "scott", "ORCL")
         Dim tables As TreeNode = Tree.Nodes(1)

@@ -14,11 +14,11 @@ Public Class FrmMainTests
     Private Shared ReadOnly sections() As String = {"Options", "Positions", "XSLSetup", "Find", "ConnectDB", "XMLtags"}
 
     ''' <summary>The user's settings, so that a test that saves its own can put them back.</summary>
-    Private Shared Function KeepSettings() As Object()
+    Friend Shared Function KeepSettings() As Object()
         Return sections.Select(Function(section) CObj(GetAllSettings("PDFConverter", section))).ToArray()
     End Function
 
-    Private Shared Sub RestoreSettings(ByVal kept As Object())
+    Friend Shared Sub RestoreSettings(ByVal kept As Object())
         For i As Integer = 0 To sections.Length - 1
             If kept(i) IsNot Nothing Then
                 For row As Integer = 0 To kept(i).GetUpperBound(0)
