@@ -194,6 +194,8 @@ Partial Public Class frmMain
                     Me.Refresh()
                     lblOpenTable.Top = CInt(tvwData.Height / 2)
                     lblOpenTable.Left = spltrCenter.Left + 10
+                    ' Mono's grid makes its columns anew only when it is given a list again.
+                    DataGridView1.DataSource = Nothing
                     BindingSource1.DataSource = objDS.Tables(gstrTableName)
                     BindingNavigator1.BindingSource = BindingSource1
                     DataGridView1.DataSource = BindingSource1

@@ -183,6 +183,10 @@ Partial Class frmMain
         Me.BindingNavigator1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripSeparator(), Me.btnOptions, Me.btnPrint, Me.btnFilter, Me.lblDGVTitle})
         Me.DataGridView1.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.DataGrid1.Visible = False
+        ' Under DataGridView1, below the navigator; bound from the start to objDS, whose tables it shows,
+        ' because Mono's DataGrid fails on losing the focus while it has no list.
+        Me.DataGrid1.SetBounds(0, 30, 400, 200)
+        Me.DataGrid1.DataSource = Me.objDS
         Me.TabPage2.Controls.Add(Me.pnlScript)
         Me.pnlScript.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlScript.Controls.AddRange(New System.Windows.Forms.Control() {Me.rchScript, Me.lblScript, Me.btnScript})

@@ -131,6 +131,7 @@ Public Class DatabaseTreeTests
     <Fact>
     Public Sub ClickingATableShowsItsRowsAndItsScript()
         OpenDatabase(1, "sa", "localhost", "Shop")
+        Assert.Empty(Click(Tree.Nodes(1).Nodes(0)))
         Assert.Empty(Click(Tree.Nodes(1).Nodes(1)))
         Dim grid = CType(Field("DataGridView1"), DataGridView)
         Assert.Equal(3, CType(Field("BindingSource1"), BindingSource).Count)
