@@ -89,7 +89,7 @@ Partial Public Class frmMain
     Private gstrView(), gstrPack(), gstrTgger(), _scpt_txt() As String
     Private glngDatabase, _tdb_id As Integer
     Private _sdb_nam As String = ""
-    Private blnDGFiling, _fnd_olap As Boolean
+    Private _fnd_olap As Boolean
     ' A check on a tree group reaches its members (tvwData_AfterCheck).
     Private bFlag As Boolean = True
     Private objDS As New DataSet

@@ -144,6 +144,18 @@ Public Class DatabaseTreeTests
     End Sub
 
     <Fact>
+    Public Sub InMultipleTableModeATableOpensInTheStyledGrid()
+        OpenDatabase(0, "scott", "ORCL")
+        form.GetType().GetField("_IncludeMultiTablesOnFly", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(form, True)
+        Assert.Empty(Click(Tree.Nodes(1).Nodes(1)))
+        Dim grid = CType(Field("DataGrid1"), DataGrid)
+        Assert.Equal("EMP", grid.DataMember)
+        Assert.Equal({"EMPNO", "ENAME", "DEPTNO"}, grid.TableStyles("EMP").GridColumnStyles.Cast(Of DataGridColumnStyle).Select(Function(c) c.HeaderText).ToArray())
+        Assert.False(grid.ReadOnly)
+        Assert.Equal(7369, CInt(grid.Item(0, 0)))
+    End Sub
+
+    <Fact>
     Public Sub DetailNodesShowRegisterInTheUnregisteredVersion()
         OpenDatabase(0, "scott", "ORCL")
         For Each node As TreeNode In Tree.Nodes(1).Nodes(0).Nodes
@@ -169,6 +181,10 @@ Public Class DatabaseTreeTests
         Assert.Equal({"Columns = 3", "Rows = 3"}, Texts(emp.Nodes(3)))
         Click(Tree.Nodes(7).Nodes(0))
         Assert.StartsWith("BEGIN SELECT RAISE(ABORT, 'no such dept')", CType(Field("rchScript"), RichTextBox).Text)
+        OpenDatabase(1, "sa", "localhost", "Shop")
+        Assert.Empty(Click(Tree.Nodes(1).Nodes(0).Nodes(0)))
+        Assert.Equal({"DEPTNO", "DNAME", "LOC"}, Texts(Tree.Nodes(1).Nodes(0).Nodes(0)))
+        Assert.Contains("isnullable = False", Texts(Tree.Nodes(1).Nodes(0).Nodes(0).Nodes(1)))
     End Sub
 
     <Fact>
