@@ -34,7 +34,7 @@ Partial Public Class frmMain
 			lblSource.BackColor = System.Drawing.SystemColors.ActiveCaption
 			Me.Refresh()
 			Call ShowProgress(10, "Open Database")
-			' SourceType 0 is Oracle, 1 is SQL Server and 3 is a CSV file. NodeSelected 5 or 6
+			' DatabaseType 0 is Oracle, 1 is SQL Server and 3 is a CSV file. glngDatabase 5 or 6
 			' later picks the caption on the source label.
 			If DatabaseType = 0 Then
 				glngDatabase = 5	'Oracle

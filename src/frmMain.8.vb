@@ -33,7 +33,7 @@ Partial Public Class frmMain
                 If glngDatabase = 5 And clickNodeTag = "Table" Then
                     Call bind_Tables()
                 Else
-                    Call bind_Tables()
+                    Call dataGridFilling()
                 End If
                 If clickNodeTag = "Table" Or Mid(clickNodeTag, 1, 4) = "View" Then
                     pnlScript.Visible = True
@@ -70,10 +70,10 @@ Partial Public Class frmMain
                     tvwData.Width = pnlLeft.Width - 30
                 End If
                 ShowProgress(70, "Open " & gstrTableName & " in Data Grid")
-                ' blnDGFiling picks the styled DataGrid path. Otherwise the table is shown through
+                ' Multiple-table mode picks the styled DataGrid path. Otherwise the table is shown through
                 ' BindingSource1 in DataGridView1, and the option, print and filter buttons are
                 ' enabled only on that path.
-                If blnDGFiling Then
+                If _IncludeMultiTablesOnFly Then
                     target.SetDataBinding(objDS, gstrTableName)
                     target.Dock = DockStyle.Fill
                     DataGridView1.Dock = DockStyle.None
@@ -194,6 +194,8 @@ Partial Public Class frmMain
                     Me.Refresh()
                     lblOpenTable.Top = CInt(tvwData.Height / 2)
                     lblOpenTable.Left = spltrCenter.Left + 10
+                    ' Mono's grid makes its columns anew only when it is given a list again.
+                    DataGridView1.DataSource = Nothing
                     BindingSource1.DataSource = objDS.Tables(gstrTableName)
                     BindingNavigator1.BindingSource = BindingSource1
                     DataGridView1.DataSource = BindingSource1
@@ -267,14 +269,14 @@ Partial Public Class frmMain
                         ' Flag 0 reads user_tab_columns. Any other value reads syscolumns joined
                         ' to systypes, where b.xtype=b.xusertype keeps one systypes row per type
                         ' so each column joins once.
-                        If glngUseSqlFlg = 0 Then
+                        If DatabaseType = 0 Then
                             strSQL = "select * from user_tab_columns where table_name=? order by column_id"
                         Else
                             strSQL = "select a.colid, a.name, a.xtype as typeID, b.name as typeName, a.length, a.prec, a.scale, a.isnullable, a.cdefault as defaultID, a.domain as domainID, a.offset, a.status, a.iscomputed from syscolumns a, systypes b where a.id=? and a.xtype=b.xtype and b.xtype=b.xusertype order by a.colid"
                         End If
                         OraCommand = New OleDbCommand(strSQL, OraConnection)
                         OraCommand.CommandType = CommandType.Text
-                        If glngUseSqlFlg = 0 Then
+                        If DatabaseType = 0 Then
                             OraCommand.Parameters.AddWithValue("?", gstrTableName)
                         Else
                             ' The object id is taken from the parent node's tag, starting at
@@ -294,7 +296,7 @@ Partial Public Class frmMain
                             Dim clickNodeTag2 As String
                             ' The column name field is COLUMN_NAME for flag 0 and "name"
                             ' otherwise.
-                            node = New TreeNode(row.Item(IIf(glngUseSqlFlg = 0, "COLUMN_", "") & "NAME"))
+                            node = New TreeNode(row.Item(IIf(DatabaseType = 0, "COLUMN_", "") & "NAME"))
                             node.ImageIndex = 7
                             node.SelectedImageIndex = 7
                             e.Node.Nodes.Add(node)
@@ -347,9 +349,9 @@ Partial Public Class frmMain
             Try
                 If e.Node.Nodes.Count = 0 Then
                     ' The table name starts at character 13, after "Constraints" and one
-                    ' separator. Constraints and indexes are listed only when glngUseSqlFlg is 0.
+                    ' separator. Constraints and indexes are listed only when DatabaseType is 0.
                     gstrTableName = Mid(e.Node.Tag, 13)
-                    If glngUseSqlFlg = 0 Then
+                    If DatabaseType = 0 Then
                         Dim OraConnection As OleDbConnection = New OleDbConnection(gstrConnectionString)
                         OraConnection.Open()
                         Dim EquipResDS As DataSet = New DataSet
@@ -475,7 +477,7 @@ Partial Public Class frmMain
                 If e.Node.Nodes.Count = 0 Then
                     ' The table name starts at character 9, after "Indexes" and one separator.
                     gstrTableName = Mid(e.Node.Tag, 9)
-                    If glngUseSqlFlg = 0 Then
+                    If DatabaseType = 0 Then
                         Dim OraConnection As OleDbConnection = New OleDbConnection(gstrConnectionString)
                         OraConnection.Open()
                         Dim EquipResDS As DataSet = New DataSet
@@ -559,10 +561,10 @@ Partial Public Class frmMain
                     ' The table name starts at character 12, after "Properties" and one separator.
                     ' The whole table is loaded just to count its rows.
                     gstrTableName = Mid(e.Node.Tag, 12)
-                    If glngDatabase = 4 Then
+                    If glngDatabase = 5 Then
                         Call bind_Tables()
                     Else
-                        Call bind_Tables()
+                        Call dataGridFilling()
                     End If
                     ' The subtraction is evaluated before the concatenation. On database 5, the
                     ' count leaves out the trailing ROWID column.

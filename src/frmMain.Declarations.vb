@@ -88,13 +88,15 @@ Partial Public Class frmMain
         End Get
     End Property
 
-    ' The open database: frmOpenDB's choice, the tree's database objects.
+    ' The open database (frmOpenDB's choice is in gbl): the tree's database objects.
     Private nTables As Integer
     Private gstrTableName, gstrConnectionString As String
     Private gstrView(), gstrPack(), gstrTgger(), _scpt_txt() As String
-    Private glngDatabase, glngUseSqlFlg, _tdb_id, DirePozitio As Integer
+    Private glngDatabase, _tdb_id As Integer
     Private _sdb_nam As String = ""
-    Private blnDGFiling, bFlag, _fnd_olap As Boolean
+    Private _fnd_olap As Boolean
+    ' A check on a tree group reaches its members (tvwData_AfterCheck).
+    Private bFlag As Boolean = True
     Private objDS As New DataSet
     Private clngDGNumbers As Long
     Private arry(255) As Object
@@ -145,8 +147,16 @@ Partial Public Class frmMain
         End Using
     End Sub
 
-    ''' <summary>Loads the selected table or view gstrTableName into objDS.</summary>
+    ''' <summary>Loads the selected Oracle table gstrTableName into objDS with each row's ROWID, which editing finds rows by.</summary>
     Private Sub bind_Tables()
+        If objDS.Tables.Contains(gstrTableName) Then objDS.Tables.Remove(gstrTableName)
+        Using da As New OleDb.OleDbDataAdapter("select t.*, ROWID from " & gstrTableName & " t", gstrConnectionString)
+            da.Fill(objDS, gstrTableName)
+        End Using
+    End Sub
+
+    ''' <summary>Loads the selected table, view or synonym gstrTableName into objDS.</summary>
+    Private Sub dataGridFilling()
         If objDS.Tables.Contains(gstrTableName) Then objDS.Tables.Remove(gstrTableName)
         Using da As New OleDb.OleDbDataAdapter("SELECT * FROM " & gstrTableName, gstrConnectionString)
             da.Fill(objDS, gstrTableName)
