@@ -6,19 +6,3 @@ Partial Class frmFilter
     Public tblGrid, tbl, tblXtra As New DataTable
     Public Filtered, bBtrDGV As Boolean
 End Class
-Partial Class DBTreeView
-    Public Function FontValue(ByVal FontName As String) As FontStyle
-        Return XmlViewControl.Utils.FontValue(FontName)
-    End Function
-End Class
-Public Class frmOptions : Inherits Form
-End Class
-Public Class frmScenario : Inherits Form
-    Public frmReturn As Boolean = True
-End Class
-Partial Class DataGridViewPrintPreview
-    Public Sub New(ByVal pr As Object, ByVal dg As DataGridView)
-        MyBase.New()
-    End Sub
-    Public Document As Printing.PrintDocument
-End Class

@@ -88,6 +88,7 @@ Partial Class frmMain
         Me.imgTreeList = New System.Windows.Forms.ImageList(Me.components)
         Me.mnutvwData = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.spltrCenter = New System.Windows.Forms.PictureBox()
+        Me.lblOpenTable = New System.Windows.Forms.Label()
         Me.btnLeft = New System.Windows.Forms.Button()
         Me.btnRght = New System.Windows.Forms.Button()
         Me.btnSourceTarget = New System.Windows.Forms.Button()
@@ -158,6 +159,10 @@ Partial Class frmMain
         Me.tvwData.HideSelection = False
         Me.spltrCenter.SetBounds(395, 74, 3, 545)
         Me.spltrCenter.Cursor = System.Windows.Forms.Cursors.VSplit
+        Me.lblOpenTable.SetBounds(400, 300, 200, 18)
+        Me.lblOpenTable.Text = "Opening the table..."
+        Me.lblOpenTable.Visible = False
+        Me.Controls.Add(Me.lblOpenTable)
         Me.btnLeft.SetBounds(380, 56, 14, 18)
         Me.btnLeft.Text = "<"
         Me.btnRght.SetBounds(840, 56, 14, 18)
@@ -178,6 +183,10 @@ Partial Class frmMain
         Me.BindingNavigator1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripSeparator(), Me.btnOptions, Me.btnPrint, Me.btnFilter, Me.lblDGVTitle})
         Me.DataGridView1.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.DataGrid1.Visible = False
+        ' Under DataGridView1, below the navigator; bound from the start to objDS, whose tables it shows,
+        ' because Mono's DataGrid fails on losing the focus while it has no list.
+        Me.DataGrid1.SetBounds(0, 30, 400, 200)
+        Me.DataGrid1.DataSource = Me.objDS
         Me.TabPage2.Controls.Add(Me.pnlScript)
         Me.pnlScript.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlScript.Controls.AddRange(New System.Windows.Forms.Control() {Me.rchScript, Me.lblScript, Me.btnScript})
@@ -241,6 +250,17 @@ Partial Class frmMain
         Me.btnOut.SetBounds(310, 41, 30, 22)
         Me.btnOut.Text = "..."
         grp.Controls.Add(Me.btnOut)
+        Me.btnPDFdefault = New System.Windows.Forms.Button()
+        Me.btnPDFdefault.SetBounds(344, 14, 70, 22)
+        Me.btnPDFdefault.Text = "Defaults"
+        Me.btnSettingsHide = New System.Windows.Forms.Button()
+        Me.btnSettingsHide.SetBounds(344, 41, 70, 22)
+        Me.btnSettingsHide.Text = "Hide"
+        grp.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnPDFdefault, Me.btnSettingsHide})
+        Me.btnSettings = New System.Windows.Forms.Button()
+        Me.btnSettings.SetBounds(770, 56, 68, 18)
+        Me.btnSettings.Text = "Settings"
+        Me.Controls.Add(Me.btnSettings)
     End Sub
 
     ''' <summary>A group of the PDF settings at column x, row y, with a font list and a size box where asked.</summary>
