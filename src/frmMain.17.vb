@@ -164,7 +164,7 @@ Partial Public Class frmMain
 
 
         ' Only table type 2 is scanned; every other type reports no sheets.
-        If iFileNumber <> 2 Then Return 0
+        If glngDatabase <> 2 Then Return 0
         Try
             ifRet = 0
 

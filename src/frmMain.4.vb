@@ -84,12 +84,12 @@ Partial Public Class frmMain
                 'Convert XLS to MDB
                 strTempExt = UCase(Mid(strFileName, InStrRev(strFileName, ".") + 1))
                 If strTempExt = "MDB" Then
-                    ' iFileNumber codes: 1 Access, 2 Excel, 3 Word, 4 text. The tree label and the
+                    ' glngDatabase codes: 1 Access, 2 Excel, 3 Word, 4 text. The tree label and the
                     ' bracketing below test these values.
-                    iFileNumber = 1 'This is Access database
-                    strConnect = "Provider=Microsoft.JET.OLEDB.4.0;Data Source = " & strFileName
+                    glngDatabase = 1 'This is Access database
+                    gstrConnectionString = "Provider=Microsoft.JET.OLEDB.4.0;Data Source = " & strFileName
                 ElseIf strTempExt = "XLS" Then
-                    iFileNumber = 2 'This is Excel
+                    glngDatabase = 2 'This is Excel
                     If showDialogOnXlsConvert Then
                         ShowProgress(0, "Open " & m_DataSourceName)
                         frmConvMode = New frmXlsConvertMode
@@ -101,7 +101,7 @@ Partial Public Class frmMain
                     ' Only this branch reads the workbook directly. Otherwise it is converted and
                     ' the temporary database is opened instead.
                     If fastMode Then
-                        strConnect = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strFileName & _
+                        gstrConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strFileName & _
                             ";Extended Properties=" & IIf(_AllowHdr, """Excel 8.0;""", """Excel 8.0;hdr=no""")
                     Else
                         ' bExIgnoreHdr is cleared before every Xls2Mdb call, so the conversion
@@ -122,11 +122,11 @@ Partial Public Class frmMain
                         ' end with a path separator. Excel, Word and text conversions all open
                         ' this same file.
                         strFileName = g_strTempDirectory & "TEMP_XLS.mdb"
-                        strConnect = "Provider=Microsoft.JET.OLEDB.4.0;Data Source = " & strFileName
+                        gstrConnectionString = "Provider=Microsoft.JET.OLEDB.4.0;Data Source = " & strFileName
                     End If
                 ElseIf strTempExt = "DOC" Or strTempExt = "DOCX" Then
                     'Convert DOC to MDB
-                    iFileNumber = 3 'This is Word
+                    glngDatabase = 3 'This is Word
                     bOK = Doc2Mdb()
                     If bOK = False Then
                         Me.prgrBar.Visible = False
@@ -139,9 +139,9 @@ Partial Public Class frmMain
                         Exit Sub
                     End If
                     strFileName = g_strTempDirectory & "TEMP_XLS.mdb"
-                    strConnect = "Provider=Microsoft.JET.OLEDB.4.0;Data Source = " & strFileName
+                    gstrConnectionString = "Provider=Microsoft.JET.OLEDB.4.0;Data Source = " & strFileName
                 Else
-                    iFileNumber = 4 'This is Text file
+                    glngDatabase = 4 'This is Text file
                     ' True when the caller passed a file name rather than choosing one in the
                     ' dialog.
                     bOK = Txt2Mdb(Not (FileName = ""))
@@ -156,21 +156,21 @@ Partial Public Class frmMain
                         Exit Sub
                     End If
                     strFileName = g_strTempDirectory & "TEMP_XLS.mdb"
-                    strConnect = "Provider=Microsoft.JET.OLEDB.4.0;Data Source = " & strFileName
+                    gstrConnectionString = "Provider=Microsoft.JET.OLEDB.4.0;Data Source = " & strFileName
                 End If
 
                 Me.Refresh()
                 ShowProgress(60, "Define names of Excel spreadsheets")
                 ' The sheet list is needed only when the workbook is read through OLE DB.
                 ' Converted sources are filtered by nothing.
-                If iFileNumber = 2 And fastMode Then
+                If glngDatabase = 2 And fastMode Then
                     m_XlsSheets = SheetsList()
                 End If
                 Me.Refresh()
                 ShowProgress(70, "Define names of Excel spreadsheets")
 
                 'Open database connection
-                cnData = New OleDb.OleDbConnection(strConnect)
+                cnData = New OleDb.OleDbConnection(gstrConnectionString)
                 Me.DataGrid1.Visible = False        'We need to hide grid to prevent refresh error
                 Me.lblTarget.Text = "PDF Settings"
 
@@ -200,8 +200,8 @@ Partial Public Class frmMain
                 Me.tvwData.Nodes(0).Nodes.Add(ndBase)
 
                 'Add database type node
-                ndBase = New TreeNode("DataBase Type=" & IIf(FileName = "", IIf(iFileNumber = 1, "MS Access", IIf(iFileNumber = 2, "MS Excel", IIf(iFileNumber = 3, "MS Word", IIf(iFileNumber = 4, "Text file", "Oracle")))), "ODBC"))
-                ndBase.Tag = "DBType"	'iFileNumber = 5 is ODBC type
+                ndBase = New TreeNode("DataBase Type=" & IIf(FileName = "", IIf(glngDatabase = 1, "MS Access", IIf(glngDatabase = 2, "MS Excel", IIf(glngDatabase = 3, "MS Word", IIf(glngDatabase = 4, "Text file", "Oracle")))), "ODBC"))
+                ndBase.Tag = "DBType"	'glngDatabase = 5 is ODBC type
                 Me.tvwData.Nodes(0).Nodes(0).Nodes.Add(ndBase)
 
                 'Add database name node
@@ -219,7 +219,7 @@ Partial Public Class frmMain
 
                     'Check if at least 1 xls spreadsheet from iSheets is check in list
                     pos = 0
-                    If iFileNumber = 2 And fastMode Then
+                    If glngDatabase = 2 And fastMode Then
                         ' With a sheet list, a table is shown only if its name matches one of the
                         ' m_XlsSheets entries in sSheets_ once the surrounding quotes and trailing
                         ' "$" are removed, e.g. "'My Sheet$'" becomes "My Sheet".
@@ -293,7 +293,7 @@ Partial Public Class frmMain
                         Me.tvwData.Nodes(0).Nodes(nSh).Nodes(0).Nodes.Add(ndBase)
                         'End of table properties
 
-                        comData = New OleDb.OleDbCommand("SELECT * FROM " & IIf(iFileNumber <> 5, "[", "") & objDataType & IIf(iFileNumber <> 5, "]", ""), cnData)
+                        comData = New OleDb.OleDbCommand("SELECT * FROM " & IIf(glngDatabase <> 5, "[", "") & objDataType & IIf(glngDatabase <> 5, "]", ""), cnData)
                         ' The reader is used only for its schema table; no data rows are read.
                         rdData = comData.ExecuteReader
                         iTable = rdData.GetSchemaTable

@@ -67,8 +67,8 @@ Partial Public Class frmMain
     Private libPath As String = g_strTempDirectory
 
     ' The opened source.
-    Private strConnect, strDbTitle, strTblName, strTblnQry, strDatabase As String
-    Private iFileNumber, iFilterIndexIn As Integer
+    Private strDbTitle, strTblName, strTblnQry, strDatabase As String
+    Private iFilterIndexIn As Integer
     Private bNew, bExIgnoreHdr, bFieldNamesChanged, bTableExists As Boolean
     Private SheetNames() As String
     Private TableName, ODBCTableName As String
@@ -142,7 +142,7 @@ Partial Public Class frmMain
     ''' <summary>Loads the source table strTblName into m_DataSet.</summary>
     Private Sub iRecOptions()
         m_DataSet = New DataSet
-        Using da As New OleDb.OleDbDataAdapter("SELECT * FROM [" & strTblName & "]", strConnect)
+        Using da As New OleDb.OleDbDataAdapter("SELECT * FROM [" & strTblName & "]", gstrConnectionString)
             da.Fill(m_DataSet, strTblName)
         End Using
     End Sub

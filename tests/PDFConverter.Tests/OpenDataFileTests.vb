@@ -51,9 +51,14 @@ Public Class OpenDataFileTests
         Next
     End Sub
 
-    ''' <summary>Clicks File > Open, answers the open dialog with the file and the Excel mode dialog with
-    ''' the mode; returns the caption and text of each message shown, which is closed.</summary>
+    ''' <summary>Clicks File > Open and answers as below.</summary>
     Private Shared Function OpenFile(ByVal form As PDFConverter.frmMain, ByVal fileName As String, Optional ByVal fast As Boolean = True) As String
+        Return Answered(Sub() form.GetType().GetMethod("OpenToolStripMenuItem_Click", Flags).Invoke(form, {Nothing, EventArgs.Empty}), fileName, fast)
+    End Function
+
+    ''' <summary>Runs the action, answering the open dialog with the file and the Excel mode dialog with
+    ''' the mode; returns the caption and text of each message shown, which is closed.</summary>
+    Private Shared Function Answered(ByVal action As Action, Optional ByVal fileName As String = "", Optional ByVal fast As Boolean = True) As String
         Dim shown As String = ""
         Dim answer As New Timer With {.Interval = 100}
         AddHandler answer.Tick, Sub()
@@ -72,7 +77,7 @@ Public Class OpenDataFileTests
                                 End Sub
         Try
             answer.Start()
-            form.GetType().GetMethod("OpenToolStripMenuItem_Click", Flags).Invoke(form, {Nothing, EventArgs.Empty})
+            action()
         Finally
             answer.Dispose()
         End Try
@@ -110,6 +115,9 @@ Public Class OpenDataFileTests
         Assert.Equal("DataBase Type=MS Access", tree.Nodes(0).Nodes(0).Nodes(0).Text)
         Assert.Equal("Columns = 2, Rows = 3: Name, Age", Table(form, "People"))
         Assert.Equal("Source: " & mdb, CType(Member(form, "lblSource"), Label).Text)
+        ' The opened file is the source the tree's table nodes load from.
+        Assert.Equal("", Answered(Sub() tree.SelectedNode = tree.Nodes(0).Nodes(1)))
+        Assert.Equal(3, CType(Member(form, "objDS"), DataSet).Tables("People").Rows.Count)
     End Sub
 
     ' book.xls is small.xls's workbook with the sheet list that Excel writes in its document summary,
