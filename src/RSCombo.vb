@@ -14,8 +14,10 @@ Public Class RSCombo
 
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
 
-        ' Messages with code 257 are dropped here and never reach the base ComboBox.
-        If m.Msg = 257 Then
+        ' Key-up messages (257) are dropped here and never reach the base ComboBox. Windows sends
+        ' those of an editable combo to its text box, which still raises KeyUp, so only a
+        ' DropDownList combo, which has no text box, loses them; Mono sends them all here.
+        If m.Msg = 257 And DropDownStyle = ComboBoxStyle.DropDownList Then
             Exit Sub
         End If
         MyBase.WndProc(m)

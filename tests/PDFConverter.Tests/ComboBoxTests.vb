@@ -1,0 +1,47 @@
+Imports System.Windows.Forms
+Imports PDFConverter
+
+Public Class KeyedComboBox : Inherits DataGridComboBox
+    Public Sub Type(ByVal keys As String)
+        OnGotFocus(EventArgs.Empty)
+        For Each c As Char In keys
+            SelectedText = c
+        Next
+    End Sub
+    Public Sub Release(ByVal key As Keys)
+        OnKeyUp(New KeyEventArgs(key))
+    End Sub
+End Class
+
+Public Class DataGridComboBoxTests
+
+    <Fact>
+    Public Sub TypingCompletesAndTheHotKeyPicksFromTheDictionary()
+        Dim cities As New DataTable("Cities")
+        cities.Columns.Add("Code")
+        cities.Columns.Add("Name")
+        For Each city As String In {"Bergen", "Oslo", "Oxford", "Paris"}
+            cities.Rows.Add(CStr(cities.Rows.Count + 1), city)
+        Next
+        Dim host As New Form
+        Dim combo As New KeyedComboBox With {.DataSource = cities, .DisplayMember = "Name", .ValueMember = "Code",
+                                             .SearchInList = True, .HotKey = Keys.F2, .ChildFields = {""}}
+        host.Controls.Add(combo)
+        host.Show()
+        combo.Type("ox")
+        Assert.Equal("Oxford", combo.Text)
+
+        Dim startRow As Integer = -1
+        GridHost.WhenDialogOpens(Sub(dictionary)
+                                     Dim grid As DataGrid = dictionary.Controls.Find("DataGrid1", True)(0)
+                                     startRow = grid.CurrentRowIndex
+                                     grid.CurrentRowIndex = 3
+                                     GridHost.Click(dictionary.Controls.Find("btnOk", True)(0))
+                                 End Sub)
+        combo.Release(Keys.F2)
+        Assert.Equal(2, startRow)
+        Assert.Equal("Paris", combo.Text)
+        host.Dispose()
+    End Sub
+
+End Class
