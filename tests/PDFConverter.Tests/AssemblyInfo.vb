@@ -1,2 +1,0 @@
-' Windows Forms under Mono keeps one message queue per thread: the tests run one at a time.
-<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
