@@ -455,6 +455,15 @@ End Property
         MyBase.OnKeyDown(ke)
     End Sub
 
+    ''' <summary>
+    ''' Enter clicks the focused button, as Windows does for a form's focused IButtonControl. Mono's
+    ''' form clicks its AcceptButton instead unless the focused control is its own Button class.
+    ''' </summary>
+    Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+        If keyData = Keys.Enter Then PerformClick() : Return True
+        Return MyBase.ProcessDialogKey(keyData)
+    End Function
+
     Protected Overrides Sub OnKeyUp(ByVal e As KeyEventArgs)
         MyBase.OnKeyUp(e)
     End Sub

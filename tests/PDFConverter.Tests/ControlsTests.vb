@@ -120,6 +120,22 @@ Public Class ButtonTests
     End Sub
 
     <Fact>
+    Public Sub EnterClicksTheFocusedButtonNotTheDefaultOne()
+        Dim f As New Form
+        Dim run As New PDFConverter.Button, ok As New PDFConverter.Button With {.Left = 100}
+        Dim clicked As String = ""
+        AddHandler run.Click, Sub() clicked = "run"
+        AddHandler ok.Click, Sub() clicked = "ok"
+        f.Controls.AddRange({run, ok})
+        f.AcceptButton = ok
+        f.Show()
+        run.Focus()
+        run.PreProcessMessage(Message.Create(run.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero))
+        Assert.Equal("run", clicked)
+        f.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub ClickSetsTheFormsDialogResult()
         Dim f As New Form
         Dim b As New PDFConverter.Button With {.DialogResult = DialogResult.OK}
