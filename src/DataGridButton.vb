@@ -159,9 +159,8 @@ Public Class DataGridButtonColumnStyle
                 advloopticker = "<"
             End If
         Else
-            ' one row back
-            Me.m_CurrencyManagerForSubTable.Position = m_lastrowno - 1
-            ' The row above sets the limit that this row's level is checked against.
+            ' The row above sets the limit that this row's level is checked against. It is read by
+            ' index: moving the position there would make the grid edit that row instead.
             posstart = InstrX(ConvertColumnValueToString(Me.GetColumnValueAtRow(Source, Rownum - 1)))
 
         End If
@@ -239,7 +238,7 @@ Public Class DataGridButtonColumnStyle
         Me.PaintText(g, Bounds, txt, AlignToRight)
     End Sub
 
-    Protected Overloads Sub Paint(ByVal g As Graphics, ByVal Bounds As Rectangle, ByVal Source As System.Windows.Forms.CurrencyManager, ByVal RowNum As Integer, ByVal BackBrush As Brush, ByVal ForeBrush As Brush, ByVal AlignToRight As Boolean)
+    Protected Overrides Sub Paint(ByVal g As Graphics, ByVal Bounds As Rectangle, ByVal Source As System.Windows.Forms.CurrencyManager, ByVal RowNum As Integer, ByVal BackBrush As Brush, ByVal ForeBrush As Brush, ByVal AlignToRight As Boolean)
         Dim txt As String = ConvertColumnValueToString(Me.GetColumnValueAtRow(Source, RowNum))
         Me.PaintText(g, Bounds, txt, BackBrush, ForeBrush, AlignToRight)
     End Sub

@@ -313,7 +313,7 @@ Public Class DataGridLabelColumn
     End Sub
 
     'Paint routine that supports RTL (bad homonym... RTL... LTR... BIDI text)
-    Protected Overloads Sub Paint(g As Graphics, Bounds As System.Drawing.Rectangle,
+    Protected Overrides Sub Paint(g As Graphics, Bounds As System.Drawing.Rectangle,
                                               Source As CurrencyManager, RowNum As Integer,
                                               BackBrush As System.Drawing.Brush, ForeBrush As System.Drawing.Brush, AlignToRight As Boolean)
         'Grab the value

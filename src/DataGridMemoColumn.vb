@@ -136,7 +136,7 @@ Public Class DataGridMemoColumn
         ' Let another sub do the actual drawing.
         Paint(g, Bounds, Value, AlignToRight)
     End Sub 'Overload
-    Protected Overloads Sub Paint(ByVal g As System.Drawing.Graphics, _
+    Protected Overrides Sub Paint(ByVal g As System.Drawing.Graphics, _
                                   ByVal Bounds As System.Drawing.Rectangle, _
                                   ByVal Source As System.Windows.Forms.CurrencyManager, _
                                   ByVal RowNum As Integer, _
