@@ -40,6 +40,23 @@ Public Class GridHost : Inherits Form
         t.Start()
     End Sub
 
+    ''' <summary>A left click in the middle of a cell, as the grid receives it from the mouse.</summary>
+    Public Sub ClickCell(ByVal row As Integer, ByVal col As Integer)
+        Dim r As Rectangle = Grid.GetCellBounds(row, col)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, r.X + r.Width \ 2, r.Y + r.Height \ 2, 0)
+        For Each name As String In {"OnMouseDown", "OnMouseUp"}
+            GetType(DataGrid).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Grid, {e})
+        Next
+    End Sub
+
+    ''' <summary>The colour the grid shows in the middle of a cell.</summary>
+    Public Function CellColor(ByVal row As Integer, ByVal col As Integer) As Color
+        Dim bmp As New Bitmap(Grid.Width, Grid.Height)
+        Grid.DrawToBitmap(bmp, New Rectangle(0, 0, Grid.Width, Grid.Height))
+        Dim r As Rectangle = Grid.GetCellBounds(row, col)
+        Return bmp.GetPixel(r.Right - 3, r.Y + r.Height \ 2)
+    End Function
+
     Public Shared Sub Click(ByVal c As Control)
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
     End Sub
@@ -51,7 +68,7 @@ Public Class GridColumnTests
     Public Sub LevelButtonCyclesBetweenOneAndOneMoreThanTheRowAbove()
         Dim host As New GridHost("Lvl", "> ", "> ")
         host.AddColumn(New DataGridButtonColumnStyle(20, host.Manager, host.Grid), "Lvl")
-        host.Grid.CurrentCell = New DataGridCell(1, 0)
+        host.ClickCell(1, 0)
         Dim btn As DataGridButton = host.Grid.Controls.OfType(Of DataGridButton).Single
         Assert.False(btn.IsDisposed)
         btn.PerformClick()
@@ -78,11 +95,12 @@ Public Class GridColumnTests
     End Sub
 
     <Fact>
-    Public Sub LabelColumnShowsItsLabelOverTheGrid()
+    Public Sub LabelColumnPaintsAndShowsItsLabelOverTheGrid()
         Dim host As New GridHost("Notes", "long text")
         Dim col As New DataGridLabelColumn
         host.AddColumn(col, "Notes")
         Assert.Same(host.Grid, col.Label.Parent)
+        Assert.Equal(host.Style.BackColor.ToArgb, host.CellColor(0, 0).ToArgb)
         host.Dispose()
     End Sub
 
