@@ -83,8 +83,8 @@ Public Class DataGridButtonColumnStyle
         For looper As Integer = 1 To posend
             Btn.Text = Btn.Text & ">" & " "
         Next
-        ' Edit moved the position to the row above and back. Setting it here again makes sure the
-        ' value is written and committed to the edited row.
+        ' Setting the position to the edited row makes sure the value is written and committed to
+        ' that row.
         Me.m_CurrencyManagerForSubTable.Position = m_lastrowno
         Me.SetColumnValueAtRow(Me.m_CurrencyManagerForSubTable, m_lastrowno, Btn.Text)
         Invalidate()
