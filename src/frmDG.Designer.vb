@@ -78,7 +78,6 @@ Partial Class frmDG
         Me.ClientSize = New System.Drawing.Size(292, 250)
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.pnl, Me.DataGrid1})
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
-        Me.KeyPreview = True
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "frmDG"

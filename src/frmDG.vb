@@ -353,7 +353,16 @@ Public Class frmDG
 
     End Sub
 
-    Private Sub keypressed(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    ''' <summary>
+    ''' Every key of the form passes keypressed first: the grid takes Escape for its cell editor
+    ''' before any KeyDown event is raised.
+    ''' </summary>
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+        keypressed(Me, New KeyEventArgs(keyData))
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
+
+    Private Sub keypressed(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         If e.KeyCode = Keys.Escape Then
             ' Escape returns the starting row, so the caller sees no change.
             ReturnRow = StartRow

@@ -15,8 +15,7 @@ End Class
 
 Public Class DataGridComboBoxTests
 
-    <Fact>
-    Public Sub TypingCompletesAndTheHotKeyPicksFromTheDictionary()
+    Private Function CityCombo() As KeyedComboBox
         Dim cities As New DataTable("Cities")
         cities.Columns.Add("Code")
         cities.Columns.Add("Name")
@@ -29,6 +28,12 @@ Public Class DataGridComboBoxTests
         host.Controls.Add(combo)
         host.Show()
         combo.Type("ox")
+        Return combo
+    End Function
+
+    <Fact>
+    Public Sub TypingCompletesAndTheHotKeyPicksFromTheDictionary()
+        Dim combo As KeyedComboBox = CityCombo()
         Assert.Equal("Oxford", combo.Text)
 
         Dim startRow As Integer = -1
@@ -41,7 +46,22 @@ Public Class DataGridComboBoxTests
         combo.Release(Keys.F2)
         Assert.Equal(2, startRow)
         Assert.Equal("Paris", combo.Text)
-        host.Dispose()
+        combo.FindForm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub EscapeInTheDictionaryKeepsTheStartRow()
+        Dim combo As KeyedComboBox = CityCombo()
+        GridHost.WhenDialogOpens(Sub(dictionary)
+                                     Dim grid As DataGrid = dictionary.Controls.Find("DataGrid1", True)(0)
+                                     grid.CurrentRowIndex = 3
+                                     grid.Focus()
+                                     grid.PreProcessMessage(Message.Create(grid.Handle, &H100, New IntPtr(Keys.Escape), IntPtr.Zero))
+                                     If dictionary.Visible Then dictionary.Close()
+                                 End Sub)
+        combo.Release(Keys.F2)
+        Assert.Equal("Oxford", combo.Text)
+        combo.FindForm.Dispose()
     End Sub
 
 End Class
