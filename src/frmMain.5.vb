@@ -54,6 +54,9 @@ Partial Public Class frmMain
 				newStr = Replace(Application.ExecutablePath, objFileInfo.OriginalFilename, "")
 				newStr = Replace(newStr, UCase(objFileInfo.OriginalFilename), "")
 				strNewFileName = newStr & "TEMP.csv"
+				' The exported table is named after the table asked for (a query gives "Query"), the tree after the DSN.
+				ODBCTableName = LastConnectionString
+				strDbTitle = LastDSN
 				Call ReadSource(strNewFileName)
 				' The CSV path builds its own view, so none of the database steps below run.
 				Exit Sub

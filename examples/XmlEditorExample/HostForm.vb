@@ -18,6 +18,7 @@ Public Class HostForm
         editor = New PDFConverter.ᡂ With {.Dock = DockStyle.Fill}
         pages.TabPages.Add("XML Editor")
         pages.TabPages(0).Controls.Add(editor)
+        pages.TabPages.Add("Controls") : pages.TabPages(1).Controls.Add(New ControlsPage With {.Dock = DockStyle.Fill})
         Controls.Add(pages)
         If args.Length > 0 Then fileName = args(0) : editor.ᡖᙂ(fileName)
     End Sub
