@@ -21,7 +21,7 @@ Partial Public Class frmMain
 		Dim marker As String
 		Dim LenX As Long
 
-		hd = ToDoc
+		hd = m_DataSourceName
 		Dim poc As Long
 		marker = ""
 		poc = InStrRev(hd, ".")
@@ -41,7 +41,8 @@ Partial Public Class frmMain
 					Try
 						oDoc = oApp.Documents.Open(strFileName)
 						oDoc.Activate()
-						fromwhere = Trim(oDoc.Range(0).Text)
+						' Word ends each paragraph with a CR; as in the binary reading below, each becomes a line.
+						fromwhere = Replace(Trim(oDoc.Range(0).Text), vbCr, vbLf)
 						oDoc.Close()
 
 					Catch ex As Exception
@@ -261,7 +262,7 @@ Partial Public Class frmMain
 		Try
 			If Not bFlag Then Return
 
-			If DirePozitio < 5 And (tvwData.Nodes(0).Checked And Not chTables _
+			If glngDatabase < 5 And (tvwData.Nodes(0).Checked And Not chTables _
 				Or Not tvwData.Nodes(0).Checked And chTables) Then
 
 
