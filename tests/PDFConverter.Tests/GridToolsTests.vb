@@ -58,9 +58,7 @@ Public Class GridToolsTests
         Dim form As New PDFConverter.frmMain
         SetField(form, "gstrConnectionString", connect)
         SetField(form, "blnNotRegistered", Not registered)
-        Program.GetType("PDFConverter.LicenseData").GetField("gblnNotRegistered").SetValue(Nothing, Not registered)
-        ' The label that covers the grid while a table loads.
-        If Field(form, "_lblOpenTable") Is Nothing Then form.GetType().GetProperty("lblOpenTable", Members).SetValue(form, New Label)
+        PDFConverter.LicenseData.gblnNotRegistered = Not registered
         Run(form, "tvwData_AfterSelect", form, New TreeViewEventArgs(New TreeNode("Sales") With {.Tag = "Table"}))
         Return form
     End Function
@@ -137,8 +135,8 @@ Public Class GridToolsTests
         Try
             WhenShown(Of PDFConverter.frmDGVOptions)(Sub(options)
                                                          ' What the font dialog leaves.
-                                                         GridOption("sFrmFontName", "DejaVu Serif")
-                                                         GridOption("iFrmFontSize", 12.0F)
+                                                         PDFConverter.GridOptions.sFrmFontName = "DejaVu Serif"
+                                                         PDFConverter.GridOptions.iFrmFontSize = 12
                                                          Field(options, "chbAlter").Checked = True
                                                          Field(options, "btnAltBackColor").BackColor = Color.LightGreen
                                                          Field(options, "btnOk").PerformClick()
@@ -148,8 +146,8 @@ Public Class GridToolsTests
             Assert.Equal(Color.LightGreen.ToArgb(), Grid(form).AlternatingRowsDefaultCellStyle.BackColor.ToArgb())
             Run(form, "frmMain_FormClosing", form, New FormClosingEventArgs(CloseReason.UserClosing, False))
 
-            GridOption("sFrmFontName", "Arial")
-            GridOption("_DataGridAltBackColor", "0")
+            PDFConverter.GridOptions.sFrmFontName = "Arial"
+            PDFConverter.GridOptions._DataGridAltBackColor = "0"
             Dim again As New PDFConverter.frmMain
             Run(again, "LoadGlobVars")
             Run(again, "ApplyDGVOptions")
@@ -202,12 +200,8 @@ Public Class GridToolsTests
         Field(dialog, "btnFilter").PerformClick()
     End Sub
 
-    Private Shared Sub GridOption(ByVal name As String, ByVal value As Object)
-        Program.GetType("PDFConverter.GridOptions").GetField(name).SetValue(Nothing, value)
-    End Sub
-
     Public Sub Dispose() Implements IDisposable.Dispose
-        Program.GetType("PDFConverter.LicenseData").GetField("gblnNotRegistered").SetValue(Nothing, True)
+        PDFConverter.LicenseData.gblnNotRegistered = True
     End Sub
 
 End Class
