@@ -68,7 +68,14 @@ Public Class DataGridMemoColumn
 
     Protected Overrides Sub Edit(ByVal Source As System.Windows.Forms.CurrencyManager, ByVal Rownum As Integer, ByVal Bounds As System.Drawing.Rectangle, ByVal [ReadOnly] As Boolean, ByVal InstantText As String, ByVal CellIsVisible As Boolean)
         'Edit only if the cell is visible
-        If CellIsVisible Then
+        If CellIsVisible And [ReadOnly] Then
+            ' A read-only cell opens the memo viewer, and nothing is written back.
+            Dim viewer As New frmMemoBox
+            viewer.Text = _MemoCaption
+            viewer.rchtbMemo.Text = ConvertToString(GetColumnValueAtRow(Source, Rownum))
+            viewer.ShowDialog()
+            viewer.Dispose()
+        ElseIf CellIsVisible Then
             ' create  a new memo text box
             Dim memo As New frmMemoTxtBox
             ' Read the text before Dispose, since the window's controls are gone afterwards.

@@ -20,7 +20,7 @@ Partial Public Class frmMain
         Dim AllSubKeys As String()
         Dim ix As Integer
 
-        ' The empty Catch makes every failure in this block silent. Without write access to
+        ' The Catch takes every failure in this block. Without write access to
         ' HKEY_LOCAL_MACHINE the keys are not created and rootDir is not written, but loading
         ' continues with the user settings below.
         Try
@@ -80,6 +80,12 @@ Partial Public Class frmMain
             ' rewritten on every start.
             rPDFConverter.SetValue("rootDir", Application.ExecutablePath)
         Catch ex As Exception
+            ' Windows Vista (NT 6) and later refuse these writes to a user without administrator rights.
+            If Environment.OSVersion.Platform = PlatformID.Win32NT And Environment.OSVersion.Version.Major >= 6 Then
+                Dim vista As New frmVistaEvaluation
+                vista.curAppName = "PDF Converter"
+                vista.Show()
+            End If
         End Try
 
         'Program Defaults Values: Get or initialize

@@ -109,6 +109,7 @@ Partial Public Class frmMain
             ' PerformClick runs the button's Click handler as if the user had pressed it.
             btnSourceTarget.PerformClick()
         End If
+        CreateDtdModuleToolStripMenuItem.PerformClick()
 
     End Sub
 

@@ -383,12 +383,11 @@ Partial Public Class frmMain
         Try
             Try
                 ' If DataSource is not a DataTable, this conversion throws. The data is then read
-                ' from dsCode's table named by Globals.DGVTitle.
+                ' from the table that BindingSource1 shows.
                 wrkData = DataGridView1.DataSource
             Catch ex As Exception
                 Try
-                    Dim cm As CurrencyManager = Me.BindingContext(dsCode.Tables(ip_tbl_Distinct), DataGridView1.DataMember)
-                    wrkData = DirectCast(cm.List, System.Data.DataView).Table
+                    wrkData = DirectCast(BindingSource1.List, System.Data.DataView).Table
                 Catch ex2 As Exception
                     Return Nothing
                 End Try

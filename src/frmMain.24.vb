@@ -312,7 +312,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub XmlAdvance_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub XmlAdvance_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles XmlAdvance.Click
         lblStatus.Text = "Open XML file to convert"
         StatusStrip1.Refresh()
         Dim fAdvance As String

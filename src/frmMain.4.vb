@@ -171,6 +171,8 @@ Partial Public Class frmMain
 
                 'Open database connection
                 cnData = New OleDb.OleDbConnection(strConnect)
+                ' The tree's tables are read, and the XML builders work, through this connection.
+                gstrConnectionString = strConnect : FileIni.strConn = strConnect : FileIni.Provider = iFileNumber
                 Me.DataGrid1.Visible = False        'We need to hide grid to prevent refresh error
                 Me.lblTarget.Text = "PDF Settings"
 

@@ -59,6 +59,7 @@ Partial Public Class frmMain
 				Exit Sub
 			End If
 			tvwData.ContextMenuStrip = Me.mnutvwData
+			FileIni.strConn = gstrConnectionString : FileIni.Provider = glngDatabase
 			Me.Refresh()
 			Call ShowProgress(20, "Open Database connection")
 			Dim ds As DataSet = New DataSet

@@ -33,7 +33,7 @@ Partial Public Class frmMain
 
         Dim i As Integer
 
-        i = 0
+        i = CheckedTables()
 
         If FileIni.iMode Then
             If (i = 0 Or Not (DataGrid1.Visible Or DataGridView1.Visible)) Then
@@ -193,6 +193,7 @@ Partial Public Class frmMain
 
             Me.prgrBar.Visible = False
             Me.lblPrg.Visible = False
+            ShowScript("DTD module", strDtd)
 
         Catch ex As Exception
             Me.prgrBar.Visible = False
@@ -260,7 +261,7 @@ Partial Public Class frmMain
 
         Dim i As Integer
 
-        i = 0
+        i = CheckedTables()
 
         If FileIni.iMode Then
             ' An empty TableName means the run shows the progress bar. A given name is written
@@ -435,7 +436,7 @@ Partial Public Class frmMain
                             ' OLE DB parameters are matched by position, not by name, so they must
                             ' be added in the order of the ? marks. Appending "" turns a Nothing
                             ' value into an empty string.
-                            cmdD.Parameters.AddWithValue("fileName", FileIni.strCurr & "")
+                            cmdD.Parameters.AddWithValue("fileName", strFileName & "")
                             ' Single quotes in the table name are stored and looked up as double
                             ' quotes. The same replacement appears in every query on Sets and must
                             ' stay identical or saved settings will not be found.
@@ -471,7 +472,7 @@ Partial Public Class frmMain
                             ' order must stay the same as the list selected from Sets.
                             sSQL = "Insert into TempSet Select ColumnName, Type, Constant, Virtual, Translate_, LookUpKey, Query from Sets where fileName=? and tableName=?"
                             Dim cmd1 As New OleDbCommand(sSQL, ac)
-                            cmd1.Parameters.AddWithValue("fileName", FileIni.strCurr & "")
+                            cmd1.Parameters.AddWithValue("fileName", strFileName & "")
                             cmd1.Parameters.AddWithValue("tableName", Replace(strTableName, "'", """"))
                             cmd1.ExecuteNonQuery()
                             cmd1.Cancel()
@@ -568,7 +569,7 @@ Partial Public Class frmMain
 
                             sSQL = "Select * from Sets where fileName=? and tableName=?"
                             Dim cmdD As New OleDbCommand(sSQL, ac)
-                            cmdD.Parameters.AddWithValue("fileName", FileIni.strCurr & "")
+                            cmdD.Parameters.AddWithValue("fileName", strFileName & "")
                             cmdD.Parameters.AddWithValue("tableName", Replace(strTableName, "'", """"))
 
                             cmdD.CommandType = CommandType.Text
@@ -737,6 +738,7 @@ Partial Public Class frmMain
 
 
             ac.Close()
+            ShowScript("TransX schema", strTransXSchema)
 
             If booProg = True Then
                 Me.Refresh()

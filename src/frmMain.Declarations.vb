@@ -202,7 +202,7 @@ End Enum
 
 ''' <summary>Column kinds, as XlsColDataType numbers them.</summary>
 Public Enum enuColDataType
-    [String] = 0
+    [String] = 1
     General = 4
     DateTime = 2
     Numeric = 3
@@ -236,6 +236,6 @@ End Module
 ''' connection rather than from the grid.</summary>
 Module FileIni
     Public iMode, iGetOrCreate, g_blnScSqlConn As Boolean
-    Public strConn As String = "", strCurr As String = ""
+    Public strConn As String = ""
     Public Provider As Integer
 End Module

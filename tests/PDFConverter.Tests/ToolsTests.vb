@@ -1,0 +1,254 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+
+' The Tools menu's dialogs and the tree's XML builders, run through the main window the dialogs reach as
+' frmMain (My.Forms' default instance), on a table made for the purpose.
+Public Class ToolsTests
+
+    Private Shared Function OleDb(ByVal name As String, ByVal ParamArray args As Object()) As Object
+        Return Activator.CreateInstance(GetType(PDFConverter.DataTableDistinct).Assembly.GetType("System.Data.OleDb." & name), args)
+    End Function
+
+    Private Shared Function Main() As PDFConverter.frmMain
+        Dim forms As Object = GetType(PDFConverter.frmMain).Assembly.GetType("PDFConverter.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        Dim form As PDFConverter.frmMain = forms.GetType().GetProperty("frmMain").GetValue(forms)
+        If Not form.Visible Then
+            Using Answer("PDF Converter", "&Start")
+                form.Show()
+            End Using
+        End If
+        Return form
+    End Function
+
+    ''' <summary>Clicks the button with the given text on the window with the given title as soon as it shows.</summary>
+    Private Shared Function Answer(ByVal title As String, ByVal button As String) As Timer
+        Dim answerer As New Timer With {.Interval = 100}
+        AddHandler answerer.Tick, Sub()
+                                      Dim f As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(o) o.Text = title And o.Visible And Not TypeOf o Is PDFConverter.frmMain)
+                                      Dim b As Object = If(f Is Nothing, Nothing, f.Controls.Cast(Of Control)().FirstOrDefault(Function(c) c.Text = button))
+                                      If b IsNot Nothing Then
+                                          answerer.Stop()
+                                          b.PerformClick()
+                                      End If
+                                  End Sub
+        answerer.Start()
+        Return answerer
+    End Function
+
+    Private Shared Function Field(ByVal owner As Object, ByVal name As String) As Object
+        Return owner.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(owner)
+    End Function
+
+    Private Shared Sub SetField(ByVal owner As Object, ByVal name As String, ByVal value As Object)
+        owner.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).SetValue(owner, value)
+    End Sub
+
+    Private Shared Sub SetGlobal(ByVal moduleName As String, ByVal name As String, ByVal value As Object)
+        GetType(PDFConverter.frmMain).Assembly.GetType("PDFConverter." & moduleName).GetField(name).SetValue(Nothing, value)
+    End Sub
+
+    Private Shared Function Run(ByVal owner As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Return owner.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(owner, args)
+    End Function
+
+    Private Shared Function Opened(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().Last()
+    End Function
+
+    Private Shared Function Find(ByVal f As Form, ByVal name As String) As Object
+        Return f.Controls.Find(name, True)(0)
+    End Function
+
+    ''' <summary>Clicks OK on the dialog of type T as soon as it shows.</summary>
+    Private Shared Function AnswerWithOk(Of T As Form)() As Timer
+        Dim answer As New Timer With {.Interval = 100}
+        AddHandler answer.Tick, Sub()
+                                    Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                    If f IsNot Nothing AndAlso f.Visible Then
+                                        answer.Stop()
+                                        Find(f, "btnOk").PerformClick()
+                                    End If
+                                End Sub
+        answer.Start()
+        Return answer
+    End Function
+
+    Private Shared ReadOnly sections() As String = {"Options", "Positions", "XSLSetup", "Find", "ConnectDB", "XMLtags"}
+
+    Private Shared Function KeepSettings() As Object()
+        Return sections.Select(Function(section) CObj(GetAllSettings("PDFConverter", section))).ToArray()
+    End Function
+
+    Private Shared Sub RestoreSettings(ByVal kept As Object())
+        For i As Integer = 0 To sections.Length - 1
+            If kept(i) IsNot Nothing Then
+                For row As Integer = 0 To kept(i).GetUpperBound(0)
+                    SaveSetting("PDFConverter", sections(i), kept(i)(row, 0), kept(i)(row, 1))
+                Next
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Closes the main window as the user does, and starts a new one that reads the settings back.</summary>
+    Private Shared Function Restart(ByVal form As PDFConverter.frmMain) As PDFConverter.frmMain
+        Run(form, "frmMain_FormClosing", form, New FormClosingEventArgs(CloseReason.UserClosing, False))
+        Dim again As New PDFConverter.frmMain
+        Run(again, "LoadGlobVars")
+        Return again
+    End Function
+
+    <Fact>
+    Public Sub OptionsAreAppliedToTheMainWindowAndKeptAfterRestart()
+        Dim kept = KeepSettings()
+        Try
+            Dim form = Main()
+            Run(form, "LoadGlobVars")
+            CType(Field(form, "_ToolStripMenuItem18"), ToolStripMenuItem).PerformClick()
+            Dim options = Opened(Of PDFConverter.frmOptions)()
+            Find(options, "txbxWordWdth").Text = "123"
+            Run(options, "txbxWordWdth_Leave", options, EventArgs.Empty)
+            Find(options, "chbDelimit").Checked = Not Field(form, "_Delimited")
+            Dim delimited As Boolean = Find(options, "chbDelimit").Checked
+            SetField(form, "_IncludeMultiTablesOnFly", True)
+            Find(options, "btnOk").PerformClick()
+            Assert.True(options.IsDisposed)
+            Assert.True(CType(Field(form, "_tvwData"), TreeView).CheckBoxes)
+            Assert.Equal(DockStyle.Fill, CType(Field(form, "_DataGrid1"), DataGrid).Dock)
+
+            Dim again = Restart(form)
+            Assert.Equal(123, Field(again, "_LineWidth"))
+            Assert.Equal(delimited, Field(again, "_Delimited"))
+            Assert.True(Field(again, "_IncludeMultiTablesOnFly"))
+            SetField(form, "_IncludeMultiTablesOnFly", False)
+        Finally
+            RestoreSettings(kept)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MicrosMenuShowsTheKeptModules()
+        SaveSetting("PDFConverter", "Micros", "00", "a.exe*|*/opt/a.exe")
+        Try
+            CType(Field(Main(), "_MicrosInterface"), ToolStripMenuItem).PerformClick()
+            Dim micros = Opened(Of PDFConverter.frmMicros)()
+            Assert.Equal({"a.exe | /opt/a.exe"}, CType(Find(micros, "chListBox"), CheckedListBox).Items.Cast(Of String).ToArray())
+            micros.Close()
+        Finally
+            DeleteSetting("PDFConverter", "Micros")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TagSetupWritesTheMainWindowsTagsKeptAfterRestart()
+        Dim kept = KeepSettings()
+        Try
+            Dim form = Main()
+            Run(form, "LoadGlobVars")
+            CType(Field(form, "_ToolStripMenuItem15"), ToolStripMenuItem).PerformClick()
+            Dim tags = Opened(Of PDFConverter.frmTagSetup)()
+            Find(tags, "cbxTable1").Text = "sheet"
+            Find(tags, "cbxTable2").Text = ""
+            Using Answer("PDF Converter", "No")
+                Find(tags, "btnOK").PerformClick()
+            End Using
+            Assert.Equal("sheet", Field(form, "_XML_Table"))
+            Assert.Equal("sheet", Field(form, "_XML_EndTable"))
+            Assert.Equal("sheet", Field(Restart(form), "_XML_EndTable"))
+        Finally
+            RestoreSettings(kept)
+        End Try
+    End Sub
+
+    ''' <summary>A folder holding the blank AccessXML.dll (TableSet.mdb is made from it) and an Access source
+    ''' (the stand-in's SQLite file) with the table People, opened in the main window with People shown.</summary>
+    Private Shared Function OpenPeople() As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "tools" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(folder)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AccessXML.dll"), folder & "AccessXML.dll")
+        File.Copy(folder & "AccessXML.dll", folder & "people.mdb")
+        Dim cn As Object = OleDb("OleDbConnection", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & folder & "people.mdb")
+        cn.Open()
+        OleDb("OleDbCommand", "Create table People (ID int, Name text)", cn).ExecuteNonQuery()
+        OleDb("OleDbCommand", "Insert into People values (1, 'Ann')", cn).ExecuteNonQuery()
+        cn.Close()
+        SetGlobal("gbl", "strPgPath", folder)
+
+        Dim form = Main()
+        Run(form, "ReadSource", folder & "people.mdb")
+        Dim tree = CType(Field(form, "_tvwData"), TreeView)
+        tree.CheckBoxes = False
+        tree.SelectedNode = tree.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "People")
+        Directory.CreateDirectory(Field(form, "_OutputPathXSL"))
+        Return folder
+    End Function
+
+    Private Shared Function Rows(ByVal folder As String, ByVal sql As String) As String()
+        Dim cn As Object = OleDb("OleDbConnection", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & folder & "TableSet.mdb")
+        Dim table As New DataTable
+        OleDb("OleDbDataAdapter", sql, cn).Fill(table)
+        Return table.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray()
+    End Function
+
+    Private Shared Function Script(ByVal form As PDFConverter.frmMain) As String
+        Return CType(Field(form, "_rchScript"), RichTextBox).Text
+    End Function
+
+    <Fact>
+    Public Sub ScenarioRowsAreWrittenToTableSetAndReadBack()
+        Dim folder As String = OpenPeople()
+        Dim form = Main()
+        Dim menu = CType(Field(form, "_PredefinedXmlTransformationScenarioToolStripMenuItem"), ToolStripMenuItem)
+        Using AnswerWithOk(Of PDFConverter.frmScenario)()
+            menu.PerformClick()
+        End Using
+        Dim key As String = "Select ColumnName, TagName, ColIdx from ScnrSets where fileName='" & folder & "people.mdb' and tableName='People'"
+        Assert.Equal({"ID|ID|1", "Name|Name|2"}, Rows(folder, key))
+        Dim cn As Object = OleDb("OleDbConnection", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & folder & "TableSet.mdb")
+        cn.Open()
+        OleDb("OleDbCommand", "Update ScnrSets set TagName='Who' where ColumnName='Name'", cn).ExecuteNonQuery()
+        cn.Close()
+        Using AnswerWithOk(Of PDFConverter.frmScenario)()
+            menu.PerformClick()
+        End Using
+        Assert.Equal({"ID|ID|1", "Name|Who|2"}, Rows(folder, key))
+    End Sub
+
+    <Fact>
+    Public Sub TransXSchemaKeepsItsRowsInTableSetAndShowsTheSchema()
+        Dim folder As String = OpenPeople()
+        Dim form = Main()
+        SetField(form, "_SetTransX", True)
+        Using AnswerWithOk(Of PDFConverter.frmTransXSetTbl)()
+            CType(Field(form, "_CreateTransXSchemaToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+        End Using
+        Assert.Equal({"ID|number", "Name|string"}, Rows(folder, "Select ColumnName, Type from Sets where tableName='People'"))
+        Assert.Contains("<column name=""Name"" type=""string"" />", Script(form))
+    End Sub
+
+    <Fact>
+    Public Sub XslFileIsWrittenForTheShownTable()
+        OpenPeople()
+        Dim form = Main()
+        SetField(form, "_XML_EndDatabase", "db") : SetField(form, "_XML_EndTable", "|SourceTableName|") : SetField(form, "_XML_EndRecord", "row")
+        CType(Field(form, "_CreateXslFileToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+        Dim xsl As String = File.ReadAllText(Field(form, "_OutputPathXSL") & "People.xsl")
+        Assert.Contains("<xsl:for-each select=""/db/People/row"">", xsl)
+        Assert.Contains("<xsl:value-of select=""Name" & vbLf & """/>", xsl)
+        Assert.Equal(xsl, Script(form))
+    End Sub
+
+    <Fact>
+    Public Sub DtdModuleOfTheCheckedTablesIsShownInTheScriptPane()
+        OpenPeople()
+        Dim form = Main()
+        Dim tree = CType(Field(form, "_tvwData"), TreeView)
+        tree.CheckBoxes = True
+        tree.SelectedNode = Nothing
+        CType(Field(form, "_CreateDtdModuleToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+        tree.CheckBoxes = False
+        Assert.Contains("<!ELEMENT  People  (ID, Name) >", Script(form))
+        Assert.Contains("<!ATTLIST Name" & vbNewLine & vbTab & "Type CDATA  ""text""", Script(form))
+    End Sub
+
+End Class
