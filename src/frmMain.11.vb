@@ -109,7 +109,7 @@ Partial Public Class frmMain
             ' PerformClick runs the button's Click handler as if the user had pressed it.
             btnSourceTarget.PerformClick()
         End If
-        CreateDtdModuleToolStripMenuItem.PerformClick()
+        If SetBuilderTable() Then CreateDtdModule()
 
     End Sub
 

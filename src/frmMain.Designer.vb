@@ -192,10 +192,9 @@ Partial Class frmMain
         Me.StatusStrip1.Items.Add(Me.lblStatus)
         Me.dlgOpen.Title = "Open data source"
         '
-        'The XML builders on the tree's context menu, the XMLFox Advance converter on the Tools menu, the label shown while a table opens
+        'The XML builders and the XMLFox Advance converter on the Tools menu, the label shown while a table opens
         '
-        Me.mnutvwData.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CreateXslFileToolStripMenuItem, Me.CreateDtdModuleToolStripMenuItem, Me.CreateTransXSchemaToolStripMenuItem, Me.PredefinedXmlTransformationScenarioToolStripMenuItem})
-        Me.ToolStripMenuItem2.DropDownItems.Add(Me.XmlAdvance)
+        Me.ToolStripMenuItem2.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CreateXslFileToolStripMenuItem, Me.CreateTransXSchemaToolStripMenuItem, Me.PredefinedXmlTransformationScenarioToolStripMenuItem, Me.XmlAdvance})
         Me.lblOpenTable = New System.Windows.Forms.Label() With {.Text = "Opening the table...", .AutoSize = True, .Visible = False}
         Me.Controls.Add(Me.lblOpenTable)
         InitializePdfSettings()

@@ -1,11 +1,10 @@
 Imports System.Xml
 
-' The tree's context menu for the XML builders (XSL, DTD, TransX schema, scenario) and the Tools menu's
-' XMLFox Advance converter: the items, their handlers and the builders' shared input.
+' The Tools menu's XML builders (XSL, TransX schema, scenario; DTD is its DTD item) for the table chosen in
+' the tree, and its XMLFox Advance converter: the items, their handlers and the builders' shared input.
 Partial Public Class frmMain
 
     Friend WithEvents CreateXslFileToolStripMenuItem As New System.Windows.Forms.ToolStripMenuItem("Create XSL file")
-    Friend WithEvents CreateDtdModuleToolStripMenuItem As New System.Windows.Forms.ToolStripMenuItem("Create DTD module")
     Friend WithEvents CreateTransXSchemaToolStripMenuItem As New System.Windows.Forms.ToolStripMenuItem("Create TransX schema...")
     Friend WithEvents PredefinedXmlTransformationScenarioToolStripMenuItem As New System.Windows.Forms.ToolStripMenuItem("Predefined XML transformation scenario...")
     Friend WithEvents XmlAdvance As New System.Windows.Forms.ToolStripMenuItem("Convert XML with XMLFox Advance...")
@@ -15,6 +14,7 @@ Partial Public Class frmMain
     Private Function SetBuilderTable() As Boolean
         FileIni.iMode = tvwData.CheckBoxes
         FileIni.iGetOrCreate = _SetTransX
+        TabControl1.SelectedTab = TabPage1
         Dim node As TreeNode = tvwData.SelectedNode
         If node IsNot Nothing AndAlso (Mid(node.Tag & "", 1, 5) = "Table" Or Mid(node.Tag & "", 1, 4) = "View") Then
             strTableName = node.Text
@@ -66,10 +66,6 @@ Partial Public Class frmMain
         field(3, 0) = Replace(_XML_EndRecord, "|SourceTableName|", table)
         Dim xslFileName As String = _OutputPathXSL & table & ".xsl"
         If CreateXslFile(xslFileName) AndAlso IO.File.Exists(xslFileName) Then ShowScript("XSL - " & xslFileName, IO.File.ReadAllText(xslFileName))
-    End Sub
-
-    Private Sub CreateDtdModuleToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CreateDtdModuleToolStripMenuItem.Click
-        If SetBuilderTable() Then CreateDtdModule()
     End Sub
 
     Private Sub CreateTransXSchemaToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CreateTransXSchemaToolStripMenuItem.Click

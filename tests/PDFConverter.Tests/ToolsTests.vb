@@ -26,7 +26,7 @@ Public Class ToolsTests
         Dim answerer As New Timer With {.Interval = 100}
         AddHandler answerer.Tick, Sub()
                                       Dim f As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(o) o.Text = title And o.Visible And Not TypeOf o Is PDFConverter.frmMain)
-                                      Dim b As Object = If(f Is Nothing, Nothing, f.Controls.Cast(Of Control)().FirstOrDefault(Function(c) c.Text = button))
+                                      Dim b As Object = If(f Is Nothing, Nothing, Controls(f).FirstOrDefault(Function(c) c.Text = button))
                                       If b IsNot Nothing Then
                                           answerer.Stop()
                                           b.PerformClick()
@@ -72,6 +72,10 @@ Public Class ToolsTests
                                 End Sub
         answer.Start()
         Return answer
+    End Function
+
+    Private Shared Function Controls(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(Controls(c)))
     End Function
 
     Private Shared ReadOnly sections() As String = {"Options", "Positions", "XSLSetup", "Find", "ConnectDB", "XMLtags"}
@@ -239,13 +243,15 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
-    Public Sub DtdModuleOfTheCheckedTablesIsShownInTheScriptPane()
+    Public Sub DtdMenuShowsTheModuleOfTheCheckedTablesInTheScriptPane()
         OpenPeople()
         Dim form = Main()
         Dim tree = CType(Field(form, "_tvwData"), TreeView)
         tree.CheckBoxes = True
         tree.SelectedNode = Nothing
-        CType(Field(form, "_CreateDtdModuleToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+        Using Answer("Select Data Source", "Cancel")
+            CType(Field(form, "_DtdToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+        End Using
         tree.CheckBoxes = False
         Assert.Contains("<!ELEMENT  People  (ID, Name) >", Script(form))
         Assert.Contains("<!ATTLIST Name" & vbNewLine & vbTab & "Type CDATA  ""text""", Script(form))
