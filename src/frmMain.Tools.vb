@@ -1,5 +1,3 @@
-Imports System.Xml
-
 ' The Tools menu's XML builders (XSL, TransX schema, scenario; DTD is its DTD item) for the table chosen in
 ' the tree, and its XMLFox Advance converter: the items, their handlers and the builders' shared input.
 Partial Public Class frmMain
