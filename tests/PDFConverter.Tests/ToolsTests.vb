@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Reflection
 Imports System.Windows.Forms
 
-' The Tools menu's dialogs and the tree's XML builders, run through the main window the dialogs reach as
+' The Tools menu's dialogs and XML builders, run through the main window the dialogs reach as
 ' frmMain (My.Forms' default instance), on a table made for the purpose.
 Public Class ToolsTests
 
@@ -58,20 +58,6 @@ Public Class ToolsTests
 
     Private Shared Function Find(ByVal f As Form, ByVal name As String) As Object
         Return f.Controls.Find(name, True)(0)
-    End Function
-
-    ''' <summary>Clicks OK on the dialog of type T as soon as it shows.</summary>
-    Private Shared Function AnswerWithOk(Of T As Form)() As Timer
-        Dim answer As New Timer With {.Interval = 100}
-        AddHandler answer.Tick, Sub()
-                                    Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                    If f IsNot Nothing AndAlso f.Visible Then
-                                        answer.Stop()
-                                        Find(f, "btnOk").PerformClick()
-                                    End If
-                                End Sub
-        answer.Start()
-        Return answer
     End Function
 
     Private Shared Function Controls(ByVal parent As Control) As IEnumerable(Of Control)
@@ -132,6 +118,8 @@ Public Class ToolsTests
 
     <Fact>
     Public Sub MicrosMenuShowsTheKeptModules()
+        Dim kept As String(,) = GetAllSettings("PDFConverter", "Micros")
+        If kept IsNot Nothing Then DeleteSetting("PDFConverter", "Micros")
         SaveSetting("PDFConverter", "Micros", "00", "a.exe*|*/opt/a.exe")
         Try
             CType(Field(Main(), "_MicrosInterface"), ToolStripMenuItem).PerformClick()
@@ -140,6 +128,9 @@ Public Class ToolsTests
             micros.Close()
         Finally
             DeleteSetting("PDFConverter", "Micros")
+            For row As Integer = 0 To If(kept Is Nothing, -1, kept.GetUpperBound(0))
+                SaveSetting("PDFConverter", "Micros", kept(row, 0), kept(row, 1))
+            Next
         End Try
     End Sub
 
@@ -203,7 +194,7 @@ Public Class ToolsTests
         Dim folder As String = OpenPeople()
         Dim form = Main()
         Dim menu = CType(Field(form, "_PredefinedXmlTransformationScenarioToolStripMenuItem"), ToolStripMenuItem)
-        Using AnswerWithOk(Of PDFConverter.frmScenario)()
+        Using Answer("XML Transformation Scenario", "OK")
             menu.PerformClick()
         End Using
         Dim key As String = "Select ColumnName, TagName, ColIdx from ScnrSets where fileName='" & folder & "people.mdb' and tableName='People'"
@@ -212,7 +203,7 @@ Public Class ToolsTests
         cn.Open()
         OleDb("OleDbCommand", "Update ScnrSets set TagName='Who' where ColumnName='Name'", cn).ExecuteNonQuery()
         cn.Close()
-        Using AnswerWithOk(Of PDFConverter.frmScenario)()
+        Using Answer("XML Transformation Scenario", "OK")
             menu.PerformClick()
         End Using
         Assert.Equal({"ID|ID|1", "Name|Who|2"}, Rows(folder, key))
@@ -223,7 +214,7 @@ Public Class ToolsTests
         Dim folder As String = OpenPeople()
         Dim form = Main()
         SetField(form, "_SetTransX", True)
-        Using AnswerWithOk(Of PDFConverter.frmTransXSetTbl)()
+        Using Answer("Table Settings for TransX Schema", "OK")
             CType(Field(form, "_CreateTransXSchemaToolStripMenuItem"), ToolStripMenuItem).PerformClick()
         End Using
         Assert.Equal({"ID|number", "Name|string"}, Rows(folder, "Select ColumnName, Type from Sets where tableName='People'"))
