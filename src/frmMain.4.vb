@@ -171,6 +171,8 @@ Partial Public Class frmMain
 
                 'Open database connection
                 cnData = New OleDb.OleDbConnection(gstrConnectionString)
+                ' The XML builders work through this connection too.
+                FileIni.strConn = gstrConnectionString : FileIni.Provider = glngDatabase
                 Me.DataGrid1.Visible = False        'We need to hide grid to prevent refresh error
                 Me.lblTarget.Text = "PDF Settings"
 

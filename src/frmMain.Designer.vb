@@ -200,6 +200,12 @@ Partial Class frmMain
         '
         Me.StatusStrip1.Items.Add(Me.lblStatus)
         Me.dlgOpen.Title = "Open data source"
+        '
+        'The XML builders and the XMLFox Advance converter on the Tools menu, the label shown while a table opens
+        '
+        Me.ToolStripMenuItem2.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CreateXslFileToolStripMenuItem, Me.CreateTransXSchemaToolStripMenuItem, Me.PredefinedXmlTransformationScenarioToolStripMenuItem, Me.XmlAdvance})
+        Me.lblOpenTable = New System.Windows.Forms.Label() With {.Text = "Opening the table...", .AutoSize = True, .Visible = False}
+        Me.Controls.Add(Me.lblOpenTable)
         InitializePdfSettings()
         '
         'frmMain
