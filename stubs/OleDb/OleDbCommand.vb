@@ -83,8 +83,8 @@ Namespace Global.System.Data.OleDb
             sql = Regex.Replace(sql, "\.(DEFERRABLE)\b", ".""$1""", RegexOptions.IgnoreCase)
             ' Oracle names a selected ROWID so; SQLite would name it after an INTEGER PRIMARY KEY column.
             sql = Regex.Replace(sql, "\bROWID(\s+FROM\b)", "ROWID AS ROWID$1", RegexOptions.IgnoreCase)
-            ' Oracle: CREATE OR REPLACE VIEW.
-            sql = Regex.Replace(sql, "^\s*CREATE\s+OR\s+REPLACE\s+VIEW\s+(\S+)", "DROP VIEW IF EXISTS $1; CREATE VIEW $1", RegexOptions.IgnoreCase)
+            ' Oracle's CREATE OR REPLACE VIEW and SQL Server's ALTER VIEW.
+            sql = Regex.Replace(sql, "^\s*(CREATE\s+OR\s+REPLACE|ALTER)\s+VIEW\s+(\S+)", "DROP VIEW IF EXISTS $2; CREATE VIEW $2", RegexOptions.IgnoreCase)
             ' SQL Server: SELECT TOP n ... becomes SELECT ... LIMIT n, at the end of that SELECT.
             Dim top As Match = Regex.Match(sql, "\bSELECT\s+TOP\s+(\d+)\s+", RegexOptions.IgnoreCase)
             While top.Success

@@ -260,10 +260,10 @@ Namespace Global.System.Data.OleDb
             End If
             Dim table As New DataTable()
             For c As Integer = 0 To lastColumn - firstColumn
-                ' Jet takes a column's type from its first eight rows; mixed or empty columns are text.
-                Dim types As List(Of Type) = rows.Take(8).Select(Function(r) r(c)).Where(Function(v) v IsNot Nothing).Select(Function(v) v.GetType()).Distinct().ToList()
+                ' Jet takes a column's type from most of its first eight values; a tie or an empty column is text.
+                Dim types = rows.Take(8).Select(Function(r) r(c)).Where(Function(v) v IsNot Nothing).GroupBy(Function(v) v.GetType()).OrderByDescending(Function(g) g.Count()).ToList()
                 Dim declared As String = "TEXT"
-                If types.Count = 1 Then declared = DeclaredType(types(0))
+                If types.Count = 1 OrElse (types.Count > 1 AndAlso types(0).Count() > types(1).Count()) Then declared = DeclaredType(types(0).Key)
                 If declared = "TEXT" And rows.Exists(Function(r) r(c) IsNot Nothing AndAlso r(c).ToString().Length > 255) Then declared = "MEMO"
                 Dim name As String = If(names Is Nothing OrElse names(c) Is Nothing, "F" & (c + 1), names(c).ToString())
                 AddColumn(table, name, declared, False)

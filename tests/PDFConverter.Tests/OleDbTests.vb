@@ -69,6 +69,8 @@ Public Class OleDbTests
         ' The conversion reads one row at a time with no header: [Sheet1$A2:IV2].
         connection = OleDb("OleDbConnection", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & book & ";Extended Properties=""Excel 8.0;hdr=no""")
         connection.Open()
+        ' Its column types come from most of a column's values, the header row among them.
+        Assert.Equal("System.Double", OleDb("OleDbCommand", "SELECT * FROM [Sheet1$]", connection).ExecuteReader().GetSchemaTable().Rows(1)("DataType").ToString())
         Dim reader As Object = OleDb("OleDbCommand", "SELECT * FROM [Sheet1$A2:IV2]", connection).ExecuteReader()
         Assert.True(reader.Read())
         Assert.Equal(3, reader.FieldCount)
