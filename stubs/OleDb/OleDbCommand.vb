@@ -38,6 +38,7 @@ Namespace Global.System.Data.OleDb
             Dim sql As String = Prepare()
             ' Every statement is committed on its own, so a COMMIT has nothing left to do.
             If Regex.IsMatch(sql, "^\s*COMMIT\s*;?\s*$", RegexOptions.IgnoreCase) Then Return 0
+            If Connection.Sheets IsNot Nothing Then Throw New OleDbException("Operation must use an updateable query.", Nothing)
             Try
                 Using command As SqliteCommand = Bind(sql)
                     Return command.ExecuteNonQuery()
