@@ -18,6 +18,10 @@ Namespace Global.System.Data.OleDb
             SelectCommand = New OleDbCommand(selectCommandText, selectConnection)
         End Sub
 
+        Public Sub New(ByVal selectCommandText As String, ByVal selectConnectionString As String)
+            Me.New(selectCommandText, New OleDbConnection(selectConnectionString))
+        End Sub
+
         Public ReadOnly Property TableMappings As DataTableMappingCollection
             Get
                 If _tableMappings Is Nothing Then _tableMappings = New DataTableMappingCollection()
