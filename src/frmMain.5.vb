@@ -25,7 +25,7 @@ Partial Public Class frmMain
 				If Not frmODB.ReturnCode Then
 					Exit Sub
 				End If
-				strDatabase = ServerName & "." & UserName
+				strDatabase = LastConnectionString & "." & LastUsername
 			End If
 			prgrBar.Visible = True
 			lblPrg.Visible = True
@@ -33,17 +33,17 @@ Partial Public Class frmMain
 			lblSource.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
 			lblSource.BackColor = System.Drawing.SystemColors.ActiveCaption
 			Me.Refresh()
-			Call PrgBar(10, "Open Database")
-			' SourceType 0 is Oracle, 1 is SQL Server and 3 is a CSV file. NodeSelected 5 or 6
+			Call ShowProgress(10, "Open Database")
+			' DatabaseType 0 is Oracle, 1 is SQL Server and 3 is a CSV file. glngDatabase 5 or 6
 			' later picks the caption on the source label.
-			If SourceType = 0 Then
-				NodeSelected = 5	'Oracle
-				glblServerConnectionString = "Provider=MSDAORA; Data Source=" & ServerName & "; User ID=" & UserName & "; Password=" & Password & ";"
-			ElseIf SourceType = 1 Then
-				NodeSelected = 6
-				glblServerConnectionString = "Provider=SQLOLEDB.1;Password=" & Password & ";Persist Security Info=True;User ID=" & UserName & ";Initial Catalog=" & DBName & ";Data Source=" & ServerName & ";Extended Properties='" & ExtProp & "';"
-				strDatabase += IIf(Mid(strDatabase, 1, 1) = ".", "", ".") + IIf(DBName = "", "Master", DBName)
-			ElseIf SourceType = 3 Then
+			If DatabaseType = 0 Then
+				glngDatabase = 5	'Oracle
+				gstrConnectionString = "Provider=MSDAORA; Data Source=" & LastConnectionString & "; User ID=" & LastUsername & "; Password=" & LastPassword & ";"
+			ElseIf DatabaseType = 1 Then
+				glngDatabase = 6
+				gstrConnectionString = "Provider=SQLOLEDB.1;Password=" & LastPassword & ";Persist Security Info=True;User ID=" & LastUsername & ";Initial Catalog=" & LastInitialCatalog & ";Data Source=" & LastConnectionString & ";Extended Properties='" & LastExtProperties & "';"
+				strDatabase += IIf(Mid(strDatabase, 1, 1) = ".", "", ".") + IIf(LastInitialCatalog = "", "Master", LastInitialCatalog)
+			ElseIf DatabaseType = 3 Then
 				'AS400
 				Dim objFileInfo As FileVersionInfo
 				Dim strNewFileName As String
@@ -54,15 +54,15 @@ Partial Public Class frmMain
 				newStr = Replace(Application.ExecutablePath, objFileInfo.OriginalFilename, "")
 				newStr = Replace(newStr, UCase(objFileInfo.OriginalFilename), "")
 				strNewFileName = newStr & "TEMP.csv"
-				Call OpenTextFile(strNewFileName)
+				Call ReadSource(strNewFileName)
 				' The CSV path builds its own view, so none of the database steps below run.
 				Exit Sub
 			End If
 			tvwData.ContextMenuStrip = Me.mnutvwData
 			Me.Refresh()
-			Call PrgBar(20, "Open Database connection")
+			Call ShowProgress(20, "Open Database connection")
 			Dim ds As DataSet = New DataSet
-			Dim cn As OleDbConnection = New OleDbConnection(glblServerConnectionString)
+			Dim cn As OleDbConnection = New OleDbConnection(gstrConnectionString)
 			Dim da As OleDbDataAdapter
 			DataGrid1.Visible = False
 			Dim strSQL As String
@@ -72,24 +72,24 @@ Partial Public Class frmMain
 			cn.Open()
 
 			Me.Refresh()
-			Call PrgBar(30, "Open Database connection")
+			Call ShowProgress(30, "Open Database connection")
 			'Create a DataAdapter based on the table names
 			da = New OleDbDataAdapter
 			With da
 				' The mapping names the filled table, so ds.Tables("all_tables") can find it after
 				' Fill.
 				.TableMappings.Add("Table", "all_tables")
-				If SourceType = 0 Then
+				If DatabaseType = 0 Then
 					' OLE DB binds "?" by position, so parameters must be added in the order the
 					' markers appear.
 					strSQL = "select table_name from all_tables where owner=?"
-				ElseIf SourceType = 1 Then
+				ElseIf DatabaseType = 1 Then
 					strSQL = "select name,id from sysobjects where type='U'"
 				End If
 				cmd = New OleDbCommand(strSQL, cn)
 				cmd.CommandType = CommandType.Text
-				If SourceType = 0 Then
-					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = UserName
+				If DatabaseType = 0 Then
+					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = LastUsername
 				End If
 				.SelectCommand = cmd
 				.Fill(ds)
@@ -113,7 +113,7 @@ Partial Public Class frmMain
 			v.ImageIndex = 0
 			Me.tvwData.Nodes.Add(v)
 			Me.Refresh()
-			Call PrgBar(40, "Add to Tree main database nodes")
+			Call ShowProgress(40, "Add to Tree main database nodes")
 
 			v = New TreeNode("Properties")
 			v.ImageIndex = 1
@@ -127,7 +127,7 @@ Partial Public Class frmMain
 			v.Tag = "DBTables"
 			Me.tvwData.Nodes(0).Nodes.Add(v)
 
-			If SourceType = 0 Then
+			If DatabaseType = 0 Then
 				v = New TreeNode("Synonyms")
 				v.ImageIndex = 4
 				v.SelectedImageIndex = 4
@@ -135,13 +135,13 @@ Partial Public Class frmMain
 				Me.tvwData.Nodes(0).Nodes.Add(v)
 			End If
 
-			v = New TreeNode(IIf(SourceType = 2, "SQL", "") + "Views")
+			v = New TreeNode(IIf(DatabaseType = 2, "SQL", "") + "Views")
 			v.ImageIndex = 4
 			v.SelectedImageIndex = 4
 			v.Tag = "DBViews"
 			Me.tvwData.Nodes(0).Nodes.Add(v)
 
-			If SourceType = 0 Then
+			If DatabaseType = 0 Then
 				v = New TreeNode("Stored Procedures")
 				v.ImageIndex = 6
 				v.SelectedImageIndex = 6
@@ -168,7 +168,7 @@ Partial Public Class frmMain
 			End If
 
 			'DB Type
-			v = New TreeNode("DataBase Type=" + IIf(SourceType = 0, "Oracle", "SQL Server"))
+			v = New TreeNode("DataBase Type=" + IIf(DatabaseType = 0, "Oracle", "SQL Server"))
 			v.Tag = "DBType"
 			v.ImageIndex = 1
 			v.SelectedImageIndex = 1
@@ -187,16 +187,16 @@ Partial Public Class frmMain
 			Me.tvwData.Nodes(0).Nodes(0).Nodes.Add(v)
 
 			Me.Refresh()
-			Call PrgBar(50, "Parse table schema and add Tables info to Tree")
+			Call ShowProgress(50, "Parse table schema and add Tables info to Tree")
 
 			Dim i As Integer = 0
 			'list the rows in the table
 			Dim strNodeName As String
 			For Each rw In objTable.Rows
 				With Me.tvwData
-					strNodeName = rw.Item(IIf(SourceType = 0, "TABLE_NAME", "NAME"))
+					strNodeName = rw.Item(IIf(DatabaseType = 0, "TABLE_NAME", "NAME"))
 					v = New TreeNode(strNodeName)
-					If SourceType = 1 Then
+					If DatabaseType = 1 Then
 						' SQL Server tags carry the object id, e.g. id 1234 gives "Table1234".
 						' Oracle tags are just "Table".
 						v.Tag = "Table" & rw.Item("id")
@@ -216,7 +216,7 @@ Partial Public Class frmMain
 					.Nodes(0).Nodes(1).Nodes(i).Nodes.Add(v)
 
 					' SQL Server tables get only Fields and Properties children.
-					If SourceType <> 1 Then
+					If DatabaseType <> 1 Then
 						'Constraints
 						v = New TreeNode("Constraints")
 						v.Tag = "Constraints_" & strNodeName
@@ -225,7 +225,7 @@ Partial Public Class frmMain
 						.Nodes(0).Nodes(1).Nodes(i).Nodes.Add(v)
 
 						'Indexes
-						v = New TreeNode("Index" + IIf(SourceType = 0, "es", ""))
+						v = New TreeNode("Index" + IIf(DatabaseType = 0, "es", ""))
 						v.Tag = "Indexes_" & strNodeName
 						v.ImageIndex = 3
 						v.SelectedImageIndex = 3
@@ -244,18 +244,18 @@ Partial Public Class frmMain
 			Next rw
 
 			Me.Refresh()
-			Call PrgBar(60, "Open Database synonyms")
+			Call ShowProgress(60, "Open Database synonyms")
 			' nTables ends as the table count plus the view count.
 			nTables = objTable.Rows.Count
 
-			If SourceType = 0 Then
+			If DatabaseType = 0 Then
 				'Get Synonyms
 				With da
 					.TableMappings.Add("Table", "all_synonyms")
 					strSQL = "select * from all_synonyms where owner='PUBLIC' or owner=? order by synonym_name"
 					cmd = New OleDbCommand(strSQL, cn)
 					cmd.CommandType = CommandType.Text
-					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = UserName
+					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = LastUsername
 					.SelectCommand = cmd
 					.Fill(ds)
 					.Dispose()
@@ -279,12 +279,12 @@ Partial Public Class frmMain
 				Next rw
 
 				Me.Refresh()
-				Call PrgBar(70, "Open Database views")
+				Call ShowProgress(70, "Open Database views")
 			End If
 
 			With da
 				.TableMappings.Add("Table", "all_views")
-				If SourceType = 0 Then
+				If DatabaseType = 0 Then
 					strSQL = "select * from all_views where owner=? order by view_name"
 				Else
 					'SQL SERVER
@@ -292,8 +292,8 @@ Partial Public Class frmMain
 				End If
 				cmd = New OleDbCommand(strSQL, cn)
 				cmd.CommandType = CommandType.Text
-				If SourceType = 0 Then
-					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = UserName
+				If DatabaseType = 0 Then
+					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = LastUsername
 				End If
 				.SelectCommand = cmd
 				.Fill(ds)
@@ -304,21 +304,21 @@ Partial Public Class frmMain
 			Dim j As Integer = 0
 			' One slot more than rows. Views(j) matches the node tagged "View" & j, and the last
 			' slot stays empty.
-			ReDim Views(0 To objTable.Rows.Count)
+			ReDim gstrView(0 To objTable.Rows.Count)
 			For Each rw In objTable.Rows
 				With Me.tvwData
-					strNodeName = rw.Item(IIf(SourceType = 0, "VIEW_NAME", "name"))
+					strNodeName = rw.Item(IIf(DatabaseType = 0, "VIEW_NAME", "name"))
 					v = New TreeNode(strNodeName)
 					v.Tag = "View" & j
 					v.ImageIndex = 8
 					v.SelectedImageIndex = 8
-					.Nodes(0).Nodes(IIf(SourceType = 0, 3, 2)).Nodes.Add(v)
-					Views(j) = rw.Item("Text")
-					If SourceType > 0 Then
+					.Nodes(0).Nodes(IIf(DatabaseType = 0, 3, 2)).Nodes.Add(v)
+					gstrView(j) = rw.Item("Text")
+					If DatabaseType > 0 Then
 						' Drops the first 12 characters, so the text must start with exactly
 						' "CREATE VIEW ". For example, "CREATE VIEW v AS ..." becomes "ALTER VIEW
 						' v AS ...".
-						Views(j) = "ALTER VIEW " & Mid(Views(j), 13)
+						gstrView(j) = "ALTER VIEW " & Mid(gstrView(j), 13)
 					End If
 					j = j + 1
 				End With
@@ -327,8 +327,8 @@ Partial Public Class frmMain
 			nTables = nTables + objTable.Rows.Count
 
 			Me.Refresh()
-			Call PrgBar(80, "Open Database stored procedures, functions and packages")
-			If SourceType = 0 Then
+			Call ShowProgress(80, "Open Database stored procedures, functions and packages")
+			If DatabaseType = 0 Then
 				'Packages, Stored Procedures and Functions
 				With da
 					.TableMappings.Add("Table", "all_packs")
@@ -337,7 +337,7 @@ Partial Public Class frmMain
 					strSQL = "select * from all_source where owner=? order by type,name,line"
 					cmd = New OleDbCommand(strSQL, cn)
 					cmd.CommandType = CommandType.Text
-					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = UserName
+					cmd.Parameters.Add("owner", OleDbType.VarChar).Value = LastUsername
 					.SelectCommand = cmd
 					.Fill(ds)
 					.Dispose()
@@ -348,7 +348,7 @@ Partial Public Class frmMain
 				Dim vCurrent As String
 				Dim vPack As String
 				j = 0
-				ReDim Packs(0 To objTable.Rows.Count)
+				ReDim gstrPack(0 To objTable.Rows.Count)
 				For Each rw In objTable.Rows
 					With Me.tvwData
 						vPack = rw.Item("NAME")
@@ -372,15 +372,15 @@ Partial Public Class frmMain
 								.Nodes(0).Nodes(6).Nodes.Add(v)
 							End If
 							j = j + 1
-							Packs(j) = rw.Item("Text")
+							gstrPack(j) = rw.Item("Text")
 						Else
-							Packs(j) = Packs(j) + rw.Item("Text")
+							gstrPack(j) = gstrPack(j) + rw.Item("Text")
 						End If
 					End With
 				Next rw
 
 				Me.Refresh()
-				Call PrgBar(90, "Open Database triggers")
+				Call ShowProgress(90, "Open Database triggers")
 				With da
 					.TableMappings.Add("Table", "all_triggers")
 					' user_triggers lists the connected user's triggers, so no owner parameter is
@@ -396,7 +396,7 @@ Partial Public Class frmMain
 				objTable = ds.Tables("all_triggers")
 
 				j = 0
-				ReDim Triggers(0 To objTable.Rows.Count)
+				ReDim gstrTgger(0 To objTable.Rows.Count)
 				For Each rw In objTable.Rows
 					With Me.tvwData
 						' Each attribute sits in its own Try, so a missing column or failed
@@ -491,7 +491,7 @@ Partial Public Class frmMain
 						End Try
 						Try
 							' Triggers(j) matches the node tagged "Trigger" & j.
-							Triggers(j) = rw.Item("Trigger_Body")
+							gstrTgger(j) = rw.Item("Trigger_Body")
 						Catch ex As Exception
 						End Try
 						j = j + 1
@@ -502,11 +502,11 @@ Partial Public Class frmMain
 			Me.lblSource.ForeColor = System.Drawing.SystemColors.ActiveCaption
 			Me.lblSource.BackColor = System.Drawing.SystemColors.Control
 			Me.Refresh()
-			Call PrgBar(100, "Done")
+			Call ShowProgress(100, "Done")
 			cn.Close()
 			Me.tvwData.EndUpdate()
 			Me.tvwData.Nodes(0).Expand()
-			lblSource.Text = "Source: " + IIf(NodeSelected = 5, "Oracle", "SQL Server") + " - " + strDatabase
+			lblSource.Text = "Source: " + IIf(glngDatabase = 5, "Oracle", "SQL Server") + " - " + strDatabase
 			Me.prgrBar.Visible = False
 			Me.lblPrg.Visible = False
 		Catch ex As Exception

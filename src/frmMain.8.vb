@@ -27,7 +27,7 @@ Partial Public Class frmMain
                 gstrTableName = e.Node.Text
                 prgrBar.Visible = True
                 lblPrg.Visible = True
-                PrgBarStep(10, "Open Source in Data Grid")
+                ShowProgress(10, "Open Source in Data Grid")
                 ' Database 5 tables are loaded through bind_Tables. Everything else, including
                 ' views and synonyms, goes through dataGridFilling.
                 If glngDatabase = 5 And clickNodeTag = "Table" Then
@@ -61,7 +61,7 @@ Partial Public Class frmMain
                     TabControl1.SelectedTab = TabPage1
                 End If
                 clngDGNumbers = 0
-                PrgBarStep(30, "Open " & gstrTableName & " Source in Data Grid")
+                ShowProgress(30, "Open " & gstrTableName & " Source in Data Grid")
                 target.Visible = True
                 ' Keeps the tree and grid at a usable minimum width.
                 If pnlLeft.Width < 25 Then pnlLeft.Width = 40
@@ -69,11 +69,11 @@ Partial Public Class frmMain
                     target.Width = 30
                     tvwData.Width = pnlLeft.Width - 30
                 End If
-                PrgBarStep(70, "Open " & gstrTableName & " in Data Grid")
-                ' blnDGFiling picks the styled DataGrid path. Otherwise the table is shown through
+                ShowProgress(70, "Open " & gstrTableName & " in Data Grid")
+                ' Multiple-table mode picks the styled DataGrid path. Otherwise the table is shown through
                 ' BindingSource1 in DataGridView1, and the option, print and filter buttons are
                 ' enabled only on that path.
-                If blnDGFiling Then
+                If _IncludeMultiTablesOnFly Then
                     target.SetDataBinding(objDS, gstrTableName)
                     target.Dock = DockStyle.Fill
                     DataGridView1.Dock = DockStyle.None
@@ -88,7 +88,7 @@ Partial Public Class frmMain
                     ' The grid is editable only for tables when glngDatabase is above 4. Views and
                     ' synonyms stay read-only.
                     target.ReadOnly = Not (glngDatabase > 4 And clickNodeTag = "Table")
-                    PrgBarStep(90, "Open " & gstrTableName & " in Data Grid")
+                    ShowProgress(90, "Open " & gstrTableName & " in Data Grid")
                     Dim cm As CurrencyManager, tStyle As DataGridTableStyle, cols As GridColumnStylesCollection
                     target.Name = "DataGrid1"
                     target.CaptionText = gstrTableName
@@ -193,7 +193,9 @@ Partial Public Class frmMain
                     ' Repaints so the "open table" label shows while the binding below runs.
                     Me.Refresh()
                     lblOpenTable.Top = CInt(tvwData.Height / 2)
-                    lblOpenTable.Left = Splitter1.Left + 10
+                    lblOpenTable.Left = spltrCenter.Left + 10
+                    ' Mono's grid makes its columns anew only when it is given a list again.
+                    DataGridView1.DataSource = Nothing
                     BindingSource1.DataSource = objDS.Tables(gstrTableName)
                     BindingNavigator1.BindingSource = BindingSource1
                     DataGridView1.DataSource = BindingSource1
@@ -214,7 +216,7 @@ Partial Public Class frmMain
                     Next
                 End If
                 target = Nothing
-                PrgBarStep(100, "Done")
+                ShowProgress(100, "Done")
                 prgrBar.Visible = False : lblPrg.Visible = False
             Catch ex As Exception
                 ' Undoes the check mark set when the node was opened.
@@ -267,14 +269,14 @@ Partial Public Class frmMain
                         ' Flag 0 reads user_tab_columns. Any other value reads syscolumns joined
                         ' to systypes, where b.xtype=b.xusertype keeps one systypes row per type
                         ' so each column joins once.
-                        If glngUseSqlFlg = 0 Then
+                        If DatabaseType = 0 Then
                             strSQL = "select * from user_tab_columns where table_name=? order by column_id"
                         Else
                             strSQL = "select a.colid, a.name, a.xtype as typeID, b.name as typeName, a.length, a.prec, a.scale, a.isnullable, a.cdefault as defaultID, a.domain as domainID, a.offset, a.status, a.iscomputed from syscolumns a, systypes b where a.id=? and a.xtype=b.xtype and b.xtype=b.xusertype order by a.colid"
                         End If
                         OraCommand = New OleDbCommand(strSQL, OraConnection)
                         OraCommand.CommandType = CommandType.Text
-                        If glngUseSqlFlg = 0 Then
+                        If DatabaseType = 0 Then
                             OraCommand.Parameters.AddWithValue("?", gstrTableName)
                         Else
                             ' The object id is taken from the parent node's tag, starting at
@@ -294,7 +296,7 @@ Partial Public Class frmMain
                             Dim clickNodeTag2 As String
                             ' The column name field is COLUMN_NAME for flag 0 and "name"
                             ' otherwise.
-                            node = New TreeNode(row.Item(IIf(glngUseSqlFlg = 0, "COLUMN_", "") & "NAME"))
+                            node = New TreeNode(row.Item(IIf(DatabaseType = 0, "COLUMN_", "") & "NAME"))
                             node.ImageIndex = 7
                             node.SelectedImageIndex = 7
                             e.Node.Nodes.Add(node)
@@ -347,9 +349,9 @@ Partial Public Class frmMain
             Try
                 If e.Node.Nodes.Count = 0 Then
                     ' The table name starts at character 13, after "Constraints" and one
-                    ' separator. Constraints and indexes are listed only when glngUseSqlFlg is 0.
+                    ' separator. Constraints and indexes are listed only when DatabaseType is 0.
                     gstrTableName = Mid(e.Node.Tag, 13)
-                    If glngUseSqlFlg = 0 Then
+                    If DatabaseType = 0 Then
                         Dim OraConnection As OleDbConnection = New OleDbConnection(gstrConnectionString)
                         OraConnection.Open()
                         Dim EquipResDS As DataSet = New DataSet
@@ -359,7 +361,7 @@ Partial Public Class frmMain
                             OraCommand = New OleDbCommand(strSQL, OraConnection)
                             OraCommand.CommandType = CommandType.Text
                             OraCommand.Parameters.AddWithValue("?", gstrTableName)
-                            OraCommand.Parameters.AddWithValue("?", gstrUSER)
+                            OraCommand.Parameters.AddWithValue("?", LastUsername)
                             .SelectCommand = OraCommand
                             .Fill(EquipResDS)
                             .Dispose()
@@ -475,7 +477,7 @@ Partial Public Class frmMain
                 If e.Node.Nodes.Count = 0 Then
                     ' The table name starts at character 9, after "Indexes" and one separator.
                     gstrTableName = Mid(e.Node.Tag, 9)
-                    If glngUseSqlFlg = 0 Then
+                    If DatabaseType = 0 Then
                         Dim OraConnection As OleDbConnection = New OleDbConnection(gstrConnectionString)
                         OraConnection.Open()
                         Dim EquipResDS As DataSet = New DataSet
@@ -485,7 +487,7 @@ Partial Public Class frmMain
                             OraCommand = New OleDbCommand(strSQL, OraConnection)
                             OraCommand.CommandType = CommandType.Text
                             OraCommand.Parameters.AddWithValue("?", gstrTableName)
-                            OraCommand.Parameters.AddWithValue("?", gstrUSER)
+                            OraCommand.Parameters.AddWithValue("?", LastUsername)
                             .SelectCommand = OraCommand
                             .Fill(EquipResDS)
                             .Dispose()
@@ -559,7 +561,7 @@ Partial Public Class frmMain
                     ' The table name starts at character 12, after "Properties" and one separator.
                     ' The whole table is loaded just to count its rows.
                     gstrTableName = Mid(e.Node.Tag, 12)
-                    If glngDatabase = 4 Then
+                    If glngDatabase = 5 Then
                         Call bind_Tables()
                     Else
                         Call dataGridFilling()
