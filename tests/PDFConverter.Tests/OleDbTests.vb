@@ -85,31 +85,26 @@ Public Class OleDbTests
         Dim connection As Object = OleDb("OleDbConnection", connectionString)
         connection.Open()
         For Each sql As String In {"create table dept (id integer primary key, name varchar2(30) not null unique)",
-                                   "create table emp (id integer primary key, dept_id integer references dept(id), ename varchar2(20), notes long, hired date)",
-                                   "create index emp_name on emp (ename desc)", "insert into dept values (10, 'SALES')", "insert into dept values (20, 'RESEARCH')"}
+                                   "create table emp (id integer primary key, dept_id integer references dept(id), ename varchar2(20), hired date)",
+                                   "insert into dept values (10, 'SALES')", "insert into dept values (20, 'RESEARCH')"}
             OleDb("OleDbCommand", sql, connection).ExecuteNonQuery()
         Next
         Return connection
     End Function
 
+    ' The catalog as the tree reads it is tested through the program in DatabaseTreeTests; here are the
+    ' constraint kinds its database lacks, and the writes.
     <Fact>
-    Public Sub OracleCatalogAnswersFromTheDatabaseSchema()
+    Public Sub OracleTakesTheGridWritesAndShowsUniqueAndNotNullConstraints()
         Dim connection As Object = Server("Provider=MSDAORA; Data Source=ORCL; User ID=scott; Password=tiger;", "ORCL")
-        Assert.Equal({"dept", "emp"}, Query(connection, "select table_name from all_tables where owner=? order by table_name", "SCOTT").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray())
-        Assert.Equal("LONG", Query(connection, "select DATA_TYPE,COLUMN_NAME from user_tab_columns where table_name=? and COLUMN_NAME=?", "EMP", "NOTES").Rows(0)(0))
         Dim constraints As DataTable = Query(connection, "select a.CONSTRAINT_NAME, a.CONSTRAINT_TYPE, b.COLUMN_NAME, a.SEARCH_CONDITION, a.R_CONSTRAINT_NAME, a.DELETE_RULE , a.Status, a.DEFERRABLE, a.LAST_CHANGE from USER_CONSTRAINTS a, USER_CONS_COLUMNS b where a.TABLE_NAME = ? and a.OWNER=? and a.TABLE_NAME = b.TABLE_NAME and a.CONSTRAINT_NAME = b.CONSTRAINT_NAME order by a.CONSTRAINT_TYPE, a.CONSTRAINT_NAME, b.POSITION", "DEPT", "SCOTT")
         Assert.Equal({"C name", "P id", "U name"}, constraints.Rows.Cast(Of DataRow).Select(Function(r) r(1) & " " & r(2)).ToArray())
-        Dim referenced As String = Query(connection, "select R_CONSTRAINT_NAME from USER_CONSTRAINTS where TABLE_NAME=? and CONSTRAINT_TYPE='R'", "EMP").Rows(0)(0)
-        Assert.Equal("dept", Query(connection, "select table_name from USER_CONSTRAINTS where CONSTRAINT_NAME=?", referenced).Rows(0)(0))
-        Dim indexes As DataTable = Query(connection, "select a.index_name, b.COLUMN_POSITION, b.column_name, b.DESCEND, a.index_type, a.uniqueness, a.compression, a.status from user_indexes a, USER_IND_COLUMNS b where a.table_name=b.table_name and a.index_name=b.index_name and a.table_name=? and a.table_owner=? order by a.index_name, b.COLUMN_POSITION", "EMP", "SCOTT")
-        Assert.Equal("emp_name ename DESC NONUNIQUE", String.Join(" ", indexes.Rows(0)(0), indexes.Rows(0)(2), indexes.Rows(0)(3), indexes.Rows(0)(5)))
 
         ' The grid's write-back: an update by ROWID with to_date, then COMMIT; and a view replaced.
-        Dim update As Object = OleDb("OleDbCommand", "UPDATE emp SET hired=to_date(?,'mm/dd/yyyy HH24:MI:SS') where ROWID=?", connection)
         OleDb("OleDbCommand", "insert into emp (id, dept_id, ename) values (1, 10, 'KING')", connection).ExecuteNonQuery()
-        Dim rowId As Object = Query(connection, "SELECT t.*, ROWID FROM emp t").Rows(0)("ROWID")
+        Dim update As Object = OleDb("OleDbCommand", "UPDATE emp SET hired=to_date(?,'mm/dd/yyyy HH24:MI:SS') where ROWID=?", connection)
         update.Parameters.AddWithValue("p", "11/17/1981 00:00:00")
-        update.Parameters.AddWithValue("ROWID", rowId)
+        update.Parameters.AddWithValue("ROWID", Query(connection, "SELECT t.*, ROWID FROM emp t").Rows(0)("ROWID"))
         Assert.Equal(1, update.ExecuteNonQuery())
         OleDb("OleDbCommand", "COMMIT", connection).ExecuteNonQuery()
         Assert.Equal(New Date(1981, 11, 17), Query(connection, "select hired from emp").Rows(0)(0))
@@ -121,12 +116,8 @@ Public Class OleDbTests
     End Sub
 
     <Fact>
-    Public Sub SqlServerCatalogAndTopAnswerFromTheDatabase()
+    Public Sub SqlServerTopLimitsTheRowsAndTheSubquery()
         Dim connection As Object = Server("Provider=SQLOLEDB.1;Password=x;Persist Security Info=True;User ID=sa;Initial Catalog=pubs;Data Source=localhost;Extended Properties='';", "pubs")
-        Dim tables As DataTable = Query(connection, "select name,id from sysobjects where type='U'")
-        Assert.Equal(2, tables.Rows.Count)
-        Dim columns As DataTable = Query(connection, "select a.colid, a.name, a.xtype as typeID, b.name as typeName, a.length, a.prec, a.scale, a.isnullable, a.cdefault as defaultID, a.domain as domainID, a.offset, a.status, a.iscomputed from syscolumns a, systypes b where a.id=? and a.xtype=b.xtype and b.xtype=b.xusertype order by a.colid", tables.Rows(0)("id").ToString())
-        Assert.Equal("id INTEGER name VARCHAR2", String.Join(" ", columns.Rows.Cast(Of DataRow).Select(Function(r) r("name") & " " & r("typeName"))))
         Assert.Equal(38L, Query(connection, "select SUM(length) AS RowLen from syscolumns where id=(select top 1 id from sysobjects where type='U' and name=?)", "dept").Rows(0)(0))
         Assert.Equal(1, Query(connection, "SELECT TOP 1 * FROM [dept]").Rows.Count)
         connection.Close()
