@@ -80,6 +80,32 @@ Public Class OleDbTests
         Assert.False(reader.Read())
     End Sub
 
+    ' Detailed conversion (frmMain.Xls2Mdb): every sheet becomes a table of the temporary Jet database.
+    <Fact>
+    Public Sub ExcelConversionWritesEachSheetIntoTheTemporaryDatabase()
+        Dim form As New PDFConverter.frmMain
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        form.GetType().GetMethod("LoadGlobVars", flags).Invoke(form, Nothing)
+        ' The program's folder (AccessXML.dll beside it) ends in a separator when the program runs; the test host's does not.
+        Dim programFolder As String = PDFConverter.gbl.strAssemblyPath
+        PDFConverter.gbl.strAssemblyPath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "x").TrimEnd("x"c)
+        PDFConverter.gbl.strFileName = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "small.xls")
+        form.GetType().GetField("iFileNumber", flags).SetValue(form, 2)
+        Try
+            Assert.True(form.Xls2Mdb())
+        Finally
+            PDFConverter.gbl.strAssemblyPath = programFolder
+        End Try
+        Dim connection As Object = OleDb("OleDbConnection", "Provider=Microsoft.JET.OLEDB.4.0;Data Source = " & form.GetType().GetField("g_strTempDirectory", flags).GetValue(form) & "TEMP_XLS.mdb")
+        connection.Open()
+        Dim sheet As DataTable = Query(connection, "SELECT * FROM [Sheet1]")
+        Assert.Equal({"apple", "pear"}, sheet.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray())
+        Assert.Equal(5.5, sheet.Rows(1)(1))
+        Assert.Equal(New Date(2021, 3, 4), sheet.Rows(1)(2))
+        Assert.Equal(0, Query(connection, "SELECT * FROM [My_Notes]").Rows.Count)
+        connection.Close()
+    End Sub
+
     Private Shared Function Server(ByVal connectionString As String, ByVal database As String) As Object
         Environment.SetEnvironmentVariable("PDFCONVERTER_DATABASES", Path.GetDirectoryName(BlankDatabase(database & ".db")))
         Dim connection As Object = OleDb("OleDbConnection", connectionString)
