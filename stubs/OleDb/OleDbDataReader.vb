@@ -190,6 +190,11 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Friend Function FromSqlite(ByVal reader As SqliteDataReader, ByVal oracle As Boolean) As DataTable
+            ' A text column is read as text, whatever type name SQLite's reader gives its declared type (Oracle's LONG).
+            Dim textual(reader.FieldCount - 1) As Boolean
+            For i As Integer = 0 To reader.FieldCount - 1
+                textual(i) = reader.GetDataTypeName(i) <> "" AndAlso AddColumn(New DataTable, "x", reader.GetDataTypeName(i), oracle).DataType Is GetType(String)
+            Next
             Dim rows As New List(Of Object())
             While reader.Read()
                 Dim values(reader.FieldCount - 1) As Object
@@ -197,6 +202,8 @@ Namespace Global.System.Data.OleDb
                     ' Jet converts text to a column's type when it is stored, SQLite when it is read:
                     ' text that SQLite's own reading refuses is taken as it is.
                     Try
+                        values(i) = If(textual(i) And Not reader.IsDBNull(i), reader.GetString(i), reader.GetValue(i))
+                    Catch ex As InvalidCastException
                         values(i) = reader.GetValue(i)
                     Catch ex As FormatException
                         values(i) = reader.GetString(i)

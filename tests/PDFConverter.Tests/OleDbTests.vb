@@ -111,7 +111,7 @@ Public Class OleDbTests
         Dim connection As Object = OleDb("OleDbConnection", connectionString)
         connection.Open()
         For Each sql As String In {"create table dept (id integer primary key, name varchar2(30) not null unique)",
-                                   "create table emp (id integer primary key, dept_id integer references dept(id), ename varchar2(20), hired date)",
+                                   "create table emp (id integer primary key, dept_id integer references dept(id), ename varchar2(20), hired date, notes long)",
                                    "insert into dept values (10, 'SALES')", "insert into dept values (20, 'RESEARCH')"}
             OleDb("OleDbCommand", sql, connection).ExecuteNonQuery()
         Next
@@ -127,13 +127,13 @@ Public Class OleDbTests
         Assert.Equal({"C name", "P id", "U name"}, constraints.Rows.Cast(Of DataRow).Select(Function(r) r(1) & " " & r(2)).ToArray())
 
         ' The grid's write-back: an update by ROWID with to_date, then COMMIT; and a view replaced.
-        OleDb("OleDbCommand", "insert into emp (id, dept_id, ename) values (1, 10, 'KING')", connection).ExecuteNonQuery()
+        OleDb("OleDbCommand", "insert into emp (id, dept_id, ename, notes) values (1, 10, 'KING', 'president')", connection).ExecuteNonQuery()
         Dim update As Object = OleDb("OleDbCommand", "UPDATE emp SET hired=to_date(?,'mm/dd/yyyy HH24:MI:SS') where ROWID=?", connection)
         update.Parameters.AddWithValue("p", "11/17/1981 00:00:00")
         update.Parameters.AddWithValue("ROWID", Query(connection, "SELECT t.*, ROWID FROM emp t").Rows(0)("ROWID"))
         Assert.Equal(1, update.ExecuteNonQuery())
         OleDb("OleDbCommand", "COMMIT", connection).ExecuteNonQuery()
-        Assert.Equal(New Date(1981, 11, 17), Query(connection, "select hired from emp").Rows(0)(0))
+        Assert.Equal({New Date(1981, 11, 17), "president"}, Query(connection, "select hired, notes from emp").Rows(0).ItemArray)
         For Each body As String In {"select ename from emp", "select ename, hired from emp"}
             OleDb("OleDbCommand", "Create or replace View staff as " & body, connection).ExecuteNonQuery()
         Next
