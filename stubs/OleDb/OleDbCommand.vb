@@ -79,6 +79,8 @@ Namespace Global.System.Data.OleDb
             ' Jet's long text is Memo; SQLite would give a column of that name numeric affinity.
             If Regex.IsMatch(sql, "^\s*(CREATE|ALTER)\s+TABLE\b", RegexOptions.IgnoreCase) Then
                 sql = Regex.Replace(sql, "\bMemo\b", "LongText", RegexOptions.IgnoreCase)
+                ' Jet takes a column named as SQLite's keywords are (When, Index...): its names are quoted.
+                If Connection.Dialect = "Jet" Then sql = Regex.Replace(sql, "([(,]\s*)(?!(?:CONSTRAINT|PRIMARY|UNIQUE|FOREIGN|CHECK)\b)([^\s,()\[\]""]+)(?=\s+[A-Z])", "$1""$2""", RegexOptions.IgnoreCase)
             End If
             ' Oracle's column DEFERRABLE is a word of SQLite's grammar.
             sql = Regex.Replace(sql, "\.(DEFERRABLE)\b", ".""$1""", RegexOptions.IgnoreCase)

@@ -99,6 +99,7 @@ Public Class OleDbTests
         Dim connection As Object = OleDb("OleDbConnection", "Provider=Microsoft.JET.OLEDB.4.0;Data Source = " & form.GetType().GetField("g_strTempDirectory", flags).GetValue(form) & "TEMP_XLS.mdb")
         connection.Open()
         Dim sheet As DataTable = Query(connection, "SELECT * FROM [Sheet1]")
+        Assert.Equal({"Name", "Qty", "When"}, sheet.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray())
         Assert.Equal({"apple", "pear"}, sheet.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray())
         Assert.Equal(5.5, sheet.Rows(1)(1))
         Assert.Equal(New Date(2021, 3, 4), sheet.Rows(1)(2))
