@@ -28,12 +28,6 @@ Namespace Global.System.Data.OleDb
             Return New OleDbDataReader(Run())
         End Function
 
-        Public Function ExecuteScalar() As Object
-            Dim result As DataTable = Run()
-            If result.Rows.Count = 0 Or result.Columns.Count = 0 Then Return Nothing
-            Return result.Rows(0)(0)
-        End Function
-
         Public Function ExecuteNonQuery() As Integer
             Dim sql As String = Prepare()
             ' Every statement is committed on its own, so a COMMIT has nothing left to do.

@@ -27,24 +27,6 @@ Namespace Global.System.Data.OleDb
             End Get
         End Property
 
-        Public ReadOnly Property HasRows As Boolean
-            Get
-                Return _table.Rows.Count > 0
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal ordinal As Integer) As Object
-            Get
-                Return GetValue(ordinal)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal name As String) As Object
-            Get
-                Return GetValue(GetOrdinal(name))
-            End Get
-        End Property
-
         Public Function GetValue(ByVal ordinal As Integer) As Object
             If _row < 0 Or _row >= _table.Rows.Count Then Throw New InvalidOperationException("No data exists for the row/column.")
             Return _table.Rows(_row)(ordinal)
@@ -54,24 +36,8 @@ Namespace Global.System.Data.OleDb
             Return TypeOf GetValue(ordinal) Is DBNull
         End Function
 
-        Public Function GetName(ByVal ordinal As Integer) As String
-            Return _table.Columns(ordinal).ColumnName
-        End Function
-
-        Public Function GetOrdinal(ByVal name As String) As Integer
-            Return _table.Columns(name).Ordinal
-        End Function
-
-        Public Function GetFieldType(ByVal ordinal As Integer) As Type
-            Return _table.Columns(ordinal).DataType
-        End Function
-
         Public Function GetDataTypeName(ByVal ordinal As Integer) As String
             Return CStr(_table.Columns(ordinal).ExtendedProperties("DBTYPE"))
-        End Function
-
-        Public Function GetString(ByVal ordinal As Integer) As String
-            Return DirectCast(GetValue(ordinal), String)
         End Function
 
         Public Function GetDateTime(ByVal ordinal As Integer) As Date
@@ -100,10 +66,6 @@ Namespace Global.System.Data.OleDb
 
         Public Function GetDecimal(ByVal ordinal As Integer) As Decimal
             Return DirectCast(GetValue(ordinal), Decimal)
-        End Function
-
-        Public Function GetInt32(ByVal ordinal As Integer) As Integer
-            Return DirectCast(GetValue(ordinal), Integer)
         End Function
 
         ' One row a column: ColumnName, ColumnOrdinal, ColumnSize, DataType, IsLong, AllowDBNull.

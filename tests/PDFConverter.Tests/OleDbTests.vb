@@ -74,7 +74,7 @@ Public Class OleDbTests
         Dim reader As Object = OleDb("OleDbCommand", "SELECT * FROM [Sheet1$A2:IV2]", connection).ExecuteReader()
         Assert.True(reader.Read())
         Assert.Equal(3, reader.FieldCount)
-        Assert.Equal("F1", reader.GetName(0))
+        Assert.Equal("F1", reader.GetSchemaTable().Rows(0)("ColumnName"))
         Assert.Equal("apple", reader.GetValue(0))
         Assert.Equal("DBTYPE_R8", reader.GetDataTypeName(1))
         Assert.False(reader.Read())
