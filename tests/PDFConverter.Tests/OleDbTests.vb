@@ -10,7 +10,7 @@ Public Class OleDbTests
 
     ' A copy of the blank database the program ships as AccessXML.dll.
     Private Shared Function BlankDatabase(ByVal fileName As String) As String
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "oledbtests")
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "oledbtests" & Process.GetCurrentProcess().Id)
         Directory.CreateDirectory(folder)
         Dim target As String = Path.Combine(folder, fileName)
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AccessXML.dll"), target, True)
