@@ -91,6 +91,7 @@ Public Class OleDbTests
         PDFConverter.gbl.strAssemblyPath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "x").TrimEnd("x"c)
         PDFConverter.gbl.strFileName = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "small.xls")
         form.GetType().GetField("iFileNumber", flags).SetValue(form, 2)
+        form.GetType().GetField("g_strTempDirectory", flags).SetValue(form, Path.GetDirectoryName(BlankDatabase("TEMP_XLS.mdb")) & Path.DirectorySeparatorChar)
         Try
             Assert.True(form.Xls2Mdb())
         Finally
