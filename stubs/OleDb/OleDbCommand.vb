@@ -72,7 +72,7 @@ Namespace Global.System.Data.OleDb
             Dim sql As String = CommandText
             ' Jet's long text is Memo; SQLite would give a column of that name numeric affinity.
             If Regex.IsMatch(sql, "^\s*(CREATE|ALTER)\s+TABLE\b", RegexOptions.IgnoreCase) Then
-                sql = Regex.Replace(sql, "\bMemo\b", "LongText", RegexOptions.IgnoreCase)
+                sql = Regex.Replace(sql, "(?<=[^\s(,]\s+)Memo\b", "LongText", RegexOptions.IgnoreCase)
                 ' Jet takes a column named as SQLite's keywords are (When, Index...): its names are quoted.
                 If Connection.Dialect = "Jet" Then sql = Regex.Replace(sql, "([(,]\s*)(?!(?:CONSTRAINT|PRIMARY|UNIQUE|FOREIGN|CHECK)\b)([^\s,()\[\]""]+)(?=\s+[A-Z])", "$1""$2""", RegexOptions.IgnoreCase)
             End If

@@ -34,7 +34,7 @@ Public Class OleDbTests
     Public Sub JetDatabaseTakesTheTablesAndRowsThatTheConversionsWrite()
         Dim connection As Object = OleDb("OleDbConnection", "Provider=Microsoft.JET.OLEDB.4.0;Data Source = " & BlankDatabase("TEMP_XLS.mdb"))
         connection.Open()
-        OleDb("OleDbCommand", "Create table [Sheet 1] (Name Text(10), Notes Memo, Qty Double, Born Date)", connection).ExecuteNonQuery()
+        OleDb("OleDbCommand", "Create table [Sheet 1] (Name Text(10), Memo Memo, Qty Double, Born Date)", connection).ExecuteNonQuery()
         Dim insert As Object = OleDb("OleDbCommand", "Insert into [Sheet 1] values (?, ?, ?, ?)", connection)
         For Each value As Object In {"pear", "0012", "3.5", "12/15/2020"}
             insert.Parameters.Add("p", 202).Value = value
