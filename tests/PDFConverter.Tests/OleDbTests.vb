@@ -53,23 +53,13 @@ Public Class OleDbTests
         connection.Close()
     End Sub
 
+    ' Opening a workbook is tested through the program in OpenDataFileTests; here is what the detailed
+    ' conversion rests on: with hdr=no a column's type comes from most of its values, and a range reads one row.
     <Fact>
-    Public Sub ExcelWorkbookReadsThroughJetExcel8()
-        Dim book As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "small.xls")
-        Dim connection As Object = OleDb("OleDbConnection", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & book & ";Extended Properties=""Excel 8.0;""")
+    Public Sub ExcelWithoutHeaderTypesColumnsByMostValuesAndReadsARange()
+        Dim book As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "book.xls")
+        Dim connection As Object = OleDb("OleDbConnection", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & book & ";Extended Properties=""Excel 8.0;hdr=no""")
         connection.Open()
-        Dim sheets As DataTable = connection.GetOleDbSchemaTable(Guid.Empty, New Object() {Nothing, Nothing, Nothing, "TABLE"})
-        Assert.Equal({"'My Notes$'", "Sheet1$"}, sheets.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("TABLE_NAME"))).ToArray())
-        Dim rows As DataTable = Query(connection, "SELECT * FROM [Sheet1$]")
-        Assert.Equal({"Name", "Qty", "When"}, rows.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray())
-        Assert.Equal(5.5, rows.Rows(1)("Qty"))
-        Assert.Equal(New Date(2021, 3, 4), rows.Rows(1)("When"))
-        connection.Close()
-
-        ' The conversion reads one row at a time with no header: [Sheet1$A2:IV2].
-        connection = OleDb("OleDbConnection", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & book & ";Extended Properties=""Excel 8.0;hdr=no""")
-        connection.Open()
-        ' Its column types come from most of a column's values, the header row among them.
         Assert.Equal("System.Double", OleDb("OleDbCommand", "SELECT * FROM [Sheet1$]", connection).ExecuteReader().GetSchemaTable().Rows(1)("DataType").ToString())
         Dim reader As Object = OleDb("OleDbCommand", "SELECT * FROM [Sheet1$A2:IV2]", connection).ExecuteReader()
         Assert.True(reader.Read())
@@ -78,33 +68,6 @@ Public Class OleDbTests
         Assert.Equal("apple", reader.GetValue(0))
         Assert.Equal("DBTYPE_R8", reader.GetDataTypeName(1))
         Assert.False(reader.Read())
-    End Sub
-
-    ' Detailed conversion (frmMain.Xls2Mdb): every sheet becomes a table of the temporary Jet database.
-    <Fact>
-    Public Sub ExcelConversionWritesEachSheetIntoTheTemporaryDatabase()
-        Dim form As New PDFConverter.frmMain
-        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
-        form.GetType().GetMethod("LoadGlobVars", flags).Invoke(form, Nothing)
-        ' The program's folder (AccessXML.dll beside it) ends in a separator when the program runs; the test host's does not.
-        Dim programFolder As String = PDFConverter.gbl.strAssemblyPath
-        PDFConverter.gbl.strAssemblyPath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "x").TrimEnd("x"c)
-        PDFConverter.gbl.strFileName = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "small.xls")
-        form.GetType().GetField("iFileNumber", flags).SetValue(form, 2)
-        form.GetType().GetField("g_strTempDirectory", flags).SetValue(form, Path.GetDirectoryName(BlankDatabase("TEMP_XLS.mdb")) & Path.DirectorySeparatorChar)
-        Try
-            Assert.True(form.Xls2Mdb())
-        Finally
-            PDFConverter.gbl.strAssemblyPath = programFolder
-        End Try
-        Dim connection As Object = OleDb("OleDbConnection", "Provider=Microsoft.JET.OLEDB.4.0;Data Source = " & form.GetType().GetField("g_strTempDirectory", flags).GetValue(form) & "TEMP_XLS.mdb")
-        connection.Open()
-        Dim sheet As DataTable = Query(connection, "SELECT * FROM [Sheet1]")
-        Assert.Equal({"Name", "Qty", "When"}, sheet.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray())
-        Assert.Equal({"apple", "pear"}, sheet.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray())
-        Assert.Equal(5.5, sheet.Rows(1)(1))
-        Assert.Equal(New Date(2021, 3, 4), sheet.Rows(1)(2))
-        Assert.Equal(0, Query(connection, "SELECT * FROM [My_Notes]").Rows.Count)
         connection.Close()
     End Sub
 
