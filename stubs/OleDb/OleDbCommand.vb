@@ -28,16 +28,11 @@ Namespace Global.System.Data.OleDb
             Return New OleDbDataReader(Run())
         End Function
 
-        Public Function ExecuteScalar() As Object
-            Dim result As DataTable = Run()
-            If result.Rows.Count = 0 Or result.Columns.Count = 0 Then Return Nothing
-            Return result.Rows(0)(0)
-        End Function
-
         Public Function ExecuteNonQuery() As Integer
             Dim sql As String = Prepare()
             ' Every statement is committed on its own, so a COMMIT has nothing left to do.
             If Regex.IsMatch(sql, "^\s*COMMIT\s*;?\s*$", RegexOptions.IgnoreCase) Then Return 0
+            If Connection.Sheets IsNot Nothing Then Throw New OleDbException("Operation must use an updateable query.", Nothing)
             Try
                 Using command As SqliteCommand = Bind(sql)
                     Return command.ExecuteNonQuery()
@@ -77,14 +72,16 @@ Namespace Global.System.Data.OleDb
             Dim sql As String = CommandText
             ' Jet's long text is Memo; SQLite would give a column of that name numeric affinity.
             If Regex.IsMatch(sql, "^\s*(CREATE|ALTER)\s+TABLE\b", RegexOptions.IgnoreCase) Then
-                sql = Regex.Replace(sql, "\bMemo\b", "LongText", RegexOptions.IgnoreCase)
+                sql = Regex.Replace(sql, "(?<=[^\s(,]\s+)Memo\b", "LongText", RegexOptions.IgnoreCase)
+                ' Jet takes a column named as SQLite's keywords are (When, Index...): its names are quoted.
+                If Connection.Dialect = "Jet" Then sql = Regex.Replace(sql, "([(,]\s*)(?!(?:CONSTRAINT|PRIMARY|UNIQUE|FOREIGN|CHECK)\b)([^\s,()\[\]""]+)(?=\s+[A-Z])", "$1""$2""", RegexOptions.IgnoreCase)
             End If
             ' Oracle's column DEFERRABLE is a word of SQLite's grammar.
             sql = Regex.Replace(sql, "\.(DEFERRABLE)\b", ".""$1""", RegexOptions.IgnoreCase)
             ' Oracle names a selected ROWID so; SQLite would name it after an INTEGER PRIMARY KEY column.
             sql = Regex.Replace(sql, "\bROWID(\s+FROM\b)", "ROWID AS ROWID$1", RegexOptions.IgnoreCase)
-            ' Oracle: CREATE OR REPLACE VIEW.
-            sql = Regex.Replace(sql, "^\s*CREATE\s+OR\s+REPLACE\s+VIEW\s+(\S+)", "DROP VIEW IF EXISTS $1; CREATE VIEW $1", RegexOptions.IgnoreCase)
+            ' Oracle's CREATE OR REPLACE VIEW and SQL Server's ALTER VIEW.
+            sql = Regex.Replace(sql, "^\s*(CREATE\s+OR\s+REPLACE|ALTER)\s+VIEW\s+(\S+)", "DROP VIEW IF EXISTS $2; CREATE VIEW $2", RegexOptions.IgnoreCase)
             ' SQL Server: SELECT TOP n ... becomes SELECT ... LIMIT n, at the end of that SELECT.
             Dim top As Match = Regex.Match(sql, "\bSELECT\s+TOP\s+(\d+)\s+", RegexOptions.IgnoreCase)
             While top.Success
