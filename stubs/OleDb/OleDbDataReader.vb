@@ -27,24 +27,6 @@ Namespace Global.System.Data.OleDb
             End Get
         End Property
 
-        Public ReadOnly Property HasRows As Boolean
-            Get
-                Return _table.Rows.Count > 0
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal ordinal As Integer) As Object
-            Get
-                Return GetValue(ordinal)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal name As String) As Object
-            Get
-                Return GetValue(GetOrdinal(name))
-            End Get
-        End Property
-
         Public Function GetValue(ByVal ordinal As Integer) As Object
             If _row < 0 Or _row >= _table.Rows.Count Then Throw New InvalidOperationException("No data exists for the row/column.")
             Return _table.Rows(_row)(ordinal)
@@ -54,24 +36,8 @@ Namespace Global.System.Data.OleDb
             Return TypeOf GetValue(ordinal) Is DBNull
         End Function
 
-        Public Function GetName(ByVal ordinal As Integer) As String
-            Return _table.Columns(ordinal).ColumnName
-        End Function
-
-        Public Function GetOrdinal(ByVal name As String) As Integer
-            Return _table.Columns(name).Ordinal
-        End Function
-
-        Public Function GetFieldType(ByVal ordinal As Integer) As Type
-            Return _table.Columns(ordinal).DataType
-        End Function
-
         Public Function GetDataTypeName(ByVal ordinal As Integer) As String
             Return CStr(_table.Columns(ordinal).ExtendedProperties("DBTYPE"))
-        End Function
-
-        Public Function GetString(ByVal ordinal As Integer) As String
-            Return DirectCast(GetValue(ordinal), String)
         End Function
 
         Public Function GetDateTime(ByVal ordinal As Integer) As Date
@@ -100,10 +66,6 @@ Namespace Global.System.Data.OleDb
 
         Public Function GetDecimal(ByVal ordinal As Integer) As Decimal
             Return DirectCast(GetValue(ordinal), Decimal)
-        End Function
-
-        Public Function GetInt32(ByVal ordinal As Integer) As Integer
-            Return DirectCast(GetValue(ordinal), Integer)
         End Function
 
         ' One row a column: ColumnName, ColumnOrdinal, ColumnSize, DataType, IsLong, AllowDBNull.
@@ -190,6 +152,11 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Friend Function FromSqlite(ByVal reader As SqliteDataReader, ByVal oracle As Boolean) As DataTable
+            ' A text column is read as text, whatever type name SQLite's reader gives its declared type (Oracle's LONG).
+            Dim textual(reader.FieldCount - 1) As Boolean
+            For i As Integer = 0 To reader.FieldCount - 1
+                textual(i) = reader.GetDataTypeName(i) <> "" AndAlso AddColumn(New DataTable, "x", reader.GetDataTypeName(i), oracle).DataType Is GetType(String)
+            Next
             Dim rows As New List(Of Object())
             While reader.Read()
                 Dim values(reader.FieldCount - 1) As Object
@@ -197,6 +164,8 @@ Namespace Global.System.Data.OleDb
                     ' Jet converts text to a column's type when it is stored, SQLite when it is read:
                     ' text that SQLite's own reading refuses is taken as it is.
                     Try
+                        values(i) = If(textual(i) And Not reader.IsDBNull(i), reader.GetString(i), reader.GetValue(i))
+                    Catch ex As InvalidCastException
                         values(i) = reader.GetValue(i)
                     Catch ex As FormatException
                         values(i) = reader.GetString(i)
@@ -260,10 +229,10 @@ Namespace Global.System.Data.OleDb
             End If
             Dim table As New DataTable()
             For c As Integer = 0 To lastColumn - firstColumn
-                ' Jet takes a column's type from its first eight rows; mixed or empty columns are text.
-                Dim types As List(Of Type) = rows.Take(8).Select(Function(r) r(c)).Where(Function(v) v IsNot Nothing).Select(Function(v) v.GetType()).Distinct().ToList()
+                ' Jet takes a column's type from most of its first eight values; a tie or an empty column is text.
+                Dim types = rows.Take(8).Select(Function(r) r(c)).Where(Function(v) v IsNot Nothing).GroupBy(Function(v) v.GetType()).OrderByDescending(Function(g) g.Count()).ToList()
                 Dim declared As String = "TEXT"
-                If types.Count = 1 Then declared = DeclaredType(types(0))
+                If types.Count = 1 OrElse (types.Count > 1 AndAlso types(0).Count() > types(1).Count()) Then declared = DeclaredType(types(0).Key)
                 If declared = "TEXT" And rows.Exists(Function(r) r(c) IsNot Nothing AndAlso r(c).ToString().Length > 255) Then declared = "MEMO"
                 Dim name As String = If(names Is Nothing OrElse names(c) Is Nothing, "F" & (c + 1), names(c).ToString())
                 AddColumn(table, name, declared, False)
