@@ -42,7 +42,7 @@ Public Class GridToolsTests
     ''' <summary>A main window showing the Sales table of a Jet database, picked in the tree; registered
     ''' or not, as the licence check leaves it.</summary>
     Private Shared Function ShowSales(ByVal registered As Boolean) As PDFConverter.frmMain
-        Dim database As String = Path.Combine(Path.GetTempPath(), "gridtools.mdb")
+        Dim database As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "gridtools.mdb")
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AccessXML.dll"), database, True)
         Dim connect As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & database
         Dim connection As Object = Activator.CreateInstance(Program.GetType("System.Data.OleDb.OleDbConnection"), connect)
@@ -64,7 +64,7 @@ Public Class GridToolsTests
     End Function
 
     Private Shared Function Grid(ByVal form As PDFConverter.frmMain) As DataGridView
-        Return Field(form, "DataGridView1")
+        Return form.DataGridView1
     End Function
 
     ''' <summary>The rows the grid shows, as "City Amount" texts.</summary>
