@@ -329,8 +329,8 @@ Partial Public Class frmMain
                                 Else
                                     ' Other values are operator expressions. For example
                                     ' ">^|^5^and^<^|^9" on column Qty becomes "Qty> 5 and Qty <
-                                    ' 9".
-                                    wrkcondition = col.ColumnName & Replace(Replace(.tblXtra.Rows(0)(col).ToString, "^|^", " "), "^and^", " and " & col.ColumnName & " ")
+                                    ' 9". The dialogs' "!=" is written "<>", which Mono's DataTable reads.
+                                    wrkcondition = col.ColumnName & Replace(Replace(Replace(.tblXtra.Rows(0)(col).ToString, "!=", "<>"), "^|^", " "), "^and^", " and " & col.ColumnName & " ")
                                 End If
                                 strrow2 = strrow2 & wrkcondition & " and "
                             End If

@@ -243,8 +243,9 @@ Partial Public Class frmMain
                                 Else
                                     ' Without the "# " prefix, "^|^" becomes a space and "^and^"
                                     ' repeats the column name. For example, column Qty with
-                                    ' ">^|^5^and^<^|^9" gives "Qty> 5 and Qty < 9".
-                                    sCol = colXtra.ColumnName & Replace(Replace(.tblXtra.Rows(0).Item(colXtra).ToString, "^|^", " "), "^and^", " and " & colXtra.ColumnName & " ")
+                                    ' ">^|^5^and^<^|^9" gives "Qty> 5 and Qty < 9". The dialogs' "!=" is
+                                    ' written "<>", which Mono's DataTable reads.
+                                    sCol = colXtra.ColumnName & Replace(Replace(Replace(.tblXtra.Rows(0).Item(colXtra).ToString, "!=", "<>"), "^|^", " "), "^and^", " and " & colXtra.ColumnName & " ")
                                 End If
                                 sCritXtra = sCritXtra & sCol & " and "
                             End If

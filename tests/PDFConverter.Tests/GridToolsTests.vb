@@ -167,9 +167,9 @@ Public Class GridToolsTests
                 Dim columns = CType(Field(filter, "DataGrid1"), DataGrid).TableStyles(0).GridColumnStyles
                 WhenShown(Of PDFConverter.frmFilterString)(Sub(text) Answer(text, "begins with", "O"))
                 Run(Field(columns("City"), "ExtraButton"), "OnClick", EventArgs.Empty)
-                WhenShown(Of PDFConverter.frmFilterNumeric)(Sub(number) Answer(number, ">", "15"))
+                WhenShown(Of PDFConverter.frmFilterNumeric)(Sub(number) Answer(number, ">", "15", "!=", "70"))
                 Run(Field(columns("Amount"), "ExtraButton"), "OnClick", EventArgs.Empty)
-                WhenShown(Of PDFConverter.frmFilterDate)(Sub(day) Answer(day, ">=", "2/1/2024"))
+                WhenShown(Of PDFConverter.frmFilterDate)(Sub(day) Answer(day, ">=", "1/10/2024"))
                 Run(Field(columns("Sold"), "Btn"), "OnClick", EventArgs.Empty)
                 Run(filter, "btnClose_Click", Field(filter, "btnFilter"), EventArgs.Empty)
             End Sub)
@@ -193,10 +193,11 @@ Public Class GridToolsTests
         Assert.Equal({"Oslo 10", "Oslo 40", "Oslo 70"}, Rows(form))
     End Sub
 
-    ''' <summary>Picks the operator, types the value and presses Filter in a condition dialog.</summary>
-    Private Shared Sub Answer(ByVal dialog As Form, ByVal condition As String, ByVal value As String)
+    ''' <summary>Picks the operators, types the values and presses Filter in a condition dialog.</summary>
+    Private Shared Sub Answer(ByVal dialog As Form, ByVal condition As String, ByVal value As String, Optional ByVal condition2 As String = "", Optional ByVal value2 As String = "")
         Field(dialog, "ComboBox1").Text = condition
         Field(dialog, "TextBox1").Text = value
+        If condition2 <> "" Then Field(dialog, "ComboBox2").Text = condition2 : Field(dialog, "TextBox2").Text = value2
         Field(dialog, "btnFilter").PerformClick()
     End Sub
 
