@@ -170,7 +170,7 @@ Partial Public Class frmMain
                         btnPrint.Enabled = True                ' Print mast be to allow
                         btnFilter.Enabled = True                ' Filter
                         lblDGVTitle.Text = gstrTableName
-                        dsCode = _dtbs_srcp : ip_tbl_Distinct = gstrTableName
+                        ip_tbl_Distinct = gstrTableName
 
                         Dim dgvcolumn As DataGridViewColumn
                         For Each dgvcolumn In DataGridView1.Columns

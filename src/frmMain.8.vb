@@ -207,7 +207,7 @@ Partial Public Class frmMain
                     btnPrint.Enabled = True
                     btnFilter.Enabled = True
                     lblDGVTitle.Text = gstrTableName
-                    dsCode = objDS : ip_tbl_Distinct = gstrTableName
+                    ip_tbl_Distinct = gstrTableName
                     ' Runs after binding so the header tooltip and context menu reach the columns
                     ' generated for this table.
                     For Each so As DataGridViewColumn In DataGridView1.Columns
