@@ -200,6 +200,7 @@ Partial Public Class frmMain
         gblnNotRegistered = blnNotRegistered
         usingDemo = blnNotRegistered
         IsLicensed = Not blnNotRegistered
+        _Advrt = blnNotRegistered
     End Sub
 End Class
 

@@ -65,21 +65,38 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
+    Public Sub AboutOpensFromTheHelpMenuAndOkClosesIt()
+        Dim form As New PDFConverter.frmMain
+        CType(form.GetType().GetProperty("ToolStripMenuItem6", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(form), ToolStripMenuItem).PerformClick()
+        Dim about = Application.OpenForms.OfType(Of PDFConverter.frmAbout)().Single()
+        about.Controls.OfType(Of Button)().Single().PerformClick()
+        Assert.True(about.IsDisposed)
+        form.Dispose()
+    End Sub
+
+    ''' <summary>Exit on the front screen closes the program; the unregistered version shows the advert on the way out below second 45.</summary>
+    <Fact>
     Public Sub ExitOnTheFrontScreenClosesTheProgram()
         Dim kept = KeepSettings()
         Dim form As New PDFConverter.frmMain
         Dim answer As New Timer With {.Interval = 100}
+        Dim exitSecond As Integer = -1, advert As PDFConverter.frmAd = Nothing
         AddHandler answer.Tick, Sub()
                                     Dim front = Application.OpenForms.OfType(Of PDFConverter.frmFront)().FirstOrDefault()
-                                    If front IsNot Nothing Then
-                                        answer.Stop()
+                                    If front IsNot Nothing AndAlso exitSecond < 0 Then
+                                        exitSecond = Now.Second
                                         front.Controls.OfType(Of Button)().First(Function(b) b.Text = "E&xit").PerformClick()
                                     End If
+                                    For Each ad In Application.OpenForms.OfType(Of PDFConverter.frmAd)().ToArray()
+                                        advert = ad
+                                        ad.Close()
+                                    Next
                                 End Sub
         Try
             answer.Start()
             form.Show()
             Assert.True(form.IsDisposed)
+            If advert Is Nothing Then Assert.InRange(exitSecond, 44, 59) Else Assert.InRange(advert.Scnds, 0, 44)
         Finally
             answer.Dispose()
             RestoreSettings(kept)
