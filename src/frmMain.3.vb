@@ -69,14 +69,15 @@ Partial Public Class frmMain
         form2.ShowDialog(Me)
         form2.Dispose()
 
-        ' Close does not end this method; the lines below still run after it.
-        If exitAll Then Me.Close()
-
         ' The stored integer maps onto FormWindowState: 0 Normal, 1 Minimized, 2 Maximized. It is
         ' set before Top and Left.
         Me.WindowState = CType(savedWindowState, System.Windows.Forms.FormWindowState)
         Me.Top = savedTop
         Me.Left = savedLeft
+
+        ' Closing saves the layout, so it comes after the layout is restored. Close does not end
+        ' this method; the lines below still run after it.
+        If exitAll Then Me.Close()
 
         ' Hiding the button keeps it from being clicked again, which would add a second set of six
         ' items to menuColumn.

@@ -74,7 +74,7 @@ Public Class FrmMainTests
         form.Dispose()
     End Sub
 
-    ''' <summary>Exit on the front screen closes the program; the unregistered version shows the advert on the way out below second 45.</summary>
+    ''' <summary>Exit on the front screen closes the program, keeping the saved window position; the unregistered version shows the advert on the way out below second 45.</summary>
     <Fact>
     Public Sub ExitOnTheFrontScreenClosesTheProgram()
         Dim kept = KeepSettings()
@@ -93,9 +93,11 @@ Public Class FrmMainTests
                                     Next
                                 End Sub
         Try
+            SaveSetting("PDFConverter", "Positions", "WindLeft", "123")
             answer.Start()
             form.Show()
             Assert.True(form.IsDisposed)
+            Assert.Equal("123", GetSetting("PDFConverter", "Positions", "WindLeft"))
             If advert Is Nothing Then Assert.InRange(exitSecond, 44, 59) Else Assert.InRange(advert.Scnds, 0, 44)
         Finally
             answer.Dispose()
