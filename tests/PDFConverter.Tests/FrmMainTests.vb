@@ -93,11 +93,11 @@ Public Class FrmMainTests
                                     Next
                                 End Sub
         Try
-            SaveSetting("PDFConverter", "Positions", "WindLeft", "123")
+            SaveSetting("PDFConverter", "Positions", "WindLeft", "100")
             answer.Start()
             form.Show()
             Assert.True(form.IsDisposed)
-            Assert.Equal("123", GetSetting("PDFConverter", "Positions", "WindLeft"))
+            Assert.Equal("100", GetSetting("PDFConverter", "Positions", "WindLeft"))
             If advert Is Nothing Then Assert.InRange(exitSecond, 44, 59) Else Assert.InRange(advert.Scnds, 0, 44)
         Finally
             answer.Dispose()
