@@ -18,13 +18,15 @@ Public Class SavePdfTests
         Try
             Dim form As New PDFConverter.frmMain
             Run(form, "LoadGlobVars")
+            ' In Courier the widest text of a column, "apple", once lost its last letter to rounding.
+            form.fontName = "Courier"
             Run(form, "ShowPdfSettings")
             Dim table As New DataTable("People")
             For Each c In {"Id", "Name", "City", "Amount"}
                 table.Columns.Add(c)
             Next
             For i As Integer = 1 To 120
-                table.Rows.Add(i, "Name " & i, "City " & i, i * 10)
+                table.Rows.Add(i, "Name " & i, "City " & i, If(i = 7, "apple", CStr(i)))
             Next
             CType(Member(form, "DataGridView1"), DataGridView).DataSource = table
             form.GetType().Assembly.GetType("PDFConverter.gbl").GetField("strFileName").SetValue(Nothing, "/tmp/people.csv")
@@ -38,6 +40,7 @@ Public Class SavePdfTests
             Assert.StartsWith("%PDF", text)
             Assert.Contains("(People list)", text)
             Assert.Contains("(Name 120)", text)
+            Assert.Contains("(apple)", text)
             Assert.True(System.Text.RegularExpressions.Regex.Matches(text, "/Type\s*/Page\b").Count > 1)
 
             Run(form, "btnPDFdefault_Click", Nothing, EventArgs.Empty)
