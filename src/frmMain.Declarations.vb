@@ -80,11 +80,13 @@ Partial Public Class frmMain
     Private Const g_ERRORCAPTION As String = "PDF Converter"
     Private Const STR_NO_KEY_FOR_TABLE As String = "SELECT * FROM "
 
-    ''' <summary>The source path without its extension, the default name of the PDF.</summary>
+    ''' <summary>The source path without its extension, the default name of the PDF: the chosen file's
+    ''' (a converted file leaves strFileName at TEMP_XLS.mdb), or an open database's name.</summary>
     Private ReadOnly Property IO_LeftPathAndFilename As String
         Get
-            If String.IsNullOrEmpty(strFileName) Then Return Nothing
-            Return Path.Combine(Path.GetDirectoryName(strFileName), Path.GetFileNameWithoutExtension(strFileName))
+            Dim sSource As String = If(glngDatabase >= 5, strDatabase, If(dlgOpen.FileName = "", strFileName, dlgOpen.FileName))
+            If String.IsNullOrEmpty(sSource) Then Return Nothing
+            Return Path.Combine(Path.GetDirectoryName(sSource), Path.GetFileNameWithoutExtension(sSource))
         End Get
     End Property
 

@@ -167,6 +167,8 @@ Public Class OpenDataFileTests
         form = NewMain(delimited:=True)
         Assert.Equal("", OpenFile(form, NewFile("people.csv", "Name,Age,Born" & vbCrLf & "Ann,31,1/2/1990" & vbCrLf & "Bob,42,3/4/1980" & vbCrLf)))
         Assert.Equal("Columns = 3, Rows = 2: Name, Age, Born", Table(form, "people"))
+        ' The PDF is named after the source, not after the temporary database it was converted to.
+        Assert.Equal(Path.Combine(folder, "people"), Member(form, "IO_LeftPathAndFilename"))
     End Sub
 
     <Fact>
