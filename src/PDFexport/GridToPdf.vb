@@ -104,9 +104,10 @@ Public Class GridToPdf
     Private Shared Sub AddRow(ByVal doc As PdfDoc, ByVal page As Page, ByVal cs As ColorStat, ByVal cells() As String,
                               ByVal widths() As Double, ByVal rX As Double, ByVal rY As Double, ByVal pad As Double)
         For i As Integer = 0 To cells.Length - 1
-            Dim s As String = cells(i), rW As Double = doc.Fonter.Get_aW(cs, s)
-            If rW > widths(i) - 2 * pad Then s = s.Substring(0, Math.Max(0, CInt(s.Length * (widths(i) - 2 * pad) / rW)))
-            Do While s.Length > 0 AndAlso doc.Fonter.Get_aW(cs, s) > widths(i) - 2 * pad
+            ' rFit allows for rounding: the widest text set the column's width and fits it.
+            Dim s As String = cells(i), rW As Double = doc.Fonter.Get_aW(cs, s), rFit As Double = widths(i) - 2 * pad + 0.001
+            If rW > rFit Then s = s.Substring(0, Math.Max(0, CInt(s.Length * (widths(i) - 2 * pad) / rW)))
+            Do While s.Length > 0 AndAlso doc.Fonter.Get_aW(cs, s) > rFit
                 s = s.Substring(0, s.Length - 1)
             Loop
             If s <> "" Then page.AddAligned(rX + pad, DocObj.rAlignLeft, rY + cs.turk, DocObj.rAlignCenter, New DocString(cs, s))

@@ -79,6 +79,21 @@ Public Class PdfExportTests
     End Sub
 
     <Fact>
+    Public Sub TextAsWideAsItsColumnStandsWhole()
+        Dim grid As New DataGridView With {.AllowUserToAddRows = False}
+        grid.Columns.Add("id", "id")
+        grid.Rows.Add("1")
+        Dim aFname As String = Path.GetTempFileName()
+        With New PDFexport.GridToPdf
+            .pdf_font = pdfFont.Courier : .pdf_fontSize = 1 : .pdf_HeadersFont = pdfFont.Helvetica_Bold : .pdf_FirstRowIsHeaders = True
+            .Save(grid, aFname)
+        End With
+        Dim sPdf As String = File.ReadAllText(aFname, Encoding.GetEncoding(28591))
+        File.Delete(aFname)
+        Assert.Contains("(id) Tj", sPdf)
+    End Sub
+
+    <Fact>
     Public Sub AfmFontGivesTheGlyphWidths()
         Dim fnt As New AfmFont(Path.Combine(PDFexport.PdfDoc.AfmPath, "NimbusSans-Regular.afm"), "Helvetica")
         ' Helvetica: A 667, space 278, Euro 556 (a WinAnsi character outside Latin-1).
