@@ -220,7 +220,7 @@ Partial Class frmMain
         PdfColour(grp, Me.Button2, Me.pnlTitleFClr, Me.txtbxTitleFClr)
         grp = PdfGroup("Column headers", 1, 0, Me.cbxHeadersFontName, Nothing)
         PdfColour(grp, Me.ButtonH, Me.pnlTitleFClrH, Me.txtbxTitleFClrH)
-        Me.chbHeadersOnEachPage = PdfCheck(grp, "Each page", 146, 42)
+        Me.chbHeadersOnEachPage = PdfCheck(grp, "Repeat", 146, 42)
         grp = PdfGroup("Title: font, size, colour, text", 0, 1, Me.cbxTitleFontName, Me.nudTitleFontSize)
         PdfColour(grp, Me.ButtonT, Me.pnlTitleFClrT, Me.txtbxTitleFClrT)
         Me.tbxTitle = PdfText(grp, 146, 42, 56)
@@ -258,7 +258,7 @@ Partial Class frmMain
         Me.btnSettingsHide.Text = "Hide"
         grp.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnPDFdefault, Me.btnSettingsHide})
         Me.btnSettings = New System.Windows.Forms.Button()
-        Me.btnSettings.SetBounds(770, 56, 68, 18)
+        Me.btnSettings.SetBounds(770, 53, 68, 22)
         Me.btnSettings.Text = "Settings"
         Me.Controls.Add(Me.btnSettings)
     End Sub
