@@ -87,9 +87,9 @@ Partial Public Class frmMain
         ' Every handler here swallows any exception, so a failed conversion leaves the field at
         ' its last good value rather than zero.
         Try
-            ' CInt on the text rounds half to even, so "2.5" gives 2 and "3.5" gives 4. Text that
-            ' is not a number throws, and the margin keeps its previous value.
-            Me.pdf_pageMarginTop = CInt(Me.nudTop.Text)
+            ' Value, as the box's text changes only after ValueChanged. CInt rounds half to even,
+            ' so 2.5 gives 2 and 3.5 gives 4.
+            Me.pdf_pageMarginTop = CInt(Me.nudTop.Value)
         Catch ex As Exception
 
         End Try
@@ -97,7 +97,7 @@ Partial Public Class frmMain
 
     Private Sub nudBottom_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudBottom.ValueChanged
         Try
-            Me.pdf_pageMarginBottom = CInt(Me.nudBottom.Text)
+            Me.pdf_pageMarginBottom = CInt(Me.nudBottom.Value)
         Catch ex As Exception
 
         End Try
@@ -105,7 +105,7 @@ Partial Public Class frmMain
 
     Private Sub nudLeft_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudLeft.ValueChanged
         Try
-            Me.pdf_pageMarginLeft = CInt(Me.nudLeft.Text)
+            Me.pdf_pageMarginLeft = CInt(Me.nudLeft.Value)
         Catch ex As Exception
 
         End Try
@@ -113,7 +113,7 @@ Partial Public Class frmMain
 
     Private Sub nudRight_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudRight.ValueChanged
         Try
-            Me.pdf_pageMarginRight = CInt(Me.nudRight.Text)
+            Me.pdf_pageMarginRight = CInt(Me.nudRight.Value)
         Catch ex As Exception
 
         End Try

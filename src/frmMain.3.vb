@@ -109,10 +109,10 @@ Partial Public Class frmMain
         cbxFooterFontName.SelectedIndex = cbxFooterFontName.FindStringExact(FooterFontName)
         cbxDateTimeFontName.SelectedIndex = cbxDateTimeFontName.FindStringExact(DateTimeFontName)
         cbxPageNumbersFontName.SelectedIndex = cbxPageNumbersFontName.FindStringExact(PageNumberFontName)
-        nudTop.Text = pdf_pageMarginTop
-        nudBottom.Text = pdf_pageMarginBottom
-        nudLeft.Text = pdf_pageMarginLeft
-        nudRight.Text = pdf_pageMarginRight
+        nudTop.Value = pdf_pageMarginTop
+        nudBottom.Value = pdf_pageMarginBottom
+        nudLeft.Value = pdf_pageMarginLeft
+        nudRight.Value = pdf_pageMarginRight
         ' A width of zero or less leaves the box empty instead of showing 0.
         If pdf_pageWidth > 0 Then
             ntbxPageWidth.Text = pdf_pageWidth

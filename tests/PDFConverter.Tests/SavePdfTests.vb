@@ -19,6 +19,10 @@ Public Class SavePdfTests
             Dim form As New PDFConverter.frmMain
             Run(form, "LoadGlobVars")
             Run(form, "ShowPdfSettings")
+            ' The margin's arrows move the margin Save uses from the shown one.
+            Dim iTop As Integer = form.pdf_pageMarginTop
+            CType(Member(form, "nudTop"), NumericUpDown).UpButton()
+            Assert.Equal(iTop + 1, form.pdf_pageMarginTop)
             Dim table As New DataTable("People")
             For Each c In {"Id", "Name", "City", "Amount"}
                 table.Columns.Add(c)
