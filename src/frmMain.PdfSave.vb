@@ -17,7 +17,7 @@ Partial Public Class frmMain
                 .pdf_DateTimeFontSize = pdf_DateTimeFontSize : .pdf_DateTimeColor = pdf_DateTimeColor
                 .pdf_printPageNumber = pdf_printPageNumber : .pdf_PageNumberFont = pdf_PageNumberFont
                 .pdf_PageNumberFontSize = pdf_PageNumberFontSize : .pdf_PageNumberColor = pdf_PageNumberColor
-                .pdf_Landscape = pdf_Landscape
+                .pdf_Landscape = pdf_Landscape : .pdf_DateTimeFormat = _DateTimeFormat
                 .Save(DataGridView1, txbxOut.Text)
             End With
         Catch ex As Exception

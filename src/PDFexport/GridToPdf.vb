@@ -17,6 +17,13 @@ Public Class GridToPdf
     Public pdf_printDateTime As Boolean, pdf_DateTimeFont As pdfFont, pdf_DateTimeFontSize As Integer, pdf_DateTimeColor As Color
     Public pdf_printPageNumber As Boolean, pdf_PageNumberFont As pdfFont, pdf_PageNumberFontSize As Integer, pdf_PageNumberColor As Color
     Public pdf_Landscape As Boolean
+    ''' <summary>Options' "Present DateTime values in PDF as": 0 as the grid shows them, 1 long date, 2 long time, 3 short date, 4 short time.</summary>
+    Public pdf_DateTimeFormat As Integer
+
+    Private Function CellText(ByVal cell As DataGridViewCell) As String
+        If TypeOf cell.Value Is Date AndAlso pdf_DateTimeFormat > 0 AndAlso pdf_DateTimeFormat < 5 Then Return CDate(cell.Value).ToString({"D", "T", "d", "t"}(pdf_DateTimeFormat - 1))
+        Return "" & cell.FormattedValue
+    End Function
 
     ''' <summary>
     ''' The header row stands on the first page when pdf_FirstRowIsHeaders, and on every page when
@@ -27,7 +34,7 @@ Public Class GridToPdf
         Dim headers() As String = cols.Select(Function(c) PdfDoc.ToWinAnsi(c.HeaderText)).ToArray
         Dim rows As New List(Of String())
         For Each row As DataGridViewRow In grid.Rows
-            If Not row.IsNewRow Then rows.Add(cols.Select(Function(c) PdfDoc.ToWinAnsi("" & row.Cells(c.Index).FormattedValue)).ToArray)
+            If Not row.IsNewRow Then rows.Add(cols.Select(Function(c) PdfDoc.ToWinAnsi(CellText(row.Cells(c.Index)))).ToArray)
         Next
 
         Dim doc As New PdfDoc(If(pdf_pageWidth > 0, pdf_pageWidth, 210), If(pdf_pageHeight > 0, pdf_pageHeight, 297), pdf_Landscape)

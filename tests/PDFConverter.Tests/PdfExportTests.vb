@@ -79,18 +79,23 @@ Public Class PdfExportTests
     End Sub
 
     <Fact>
-    Public Sub TextAsWideAsItsColumnStandsWhole()
+    Public Sub TextAsWideAsItsColumnStandsWholeAndDatesTakeTheOptionsFormat()
         Dim grid As New DataGridView With {.AllowUserToAddRows = False}
         grid.Columns.Add("id", "id")
-        grid.Rows.Add("1")
+        grid.Columns.Add(New DataGridViewTextBoxColumn With {.HeaderText = "When", .ValueType = GetType(Date)})
+        Dim born As New Date(2020, 1, 2, 15, 4, 0)
+        grid.Rows.Add("1", born)
         Dim aFname As String = Path.GetTempFileName()
         With New PDFexport.GridToPdf
             .pdf_font = pdfFont.Courier : .pdf_fontSize = 1 : .pdf_HeadersFont = pdfFont.Helvetica_Bold : .pdf_FirstRowIsHeaders = True
+            .pdf_DateTimeFormat = 3
             .Save(grid, aFname)
         End With
         Dim sPdf As String = File.ReadAllText(aFname, Encoding.GetEncoding(28591))
         File.Delete(aFname)
         Assert.Contains("(id) Tj", sPdf)
+        ' 3 is the short date.
+        Assert.Contains("(" & born.ToString("d") & ") Tj", sPdf)
     End Sub
 
     <Fact>
