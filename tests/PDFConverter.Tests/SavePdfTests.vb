@@ -21,6 +21,10 @@ Public Class SavePdfTests
             ' In Courier the widest text of a column, "apple", once lost its last letter to rounding.
             form.fontName = "Courier"
             Run(form, "ShowPdfSettings")
+            ' The margin's arrows move the margin Save uses from the shown one.
+            Dim iTop As Integer = form.pdf_pageMarginTop
+            CType(Member(form, "nudTop"), NumericUpDown).UpButton()
+            Assert.Equal(iTop + 1, form.pdf_pageMarginTop)
             Dim table As New DataTable("People")
             For Each c In {"Id", "Name", "City", "Amount"}
                 table.Columns.Add(c)
