@@ -42,7 +42,7 @@ Partial Public Class frmMain
                     fillDataTableWitnColnames()
 
                     dtTable = ds.Tables(_selectedTableName)
-                Else : dtTable = DataGridView1_DataTable()
+                Else : dtTable = ShownTable()
                 End If
 
                 s1 = XmlConvert.EncodeName(_selectedTableName)

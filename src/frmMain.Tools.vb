@@ -27,6 +27,13 @@ Partial Public Class frmMain
         Return FileIni.iMode And tvwData.Nodes.Count > 0
     End Function
 
+    ''' <summary>The table the builders read: in multiple-table mode the one DataGrid1 shows, else
+    ''' DataGridView1's.</summary>
+    Public Function ShownTable() As DataTable
+        If _IncludeMultiTablesOnFly Then Return objDS.Tables(DataGrid1.DataMember)
+        Return DataGridView1_DataTable()
+    End Function
+
     ''' <summary>Puts the checked tables' names in kp (one element at least) and returns their count.</summary>
     Private Function CheckedTables() As Integer
         Dim names As New List(Of String)

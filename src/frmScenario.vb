@@ -105,7 +105,7 @@ Public Class frmScenario
                 dbReader = tableSetCommand2.ExecuteReader()
                 dtSchema = dbReader.GetSchemaTable()
             Else
-                dataTReader = frmMain.DataGridView1_DataTable().CreateDataReader()
+                dataTReader = frmMain.ShownTable().CreateDataReader()
                 dtSchema = dataTReader.GetSchemaTable()
             End If
 

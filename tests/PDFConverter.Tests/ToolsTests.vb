@@ -234,6 +234,24 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub XslFileIsWrittenForTheTableShownInMultipleTableMode()
+        Dim form = Main()
+        SetField(form, "_IncludeMultiTablesOnFly", True)
+        Try
+            CType(Field(form, "_BindingSource1"), BindingSource).DataSource = Nothing
+            OpenPeople()
+            SetField(form, "_XML_EndDatabase", "db") : SetField(form, "_XML_EndTable", "|SourceTableName|") : SetField(form, "_XML_EndRecord", "row")
+            File.Delete(Field(form, "_OutputPathXSL") & "People.xsl")
+            Using Answer("Error", "OK")
+                CType(Field(form, "_CreateXslFileToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+            End Using
+            Assert.Contains("<xsl:value-of select=""Name" & vbLf & """/>", File.ReadAllText(Field(form, "_OutputPathXSL") & "People.xsl"))
+        Finally
+            SetField(form, "_IncludeMultiTablesOnFly", False)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DtdMenuShowsTheModuleOfTheCheckedTablesInTheScriptPane()
         OpenPeople()
         Dim form = Main()
