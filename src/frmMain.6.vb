@@ -420,6 +420,10 @@ Partial Public Class frmMain
                 Dim iXl, iXl1 As String
 
                 If FileIni.iGetOrCreate Then
+                    ' Each table's dialog starts from its own rows: TempSet still holds the
+                    ' previous checked table's.
+                    Dim cmdClear As New OleDbCommand("Delete from TempSet", ac)
+                    cmdClear.ExecuteNonQuery()
                     Try
                         Dim dSet As New DataSet
 

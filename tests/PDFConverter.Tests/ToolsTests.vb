@@ -222,6 +222,28 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub TransXSchemaOfEachCheckedTableKeepsOnlyItsOwnColumns()
+        Dim folder As String = OpenPeople()
+        Dim cn As Object = OleDb("OleDbConnection", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & folder & "people.mdb")
+        cn.Open()
+        OleDb("OleDbCommand", "Create table Pets (Kind text)", cn).ExecuteNonQuery()
+        cn.Close()
+        Dim form = Main()
+        Run(form, "ReadSource", folder & "people.mdb")
+        Dim tree = CType(Field(form, "_tvwData"), TreeView)
+        tree.CheckBoxes = True
+        For Each node As TreeNode In tree.Nodes(0).Nodes
+            node.Checked = node.Text = "People" Or node.Text = "Pets"
+        Next
+        SetField(form, "_SetTransX", True)
+        Using first = Answer("Table Settings for TransX Schema", "OK"), second = Answer("Table Settings for TransX Schema", "OK")
+            CType(Field(form, "_CreateTransXSchemaToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+        End Using
+        tree.CheckBoxes = False
+        Assert.Equal({"Kind|string"}, Rows(folder, "Select ColumnName, Type from Sets where tableName='Pets'"))
+    End Sub
+
+    <Fact>
     Public Sub XslFileIsWrittenForTheShownTable()
         OpenPeople()
         Dim form = Main()
