@@ -222,6 +222,28 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub TransXSchemaOfEachCheckedTableKeepsOnlyItsOwnColumns()
+        Dim folder As String = OpenPeople()
+        Dim cn As Object = OleDb("OleDbConnection", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & folder & "people.mdb")
+        cn.Open()
+        OleDb("OleDbCommand", "Create table Pets (Kind text)", cn).ExecuteNonQuery()
+        cn.Close()
+        Dim form = Main()
+        Run(form, "ReadSource", folder & "people.mdb")
+        Dim tree = CType(Field(form, "_tvwData"), TreeView)
+        tree.CheckBoxes = True
+        For Each node As TreeNode In tree.Nodes(0).Nodes
+            node.Checked = node.Text = "People" Or node.Text = "Pets"
+        Next
+        SetField(form, "_SetTransX", True)
+        Using first = Answer("Table Settings for TransX Schema", "OK"), second = Answer("Table Settings for TransX Schema", "OK")
+            CType(Field(form, "_CreateTransXSchemaToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+        End Using
+        tree.CheckBoxes = False
+        Assert.Equal({"Kind|string"}, Rows(folder, "Select ColumnName, Type from Sets where tableName='Pets'"))
+    End Sub
+
+    <Fact>
     Public Sub XslFileIsWrittenForTheShownTable()
         OpenPeople()
         Dim form = Main()
@@ -231,6 +253,24 @@ Public Class ToolsTests
         Assert.Contains("<xsl:for-each select=""/db/People/row"">", xsl)
         Assert.Contains("<xsl:value-of select=""Name" & vbLf & """/>", xsl)
         Assert.Equal(xsl, Script(form))
+    End Sub
+
+    <Fact>
+    Public Sub XslFileIsWrittenForTheTableShownInMultipleTableMode()
+        Dim form = Main()
+        SetField(form, "_IncludeMultiTablesOnFly", True)
+        Try
+            CType(Field(form, "_BindingSource1"), BindingSource).DataSource = Nothing
+            OpenPeople()
+            SetField(form, "_XML_EndDatabase", "db") : SetField(form, "_XML_EndTable", "|SourceTableName|") : SetField(form, "_XML_EndRecord", "row")
+            File.Delete(Field(form, "_OutputPathXSL") & "People.xsl")
+            Using Answer("Error", "OK")
+                CType(Field(form, "_CreateXslFileToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+            End Using
+            Assert.Contains("<xsl:value-of select=""Name" & vbLf & """/>", File.ReadAllText(Field(form, "_OutputPathXSL") & "People.xsl"))
+        Finally
+            SetField(form, "_IncludeMultiTablesOnFly", False)
+        End Try
     End Sub
 
     <Fact>
