@@ -82,6 +82,8 @@ Public Class ToolsTests
 
     ''' <summary>Closes the main window as the user does, and starts a new one that reads the settings back.</summary>
     Private Shared Function Restart(ByVal form As PDFConverter.frmMain) As PDFConverter.frmMain
+        ' The unregistered version's modal advert on closing is not what these tests look at.
+        SetField(form, "_Advrt", False)
         Run(form, "frmMain_FormClosing", form, New FormClosingEventArgs(CloseReason.UserClosing, False))
         Dim again As New PDFConverter.frmMain
         Run(again, "LoadGlobVars")
