@@ -13,7 +13,7 @@ Partial Public Class frmMain
     'DataGrid
     Dim ᙥᙃ As Integer
     Dim ᙯᙃ As Integer
-    Dim ᙰᙃ() As Boolean
+    Dim ᙰᙃ(255) As Boolean
     Dim ᙲᙃ As DataSet
     Dim ᝂᙃ As OleDb.OleDbConnection
     Dim ᝃᙃ As Integer
@@ -27,9 +27,8 @@ Partial Public Class frmMain
         Dim nagNumber As Integer
         Dim cellValue As String
         Dim colIndex As Integer
-        ' Only runs when ᙂ.ឪ is above 4 and the bound table's Prefix is "Table". And does not
-        ' short-circuit, so ᙲᙃ.Tables(ᙂ.ip) must exist even when the first test fails.
-        If Not (ᙂ.ឪ > 4 And ᙲᙃ.Tables(ᙂ.ip).Prefix = "Table") Then Exit Function
+        ' Only runs when ᙂ.ឪ is above 4 and the bound table's Prefix is "Table".
+        If Not (ᙂ.ឪ > 4 AndAlso ᙲᙃ.Tables(ᙂ.ip).Prefix = "Table") Then Exit Function
         If ᙂ.ᙀ Then
             ' Int(7 * Rnd() + 1) gives 1 to 7, so the prompt appears about once in seven edits.
             ' Returning True afterwards skips the write, and the caller keeps the new cell
@@ -246,7 +245,7 @@ Partial Public Class frmMain
     End Function
 
     Private Sub DataGrid1_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGrid1.CurrentCellChanged
-        If Not (ᙂ.ឪ > 4 And ᙲᙃ.Tables(ᙂ.ip).Prefix = "Table") Then Exit Sub
+        If Not (ᙂ.ឪ > 4 AndAlso ᙲᙃ.Tables(ᙂ.ip).Prefix = "Table") Then Exit Sub
         Dim isReplaced As Boolean
         Dim rowState As String
         Try
@@ -288,7 +287,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub DataGrid1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGrid1.Click
-        If Not (ᙂ.ឪ > 4 And ᙲᙃ.Tables(ᙂ.ip).Prefix = "Table") Then Exit Sub
+        If Not (ᙂ.ឪ > 4 AndAlso ᙲᙃ.Tables(ᙂ.ip).Prefix = "Table") Then Exit Sub
         Try
             If ᙥᙃ <> DataGrid1.CurrentRowIndex Then DataGrid1.UnSelect(ᙥᙃ) 'mouse Or key[down] event
             ' While the row is selected as a whole, cells cannot be edited.
@@ -326,7 +325,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub DataGrid1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGrid1.KeyDown
-        If Not (ᙂ.ឪ > 4 And ᙲᙃ.Tables(ᙂ.ip).Prefix = "Table") Then Exit Sub
+        If Not (ᙂ.ឪ > 4 AndAlso ᙲᙃ.Tables(ᙂ.ip).Prefix = "Table") Then Exit Sub
         Dim nagNumber As Integer
         Dim dtRow As DataRow
         If ᙂ.ᙀ Then
@@ -356,8 +355,8 @@ Partial Public Class frmMain
                         .ExecuteNonQuery()
                         .Cancel()
                         deleteCmd = New OleDb.OleDbCommand("COMMIT", ᝂᙃ)
-                        .ExecuteNonQuery()
-                        .Cancel()
+                        deleteCmd.ExecuteNonQuery()
+                        deleteCmd.Cancel()
                     End With
                 Catch oraError As Exception
                     MessageBox.Show(oraError.Message, "Oracle Database Error", _
@@ -395,6 +394,28 @@ Partial Public Class frmMain
             DataGrid1.ReadOnly = False
             DataGrid1.Refresh()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows a loaded DataSet's table gstrTableName in DataGrid1 as the handlers above know it: ᙲᙃ
+    ''' holds it as ᙂ.ip, on the database ᙂ.ឪ. An Oracle table (nodeTag "Table") is reloaded with
+    ''' its ROWIDs through ᝂᙃ (op), which marks it editable; then the first cell is the current one.
+    ''' </summary>
+    Private Sub EditTable(ByVal dataSet As DataSet, ByVal nodeTag As String)
+        ᙲᙃ = dataSet
+        ᙂ.ip = gstrTableName
+        ᙂ.ឪ = glngDatabase
+        If glngDatabase = 5 And nodeTag = "Table" Then
+            If ᝂᙃ IsNot Nothing Then ᝂᙃ.Close()
+            ᝂᙃ = New OleDb.OleDbConnection(gstrConnectionString)
+            ᝂᙃ.Open()
+            op()
+            objDS = ᙲᙃ
+        End If
+        DataGrid1.SetDataBinding(ᙲᙃ, ᙂ.ip)
+        ᝈᙃ = True
+        ᝅᙃ = 0
+        DataGrid1_CurrentCellChanged(DataGrid1, EventArgs.Empty)
     End Sub
 
     Private Sub CreateNewView()
@@ -435,7 +456,10 @@ Partial Public Class frmMain
             Next
             ' ReDim Preserve grows the array up to index viewNumber and keeps the existing
             ' entries.
+            ' The view scripts are gstrView, which Load_Database fills and the script pane reads.
+            ᙂ.ᙒ = gstrView
             ReDim Preserve ᙂ.ᙒ(viewNumber)
+            gstrView = ᙂ.ᙒ
             Dim viewNode As New TreeNode(frmNewView.NewViewName)
             viewNode.Tag = "View" & viewNumber
             ᙂ.ᙒ(viewNumber) = ""

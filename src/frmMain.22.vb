@@ -3,7 +3,7 @@ Partial Public Class frmMain
 
 #Region " Variable "
     Private _cmd_opxd As Integer
-    Private _row_clr() As Boolean
+    Private _row_clr(255) As Boolean
     Private _dtbs_srcp As DataSet
     Private _cnct_tarp As OleDb.OleDbConnection
     Private _col_pos As Integer
@@ -54,9 +54,9 @@ Partial Public Class frmMain
 
                     ' An OLAP result is shown in the DataGrid with search, print and filter turned
                     ' off. Otherwise the DataGridView is used with those buttons on.
-                    If _fnd_olap Then
+                    If _IncludeMultiTablesOnFly Then
                         With DataGrid1
-                            .SetDataBinding(_dtbs_srcp, gstrTableName)
+                            EditTable(_dtbs_srcp, "")
                             .Dock = DockStyle.Fill
                             DataGridView1.Dock = DockStyle.None
                             btnOptions.Enabled = False                ' Search, Find and Replace
@@ -186,7 +186,7 @@ Partial Public Class frmMain
 
                 Else
                     ' Check if the textbox script have been change.
-                    If rchScript.Text <> _scpt_txt(CInt(lblScript.Tag)) Then
+                    If rchScript.Text <> gstrView(CInt(lblScript.Tag)) Then
                         ' If it's changed.
                         ' CHange the source database field => strsql
                         For Each selnode In tvwData.Nodes(0).Nodes
@@ -200,9 +200,9 @@ Partial Public Class frmMain
                             End If
                         Next
                         ' Oracle gets a CREATE OR REPLACE wrapper around the edited SELECT, while
-                        ' SQL Server runs the text exactly as entered. Any other _tdb_id leaves
+                        ' SQL Server runs the text exactly as entered. Any other DatabaseType leaves
                         ' strsql empty.
-                        If _tdb_id = 0 Then strsql = "Create or replace View " & scriptview.Text & " as " & rchScript.Text Else If _tdb_id = 1 Then strsql = rchScript.Text
+                        If DatabaseType = 0 Then strsql = "Create or replace View " & scriptview.Text & " as " & rchScript.Text Else If DatabaseType = 1 Then strsql = rchScript.Text
 
                         ' Run the select satement.
                         Try
@@ -220,7 +220,7 @@ Partial Public Class frmMain
                             End Try
                         End With
                         ' Oracle gets an explicit COMMIT after the view statement.
-                        If _tdb_id = 0 Then
+                        If DatabaseType = 0 Then
                             cmd = New OleDb.OleDbCommand("COMMIT", _cnct_tarp)
                             With cmd
                                 .ExecuteNonQuery()
@@ -229,18 +229,18 @@ Partial Public Class frmMain
                         End If
                         ' The executed text becomes the saved baseline, so a later click without
                         ' edits runs nothing.
-                        _scpt_txt(CInt(lblScript.Tag)) = rchScript.Text
+                        gstrView(CInt(lblScript.Tag)) = rchScript.Text
                         ' Selecting the group node first means the next assignment always changes
                         ' the selection, even when the view node was already selected.
-                        tvwData.SelectedNode = tvwData.Nodes(0).Nodes.Item(IIf(_tdb_id = 0, 3, 2))
+                        tvwData.SelectedNode = tvwData.Nodes(0).Nodes.Item(IIf(DatabaseType = 0, 3, 2))
                         tvwData.SelectedNode = scriptview
-                        If _tdb_id = 1 Then
+                        If DatabaseType = 1 Then
                             ' After a SQL Server CREATE VIEW succeeds, the text is rewritten so
                             ' running it again alters the existing view; Mid from 13 keeps
                             ' everything after the 12-character "CREATE VIEW ", so "CREATE VIEW v
                             ' AS SELECT 1" becomes "ALTER VIEW v AS SELECT 1".
                             If UCase(Mid(rchScript.Text, 1, 12)) = "CREATE VIEW " Then
-                                _scpt_txt(_scpt_txt.Length - 1) = "ALTER VIEW " & Mid(_scpt_txt(_scpt_txt.Length - 1), 13)
+                                gstrView(CInt(lblScript.Tag)) = "ALTER VIEW " & Mid(gstrView(CInt(lblScript.Tag)), 13)
                                 rchScript.Text = "ALTER VIEW " & Mid(rchScript.Text, 13)
                                 rchScript.Refresh()
                             End If
@@ -248,9 +248,9 @@ Partial Public Class frmMain
                     End If
                 End If
             Catch ex As Exception
-                MessageBox.Show(ex.Message, IIf(_tdb_id = 0, "Oracle", "MS SQL Server") + " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(ex.Message, IIf(DatabaseType = 0, "Oracle", "MS SQL Server") + " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 ' After a failed view change, the editor goes back to the last saved script text.
-                If Mid(lblScript.Text, 1, 7) = "View - " Then rchScript.Text = _scpt_txt(CInt(lblScript.Tag))
+                If Mid(lblScript.Text, 1, 7) = "View - " Then rchScript.Text = gstrView(CInt(lblScript.Tag))
                 rchScript.Refresh()
             End Try
         End If
@@ -280,7 +280,7 @@ Partial Public Class frmMain
         Try
             If tblnam <> "" Then
                 z = MessageBox.Show("Are you sure you want to delete the " & tblnam & " " & stent & " permanently?", _
-                                "Delete " + IIf(_tdb_id = 0, "Oracle", "MS SQL Server") + " " + stent, _
+                                "Delete " + IIf(DatabaseType = 0, "Oracle", "MS SQL Server") + " " + stent, _
                                 MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
 
                 ' Yes leads to a second confirmation. No and Cancel both leave everything
@@ -288,12 +288,12 @@ Partial Public Class frmMain
                 Select Case z
                     Case DialogResult.Yes
                         Dim yn As Boolean = MessageBox.Show("The " & tblnam & " " & stent & " will be dropped permanently!", _
-                                    "Delete " + IIf(_tdb_id = 0, "Oracle", "MS SQL Server") + " " + stent, _
+                                    "Delete " + IIf(DatabaseType = 0, "Oracle", "MS SQL Server") + " " + stent, _
                                     MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = DialogResult.Yes
                         If yn Then
-                            ' A DROP is sent only for tables, or for views when _tdb_id is below
+                            ' A DROP is sent only for tables, or for views when DatabaseType is below
                             ' 2. Otherwise only the tree node is removed.
-                            If (_tdb_id < 2 And stype = 1) Or stype = 0 Then
+                            If (DatabaseType < 2 And stype = 1) Or stype = 0 Then
                                 ' The name is used exactly as shown in the tree node text.
                                 Dim strsql As String = "Drop " & stent & " " & tblnam
                                 Try
@@ -315,7 +315,7 @@ Partial Public Class frmMain
                             ' In all the DB remove from the TV
                             tvwData.SelectedNode.Remove()
                             tvwData.Refresh()
-                            MessageBox.Show("The " & tblnam & " has been dropped", "Delete " + IIf(_tdb_id = 0, "Oracle", "MS SQL Server") + " View", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            MessageBox.Show("The " & tblnam & " has been dropped", "Delete " + IIf(DatabaseType = 0, "Oracle", "MS SQL Server") + " View", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         End If
                     Case DialogResult.No
                     Case DialogResult.Cancel
@@ -323,7 +323,7 @@ Partial Public Class frmMain
                 End Select
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message, IIf(_tdb_id = 0, "Oracle", "MS SQL Server") + " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show(ex.Message, IIf(DatabaseType = 0, "Oracle", "MS SQL Server") + " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
     End Sub
 
@@ -351,12 +351,12 @@ Partial Public Class frmMain
                         End If
                     End If
                     If tblnam = "" Then
-                        MessageBox.Show("Not appropriate SQL statement!", IIf(_tdb_id = 0, "Oracle", "MS SQL Server") + " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show("Not appropriate SQL statement!", IIf(DatabaseType = 0, "Oracle", "MS SQL Server") + " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Exit Sub
                     Else
                         ' Check if the table name exist
                         dstscript = IIf(InStr("0123456789_", Mid(tblnam, 1, 1)) <> 0, "A", "") + _
-                            IIf(_tdb_id = 0, UCase(tblnam), tblnam)
+                            IIf(DatabaseType = 0, UCase(tblnam), tblnam)
                         ' The duplicate check is case-insensitive across the Tables, Views,
                         ' Synonyms and SQLViews groups. curmntn keeps the Tables group index for
                         ' selecting the new node afterwards.
@@ -366,7 +366,7 @@ Partial Public Class frmMain
                                 If curnode.Text = "Tables" Then curmntn = curnode.Index
                                 For Each tblnode In tvwData.Nodes(0).Nodes(curxpth).Nodes
                                     If UCase(tblnode.Text) = UCase(dstscript) Then
-                                        MessageBox.Show("An object with this Name - '" & dstscript & "' already exist in your " + IIf(_tdb_id = 0, "Oracle", "MS SQL Server") + " database", IIf(_tdb_id = 0, "Oracle", "MS SQL Server") + " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                                        MessageBox.Show("An object with this Name - '" & dstscript & "' already exist in your " + IIf(DatabaseType = 0, "Oracle", "MS SQL Server") + " database", IIf(DatabaseType = 0, "Oracle", "MS SQL Server") + " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                         Exit Sub
                                     End If
                                 Next
@@ -401,7 +401,7 @@ Partial Public Class frmMain
                 End If
             End If
         Catch ex As Exception
-            MessageBox.Show("Not appropriate SQL statement!" & vbLf + ex.Message, IIf(_tdb_id = 0, "Oracle", "MS SQL Server") + " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show("Not appropriate SQL statement!" & vbLf + ex.Message, IIf(DatabaseType = 0, "Oracle", "MS SQL Server") + " Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End Try
     End Sub

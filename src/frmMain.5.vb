@@ -59,6 +59,8 @@ Partial Public Class frmMain
 				Exit Sub
 			End If
 			tvwData.ContextMenuStrip = Me.mnutvwData
+			' The new table and new view dialogs and CreateNewView read the database type as ᙂ.ka.
+			ᙂ.ka = DatabaseType
 			Me.Refresh()
 			Call ShowProgress(20, "Open Database connection")
 			Dim ds As DataSet = New DataSet

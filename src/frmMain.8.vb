@@ -73,8 +73,8 @@ Partial Public Class frmMain
                 ' blnDGFiling picks the styled DataGrid path. Otherwise the table is shown through
                 ' BindingSource1 in DataGridView1, and the option, print and filter buttons are
                 ' enabled only on that path.
-                If blnDGFiling Then
-                    target.SetDataBinding(objDS, gstrTableName)
+                If _IncludeMultiTablesOnFly Then
+                    EditTable(objDS, clickNodeTag)
                     target.Dock = DockStyle.Fill
                     DataGridView1.Dock = DockStyle.None
                     btnOptions.Enabled = False

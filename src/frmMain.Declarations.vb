@@ -159,6 +159,7 @@ Partial Public Class frmMain
         Using da As New OleDb.OleDbDataAdapter("select t.*, ROWID from " & ip & " t", ᝂᙃ)
             da.Fill(ᙲᙃ, ip)
         End Using
+        ᙲᙃ.Tables(ip).Prefix = "Table"
     End Sub
 
     ''' <summary>The stylesheet that an XML preview of the saved file applies.</summary>

@@ -155,6 +155,11 @@ Partial Class frmMain
         Me.tvwData.Dock = System.Windows.Forms.DockStyle.Fill
         Me.tvwData.ImageList = Me.imgTreeList
         Me.tvwData.ContextMenuStrip = Me.mnutvwData
+        ' The tree's menu: new table, new view and drop (frmMain.21, frmMain.22).
+        Me.mnutvwData.Items.Add("New Table...", Nothing, AddressOf btnNewTable_Click).Name = "btnNewTable"
+        Me.mnutvwData.Items.Add("New View...", Nothing, AddressOf CreateNewView).Name = "CreateNewView"
+        Me.mnutvwData.Items.Add("Drop Table", Nothing, Sub() tableDrop(0)).Name = "tableDrop"
+        Me.mnutvwData.Items.Add("Drop View", Nothing, Sub() tableDrop(1)).Name = "viewDrop"
         Me.tvwData.HideSelection = False
         Me.spltrCenter.SetBounds(395, 74, 3, 545)
         Me.spltrCenter.Cursor = System.Windows.Forms.Cursors.VSplit
