@@ -69,6 +69,9 @@ Public Class DataGridMemoColumn
     Protected Overrides Sub Edit(ByVal Source As System.Windows.Forms.CurrencyManager, ByVal Rownum As Integer, ByVal Bounds As System.Drawing.Rectangle, ByVal [ReadOnly] As Boolean, ByVal InstantText As String, ByVal CellIsVisible As Boolean)
         'Edit only if the cell is visible
         If CellIsVisible Then
+            ' The box opens once the grid has made this cell the current one: Mono asks for the edit
+            ' before it raises CurrentCellChanged, where the main window keeps the cell's old value.
+            DataGridTableStyle.DataGrid.BeginInvoke(New MethodInvoker(Sub()
             ' create  a new memo text box
             Dim memo As New frmMemoTxtBox
             ' Read the text before Dispose, since the window's controls are gone afterwards.
@@ -99,6 +102,7 @@ Public Class DataGridMemoColumn
             End If
             ' set its value in the source
             SetColumnValueAtRow(Source, Rownum, setVal)
+            End Sub))
         End If
     End Sub
 

@@ -58,7 +58,8 @@ Public Class ScriptPaneTests
     End Function
 
     ''' <summary>Answers every modal window while it runs: a message box with the given button, frmNewView
-    ''' and frmNewTable filled in with the given text and OK clicked, any other closed. Seen holds
+    ''' and frmNewTable filled in with the given text and OK clicked, frmMemoTxtBox given the text, any
+    ''' other closed. Seen holds
     ''' "caption: message" of each.</summary>
     Private Class Dialogs
         Implements IDisposable
@@ -77,6 +78,7 @@ Public Class ScriptPaneTests
                                            w.Controls.Find(If(TypeOf w Is PDFConverter.frmNewView, "TextBox1", "rtxBox"), True)(0).Text = typed
                                            CType(w.Controls.Find("btnOk", True)(0), System.Windows.Forms.Button).PerformClick()
                                        Else
+                                           If TypeOf w Is PDFConverter.frmMemoTxtBox Then w.Controls.Find("rchtbMemo", True)(0).Text = typed
                                            w.Close()
                                        End If
                                    End Sub
@@ -235,6 +237,37 @@ Public Class ScriptPaneTests
         End Using
         Assert.Empty(Query("ORCL", "SELECT * FROM EMP WHERE EMPNO = 7900"))
         Assert.Equal(3, CType(grid.DataSource, DataSet).Tables("EMP").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ALongColumnIsEditedInTheMemoBox()
+        OpenDatabase(0)
+        Click(Tree.Nodes(1).Nodes(0))
+        Dim grid As DataGrid = CType(Field("DataGrid1"), DataGrid)
+        Assert.IsType(Of PDFConverter.DataGridMemoColumn)(grid.TableStyles(0).GridColumnStyles("NOTES"))
+        Assert.NotEqual(IntPtr.Zero, grid.Handle)
+        Using answer As New Dialogs(typed:="Joined 1981." & vbLf & "Manager of accounting.")
+            grid.CurrentCell = New DataGridCell(1, 2)
+            Application.DoEvents()
+            Assert.Contains("NOTES", answer.Seen)
+        End Using
+        grid.CurrentCell = New DataGridCell(0, 0)
+        Assert.Equal({"Joined 1981." & vbLf & "Manager of accounting."}, Query("ORCL", "SELECT CAST(NOTES AS TEXT) FROM EMP WHERE EMPNO = 7782"))
+    End Sub
+
+    <Fact>
+    Public Sub AHeaderClickSortsTheGridAndStopsEditing()
+        OpenDatabase(0)
+        Click(Tree.Nodes(1).Nodes(0))
+        Dim grid As DataGrid = CType(Field("DataGrid1"), DataGrid)
+        grid.SetBounds(0, 0, 400, 200)
+        Assert.NotEqual(IntPtr.Zero, grid.Handle)
+        Dim cell As Drawing.Rectangle = grid.GetCellBounds(0, 1)
+        Run("DataGrid1_MouseDown", grid, New MouseEventArgs(MouseButtons.Left, 1, cell.Left + 5, cell.Top - 5, 0))
+        Assert.Equal("EMP - Sorted by ENAME column [Ascending ^]", grid.CaptionText)
+        Assert.True(grid.ReadOnly)
+        Run("DataGrid1_MouseDown", grid, New MouseEventArgs(MouseButtons.Left, 1, cell.Left + 5, cell.Top - 5, 0))
+        Assert.Equal("EMP - Sorted by ENAME column [Descending v]", grid.CaptionText)
     End Sub
 
 End Class
