@@ -6,6 +6,7 @@ Imports System.IO.Compression
 Imports System.Runtime.InteropServices
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
+    Implements IMessageFilter
 
     Dim mm As System.Windows.Forms.TextBox
     Friend WithEvents lblScript As System.Windows.Forms.Label
@@ -324,6 +325,15 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    ' Mono's DataGrid takes the Del key on a selected row itself: it removes the row from the grid
+    ' alone and raises no KeyDown. The key goes to DataGrid1_KeyDown before the grid sees it.
+    Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+        If m.Msg <> &H100 OrElse CInt(m.WParam) <> Keys.Delete OrElse Not DataGrid1.ContainsFocus Then Return False
+        If Not DataGrid1.IsSelected(DataGrid1.CurrentRowIndex) Then Return False
+        DataGrid1_KeyDown(DataGrid1, New KeyEventArgs(Keys.Delete))
+        Return True
+    End Function
+
     Private Sub DataGrid1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGrid1.KeyDown
         If Not (ᙂ.ឪ > 4 AndAlso ᙲᙃ.Tables(ᙂ.ip).Prefix = "Table") Then Exit Sub
         Dim nagNumber As Integer
@@ -413,6 +423,8 @@ Partial Public Class frmMain
             objDS = ᙲᙃ
         End If
         DataGrid1.SetDataBinding(ᙲᙃ, ᙂ.ip)
+        System.Windows.Forms.Application.RemoveMessageFilter(Me)
+        System.Windows.Forms.Application.AddMessageFilter(Me)
         ᝈᙃ = True
         ᝅᙃ = 0
         DataGrid1_CurrentCellChanged(DataGrid1, EventArgs.Empty)
