@@ -409,7 +409,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Shows a loaded DataSet's table gstrTableName in DataGrid1 as the handlers above know it: ᙲᙃ
     ''' holds it as ᙂ.ip, on the database ᙂ.ឪ. An Oracle table (nodeTag "Table") is reloaded with
-    ''' its ROWIDs through ᝂᙃ (op), which marks it editable; then the first cell is the current one.
+    ''' its ROWIDs through ᝂᙃ (op), which marks it editable; the first cell is the current one.
     ''' </summary>
     Private Sub EditTable(ByVal dataSet As DataSet, ByVal nodeTag As String)
         ᙲᙃ = dataSet
@@ -425,9 +425,13 @@ Partial Public Class frmMain
         DataGrid1.SetDataBinding(ᙲᙃ, ᙂ.ip)
         System.Windows.Forms.Application.RemoveMessageFilter(Me)
         System.Windows.Forms.Application.AddMessageFilter(Me)
-        ᝈᙃ = True
+        ᝃᙃ = 0
+        ᝄᙃ = 0
         ᝅᙃ = 0
-        DataGrid1_CurrentCellChanged(DataGrid1, EventArgs.Empty)
+        With ᙲᙃ.Tables(ᙂ.ip)
+            ᝈᙃ = .Rows.Count = 0
+            ᝇᙃ = If(ᝈᙃ OrElse IsDBNull(.Rows(0)(0)), Nothing, CStr(.Rows(0)(0)))
+        End With
     End Sub
 
     Private Sub CreateNewView()
