@@ -5,6 +5,8 @@
 Public Class DataGridMemoColumn
     Inherits DataGridColumnStyle
     Private _MemoCaption As String = ""
+    ' When the memo box last closed (MaxValue while it is open).
+    Private _MemoClosed As Date
 
     ''' <summary>
     ''' Create a new Datagrid memo column
@@ -68,7 +70,10 @@ Public Class DataGridMemoColumn
 
     Protected Overrides Sub Edit(ByVal Source As System.Windows.Forms.CurrencyManager, ByVal Rownum As Integer, ByVal Bounds As System.Drawing.Rectangle, ByVal [ReadOnly] As Boolean, ByVal InstantText As String, ByVal CellIsVisible As Boolean)
         'Edit only if the cell is visible
-        If CellIsVisible Then
+        ' Mono asks for the edit again when it scrolls to the cell and when the grid gets the focus
+        ' back from the box: those requests are not new edits.
+        If CellIsVisible And Now.Subtract(_MemoClosed).TotalMilliseconds > 500 Then
+            _MemoClosed = Date.MaxValue
             ' The box opens once the grid has made this cell the current one: Mono asks for the edit
             ' before it raises CurrentCellChanged, where the main window keeps the cell's old value.
             DataGridTableStyle.DataGrid.BeginInvoke(New MethodInvoker(Sub()
@@ -102,6 +107,7 @@ Public Class DataGridMemoColumn
             End If
             ' set its value in the source
             SetColumnValueAtRow(Source, Rownum, setVal)
+            _MemoClosed = Now
             End Sub))
         End If
     End Sub
@@ -140,7 +146,7 @@ Public Class DataGridMemoColumn
         ' Let another sub do the actual drawing.
         Paint(g, Bounds, Value, AlignToRight)
     End Sub 'Overload
-    Protected Overloads Sub Paint(ByVal g As System.Drawing.Graphics, _
+    Protected Overrides Sub Paint(ByVal g As System.Drawing.Graphics, _
                                   ByVal Bounds As System.Drawing.Rectangle, _
                                   ByVal Source As System.Windows.Forms.CurrencyManager, _
                                   ByVal RowNum As Integer, _

@@ -198,6 +198,8 @@ Namespace Global.System.Data.OleDb
                     ' text that SQLite's own reading refuses is taken as it is.
                     Try
                         values(i) = reader.GetValue(i)
+                        ' Oracle's LONG is long text, which SQLite's own reading takes for a number.
+                        If oracle AndAlso reader.GetDataTypeName(i).ToUpperInvariant() = "LONG" AndAlso Not TypeOf values(i) Is DBNull Then values(i) = reader.GetString(i)
                     Catch ex As FormatException
                         values(i) = reader.GetString(i)
                     End Try

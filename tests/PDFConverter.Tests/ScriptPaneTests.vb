@@ -253,6 +253,8 @@ Public Class ScriptPaneTests
         End Using
         grid.CurrentCell = New DataGridCell(0, 0)
         Assert.Equal({"Joined 1981." & vbLf & "Manager of accounting."}, Query("ORCL", "SELECT CAST(NOTES AS TEXT) FROM EMP WHERE EMPNO = 7782"))
+        Click(Tree.Nodes(1).Nodes(0))
+        Assert.Equal("Joined 1981." & vbLf & "Manager of accounting.", CType(grid.DataSource, DataSet).Tables("EMP").Rows(1)("NOTES"))
     End Sub
 
     <Fact>
