@@ -177,11 +177,11 @@ Partial Public Class frmMain
             Else
                 Dim dtRow As DataRow
                 Try
-                    dtRow = dtCurTable.Rows(ᝃᙃ)
+                    dtRow = CType(BindingContext(ᙲᙃ, ᙂ.ip), CurrencyManager).List(ᝃᙃ).Row
                 Catch myerror As Exception
                 End Try
-                ' The target row is found by the ROWID held in the local table. Only the edited
-                ' column is set.
+                ' The target row is found by the ROWID held in the local table, on the grid's row
+                ' ᝃᙃ in the order the grid shows. Only the edited column is set.
                 sqlText = "UPDATE " & ᙂ.ip & " SET " & dtCurTable.Columns(ᝄᙃ).ColumnName & "=" & values(ᝄᙃ) & " where ROWID=?"
                 Dim execCmd As New OleDb.OleDbCommand(sqlText, ᝂᙃ)
                 If paramValues(ᝄᙃ) IsNot Nothing Then
@@ -213,7 +213,7 @@ Partial Public Class frmMain
                 Try
                     Dim dtRow As DataRow
                     Try
-                        dtRow = dtCurTable.Rows(ᝃᙃ)
+                        dtRow = CType(BindingContext(ᙲᙃ, ᙂ.ip), CurrencyManager).List(ᝃᙃ).Row
                     Catch myerror As Exception
                     End Try
                     dtRow.Delete()
@@ -229,7 +229,7 @@ Partial Public Class frmMain
             Else
                 Try
                     Dim dtRow As DataRow
-                    dtRow = dtCurTable.Rows(ᝃᙃ)
+                    dtRow = CType(BindingContext(ᙲᙃ, ᙂ.ip), CurrencyManager).List(ᝃᙃ).Row
                     dtRow.BeginEdit()
                     dtRow.Item(ᝄᙃ) = IIf(ᝇᙃ = String.Empty, DBNull.Value, ᝇᙃ)
                     dtRow.AcceptChanges()

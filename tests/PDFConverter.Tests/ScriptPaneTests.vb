@@ -270,6 +270,13 @@ Public Class ScriptPaneTests
         Assert.True(grid.ReadOnly)
         Run("DataGrid1_MouseDown", grid, New MouseEventArgs(MouseButtons.Left, 1, cell.Left + 5, cell.Top - 5, 0))
         Assert.Equal("EMP - Sorted by ENAME column [Descending v]", grid.CaptionText)
+        ' Leaving a cell of the sorted grid writes no other row than the one shown.
+        CType(CType(form.BindingContext(grid.DataSource, grid.DataMember), CurrencyManager).List, DataView).Sort = "ENAME"
+        Using answer As New Dialogs()
+            grid.CurrentCell = New DataGridCell(1, 0)
+            Assert.Empty(answer.Seen)
+        End Using
+        Assert.Equal({"7369|SMITH", "7782|CLARK", "7839|KING"}, Query("ORCL", "SELECT EMPNO, ENAME FROM EMP ORDER BY EMPNO"))
     End Sub
 
 End Class
