@@ -70,7 +70,7 @@ Partial Public Class frmMain
                     tvwData.Width = pnlLeft.Width - 30
                 End If
                 ShowProgress(70, "Open " & gstrTableName & " in Data Grid")
-                ' blnDGFiling picks the styled DataGrid path. Otherwise the table is shown through
+                ' Multiple-table mode picks the styled DataGrid path. Otherwise the table is shown through
                 ' BindingSource1 in DataGridView1, and the option, print and filter buttons are
                 ' enabled only on that path.
                 If _IncludeMultiTablesOnFly Then
