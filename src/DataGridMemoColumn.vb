@@ -77,6 +77,14 @@ Public Class DataGridMemoColumn
             ' The box opens once the grid has made this cell the current one: Mono asks for the edit
             ' before it raises CurrentCellChanged, where the main window keeps the cell's old value.
             DataGridTableStyle.DataGrid.BeginInvoke(New MethodInvoker(Sub()
+            If [ReadOnly] Then
+            ' A read-only cell opens the memo viewer, and nothing is written back.
+            Dim viewer As New frmMemoBox
+            viewer.Text = _MemoCaption
+            viewer.rchtbMemo.Text = ConvertToString(GetColumnValueAtRow(Source, Rownum))
+            viewer.ShowDialog()
+            viewer.Dispose()
+            Else
             ' create  a new memo text box
             Dim memo As New frmMemoTxtBox
             ' Read the text before Dispose, since the window's controls are gone afterwards.
@@ -107,6 +115,7 @@ Public Class DataGridMemoColumn
             End If
             ' set its value in the source
             SetColumnValueAtRow(Source, Rownum, setVal)
+            End If
             _MemoClosed = Now
             End Sub))
         End If

@@ -7,7 +7,7 @@ Imports System.Drawing.Imaging
 Public Class DataGridViewPrintPreview
 
     'list of controls 
-    Dim imgButtons As New images
+    Dim imgButtons As New ImagingVariables
 
     '================================================
     ' print object of the current printing
@@ -256,7 +256,7 @@ Public Class DataGridViewPrintPreview
                     End If
 
                     If imf.Equals(ImageFormat.Bmp) Then
-                        im.Save(filename)
+                        im.Save(filename, imf)
                     Else
                         im.Save(filename, imf)
                     End If

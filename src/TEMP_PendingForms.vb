@@ -6,9 +6,3 @@ Partial Class frmFilter
     Public tblGrid, tbl, tblXtra As New DataTable
     Public Filtered, bBtrDGV As Boolean
 End Class
-Partial Class DataGridViewPrintPreview
-    Public Sub New(ByVal pr As Object, ByVal dg As DataGridView)
-        MyBase.New()
-    End Sub
-    Public Document As Printing.PrintDocument
-End Class

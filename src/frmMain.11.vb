@@ -109,6 +109,7 @@ Partial Public Class frmMain
             ' PerformClick runs the button's Click handler as if the user had pressed it.
             btnSourceTarget.PerformClick()
         End If
+        If SetBuilderTable() Then CreateDtdModule()
 
     End Sub
 

@@ -34,7 +34,7 @@ Partial Public Class frmMain
 			lblSource.BackColor = System.Drawing.SystemColors.ActiveCaption
 			Me.Refresh()
 			Call ShowProgress(10, "Open Database")
-			' SourceType 0 is Oracle, 1 is SQL Server and 3 is a CSV file. NodeSelected 5 or 6
+			' DatabaseType 0 is Oracle, 1 is SQL Server and 3 is a CSV file. glngDatabase 5 or 6
 			' later picks the caption on the source label.
 			If DatabaseType = 0 Then
 				glngDatabase = 5	'Oracle
@@ -54,11 +54,15 @@ Partial Public Class frmMain
 				newStr = Replace(Application.ExecutablePath, objFileInfo.OriginalFilename, "")
 				newStr = Replace(newStr, UCase(objFileInfo.OriginalFilename), "")
 				strNewFileName = newStr & "TEMP.csv"
+				' The exported table is named after the table asked for (a query gives "Query"), the tree after the DSN.
+				ODBCTableName = LastConnectionString
+				strDbTitle = LastDSN
 				Call ReadSource(strNewFileName)
 				' The CSV path builds its own view, so none of the database steps below run.
 				Exit Sub
 			End If
 			tvwData.ContextMenuStrip = Me.mnutvwData
+			FileIni.strConn = gstrConnectionString : FileIni.Provider = glngDatabase
 			' The new table and new view dialogs and CreateNewView read the database type as ᙂ.ka.
 			ᙂ.ka = DatabaseType
 			Me.Refresh()

@@ -67,9 +67,9 @@ Partial Public Class frmMain
     Private libPath As String = g_strTempDirectory
 
     ' The opened source.
-    Private strConnect, strDbTitle, strTblName, strTblnQry, strDatabase As String
-    Private iFileNumber, iFilterIndexIn As Integer
-    Private bNew, bNoHdrXLS, bExIgnoreHdr, bFieldNamesChanged, bTableExists As Boolean
+    Private strDbTitle, strTblName, strTblnQry, strDatabase As String
+    Private iFilterIndexIn As Integer
+    Private bNew, bExIgnoreHdr, bFieldNamesChanged, bTableExists As Boolean
     Private SheetNames() As String
     Private TableName, ODBCTableName As String
     Private g_connection, g_SelectedTable As String
@@ -88,13 +88,15 @@ Partial Public Class frmMain
         End Get
     End Property
 
-    ' The open database: frmOpenDB's choice, the tree's database objects.
+    ' The open database (frmOpenDB's choice is in gbl): the tree's database objects.
     Private nTables As Integer
     Private gstrTableName, gstrConnectionString As String
     Private gstrView(), gstrPack(), gstrTgger(), _scpt_txt() As String
-    Private glngDatabase, glngUseSqlFlg, _tdb_id, DirePozitio As Integer
+    Private glngDatabase, _tdb_id As Integer
     Private _sdb_nam As String = ""
-    Private blnDGFiling, bFlag, _fnd_olap As Boolean
+    Private _fnd_olap As Boolean
+    ' A check on a tree group reaches its members (tvwData_AfterCheck).
+    Private bFlag As Boolean = True
     Private objDS As New DataSet
     Private clngDGNumbers As Long
     Private arry(255) As Object
@@ -140,13 +142,21 @@ Partial Public Class frmMain
     ''' <summary>Loads the source table strTblName into m_DataSet.</summary>
     Private Sub iRecOptions()
         m_DataSet = New DataSet
-        Using da As New OleDb.OleDbDataAdapter("SELECT * FROM [" & strTblName & "]", strConnect)
+        Using da As New OleDb.OleDbDataAdapter("SELECT * FROM [" & strTblName & "]", gstrConnectionString)
             da.Fill(m_DataSet, strTblName)
         End Using
     End Sub
 
-    ''' <summary>Loads the selected table or view gstrTableName into objDS.</summary>
+    ''' <summary>Loads the selected Oracle table gstrTableName into objDS with each row's ROWID, which editing finds rows by.</summary>
     Private Sub bind_Tables()
+        If objDS.Tables.Contains(gstrTableName) Then objDS.Tables.Remove(gstrTableName)
+        Using da As New OleDb.OleDbDataAdapter("select t.*, ROWID from " & gstrTableName & " t", gstrConnectionString)
+            da.Fill(objDS, gstrTableName)
+        End Using
+    End Sub
+
+    ''' <summary>Loads the selected table, view or synonym gstrTableName into objDS.</summary>
+    Private Sub dataGridFilling()
         If objDS.Tables.Contains(gstrTableName) Then objDS.Tables.Remove(gstrTableName)
         Using da As New OleDb.OleDbDataAdapter("SELECT * FROM " & gstrTableName, gstrConnectionString)
             da.Fill(objDS, gstrTableName)
@@ -203,7 +213,7 @@ End Enum
 
 ''' <summary>Column kinds, as XlsColDataType numbers them.</summary>
 Public Enum enuColDataType
-    [String] = 0
+    [String] = 1
     General = 4
     DateTime = 2
     Numeric = 3
@@ -237,6 +247,6 @@ End Module
 ''' connection rather than from the grid.</summary>
 Module FileIni
     Public iMode, iGetOrCreate, g_blnScSqlConn As Boolean
-    Public strConn As String = "", strCurr As String = ""
+    Public strConn As String = ""
     Public Provider As Integer
 End Module
