@@ -5,6 +5,8 @@
 Public Class DataGridMemoColumn
     Inherits DataGridColumnStyle
     Private _MemoCaption As String = ""
+    ' When the memo box last closed (MaxValue while it is open).
+    Private _MemoClosed As Date
 
     ''' <summary>
     ''' Create a new Datagrid memo column
@@ -68,14 +70,21 @@ Public Class DataGridMemoColumn
 
     Protected Overrides Sub Edit(ByVal Source As System.Windows.Forms.CurrencyManager, ByVal Rownum As Integer, ByVal Bounds As System.Drawing.Rectangle, ByVal [ReadOnly] As Boolean, ByVal InstantText As String, ByVal CellIsVisible As Boolean)
         'Edit only if the cell is visible
-        If CellIsVisible And [ReadOnly] Then
+        ' Mono asks for the edit again when it scrolls to the cell and when the grid gets the focus
+        ' back from the box: those requests are not new edits.
+        If CellIsVisible And Now.Subtract(_MemoClosed).TotalMilliseconds > 500 Then
+            _MemoClosed = Date.MaxValue
+            ' The box opens once the grid has made this cell the current one: Mono asks for the edit
+            ' before it raises CurrentCellChanged, where the main window keeps the cell's old value.
+            DataGridTableStyle.DataGrid.BeginInvoke(New MethodInvoker(Sub()
+            If [ReadOnly] Then
             ' A read-only cell opens the memo viewer, and nothing is written back.
             Dim viewer As New frmMemoBox
             viewer.Text = _MemoCaption
             viewer.rchtbMemo.Text = ConvertToString(GetColumnValueAtRow(Source, Rownum))
             viewer.ShowDialog()
             viewer.Dispose()
-        ElseIf CellIsVisible Then
+            Else
             ' create  a new memo text box
             Dim memo As New frmMemoTxtBox
             ' Read the text before Dispose, since the window's controls are gone afterwards.
@@ -106,6 +115,9 @@ Public Class DataGridMemoColumn
             End If
             ' set its value in the source
             SetColumnValueAtRow(Source, Rownum, setVal)
+            End If
+            _MemoClosed = Now
+            End Sub))
         End If
     End Sub
 

@@ -6,6 +6,7 @@ Imports System.IO.Compression
 Imports System.Runtime.InteropServices
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
+    Implements IMessageFilter
 
     Dim mm As System.Windows.Forms.TextBox
     Friend WithEvents lblScript As System.Windows.Forms.Label
@@ -13,7 +14,7 @@ Partial Public Class frmMain
     'DataGrid
     Dim ᙥᙃ As Integer
     Dim ᙯᙃ As Integer
-    Dim ᙰᙃ() As Boolean
+    Dim ᙰᙃ(255) As Boolean
     Dim ᙲᙃ As DataSet
     Dim ᝂᙃ As OleDb.OleDbConnection
     Dim ᝃᙃ As Integer
@@ -27,9 +28,8 @@ Partial Public Class frmMain
         Dim nagNumber As Integer
         Dim cellValue As String
         Dim colIndex As Integer
-        ' Only runs when ᙂ.ឪ is above 4 and the bound table's Prefix is "Table". And does not
-        ' short-circuit, so ᙲᙃ.Tables(ᙂ.ip) must exist even when the first test fails.
-        If Not (ᙂ.ឪ > 4 And ᙲᙃ.Tables(ᙂ.ip).Prefix = "Table") Then Exit Function
+        ' Only runs when ᙂ.ឪ is above 4 and the bound table's Prefix is "Table".
+        If Not (ᙂ.ឪ > 4 AndAlso ᙲᙃ.Tables(ᙂ.ip).Prefix = "Table") Then Exit Function
         If ᙂ.ᙀ Then
             ' Int(7 * Rnd() + 1) gives 1 to 7, so the prompt appears about once in seven edits.
             ' Returning True afterwards skips the write, and the caller keeps the new cell
@@ -177,11 +177,11 @@ Partial Public Class frmMain
             Else
                 Dim dtRow As DataRow
                 Try
-                    dtRow = dtCurTable.Rows(ᝃᙃ)
+                    dtRow = CType(BindingContext(ᙲᙃ, ᙂ.ip), CurrencyManager).List(ᝃᙃ).Row
                 Catch myerror As Exception
                 End Try
-                ' The target row is found by the ROWID held in the local table. Only the edited
-                ' column is set.
+                ' The target row is found by the ROWID held in the local table, on the grid's row
+                ' ᝃᙃ in the order the grid shows. Only the edited column is set.
                 sqlText = "UPDATE " & ᙂ.ip & " SET " & dtCurTable.Columns(ᝄᙃ).ColumnName & "=" & values(ᝄᙃ) & " where ROWID=?"
                 Dim execCmd As New OleDb.OleDbCommand(sqlText, ᝂᙃ)
                 If paramValues(ᝄᙃ) IsNot Nothing Then
@@ -213,7 +213,7 @@ Partial Public Class frmMain
                 Try
                     Dim dtRow As DataRow
                     Try
-                        dtRow = dtCurTable.Rows(ᝃᙃ)
+                        dtRow = CType(BindingContext(ᙲᙃ, ᙂ.ip), CurrencyManager).List(ᝃᙃ).Row
                     Catch myerror As Exception
                     End Try
                     dtRow.Delete()
@@ -229,7 +229,7 @@ Partial Public Class frmMain
             Else
                 Try
                     Dim dtRow As DataRow
-                    dtRow = dtCurTable.Rows(ᝃᙃ)
+                    dtRow = CType(BindingContext(ᙲᙃ, ᙂ.ip), CurrencyManager).List(ᝃᙃ).Row
                     dtRow.BeginEdit()
                     dtRow.Item(ᝄᙃ) = IIf(ᝇᙃ = String.Empty, DBNull.Value, ᝇᙃ)
                     dtRow.AcceptChanges()
@@ -246,7 +246,7 @@ Partial Public Class frmMain
     End Function
 
     Private Sub DataGrid1_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGrid1.CurrentCellChanged
-        If Not (ᙂ.ឪ > 4 And ᙲᙃ.Tables(ᙂ.ip).Prefix = "Table") Then Exit Sub
+        If Not (ᙂ.ឪ > 4 AndAlso ᙲᙃ.Tables(ᙂ.ip).Prefix = "Table") Then Exit Sub
         Dim isReplaced As Boolean
         Dim rowState As String
         Try
@@ -288,7 +288,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub DataGrid1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGrid1.Click
-        If Not (ᙂ.ឪ > 4 And ᙲᙃ.Tables(ᙂ.ip).Prefix = "Table") Then Exit Sub
+        If Not (ᙂ.ឪ > 4 AndAlso ᙲᙃ.Tables(ᙂ.ip).Prefix = "Table") Then Exit Sub
         Try
             If ᙥᙃ <> DataGrid1.CurrentRowIndex Then DataGrid1.UnSelect(ᙥᙃ) 'mouse Or key[down] event
             ' While the row is selected as a whole, cells cannot be edited.
@@ -325,8 +325,17 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    ' Mono's DataGrid takes the Del key on a selected row itself: it removes the row from the grid
+    ' alone and raises no KeyDown. The key goes to DataGrid1_KeyDown before the grid sees it.
+    Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+        If m.Msg <> &H100 OrElse CInt(m.WParam) <> Keys.Delete OrElse Not DataGrid1.ContainsFocus Then Return False
+        If Not DataGrid1.IsSelected(DataGrid1.CurrentRowIndex) Then Return False
+        DataGrid1_KeyDown(DataGrid1, New KeyEventArgs(Keys.Delete))
+        Return True
+    End Function
+
     Private Sub DataGrid1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGrid1.KeyDown
-        If Not (ᙂ.ឪ > 4 And ᙲᙃ.Tables(ᙂ.ip).Prefix = "Table") Then Exit Sub
+        If Not (ᙂ.ឪ > 4 AndAlso ᙲᙃ.Tables(ᙂ.ip).Prefix = "Table") Then Exit Sub
         Dim nagNumber As Integer
         Dim dtRow As DataRow
         If ᙂ.ᙀ Then
@@ -356,8 +365,8 @@ Partial Public Class frmMain
                         .ExecuteNonQuery()
                         .Cancel()
                         deleteCmd = New OleDb.OleDbCommand("COMMIT", ᝂᙃ)
-                        .ExecuteNonQuery()
-                        .Cancel()
+                        deleteCmd.ExecuteNonQuery()
+                        deleteCmd.Cancel()
                     End With
                 Catch oraError As Exception
                     MessageBox.Show(oraError.Message, "Oracle Database Error", _
@@ -395,6 +404,34 @@ Partial Public Class frmMain
             DataGrid1.ReadOnly = False
             DataGrid1.Refresh()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows a loaded DataSet's table gstrTableName in DataGrid1 as the handlers above know it: ᙲᙃ
+    ''' holds it as ᙂ.ip, on the database ᙂ.ឪ. An Oracle table (nodeTag "Table") is reloaded with
+    ''' its ROWIDs through ᝂᙃ (op), which marks it editable; the first cell is the current one.
+    ''' </summary>
+    Private Sub EditTable(ByVal dataSet As DataSet, ByVal nodeTag As String)
+        ᙲᙃ = dataSet
+        ᙂ.ip = gstrTableName
+        ᙂ.ឪ = glngDatabase
+        If glngDatabase = 5 And nodeTag = "Table" Then
+            If ᝂᙃ IsNot Nothing Then ᝂᙃ.Close()
+            ᝂᙃ = New OleDb.OleDbConnection(gstrConnectionString)
+            ᝂᙃ.Open()
+            op()
+            objDS = ᙲᙃ
+        End If
+        DataGrid1.SetDataBinding(ᙲᙃ, ᙂ.ip)
+        System.Windows.Forms.Application.RemoveMessageFilter(Me)
+        System.Windows.Forms.Application.AddMessageFilter(Me)
+        ᝃᙃ = 0
+        ᝄᙃ = 0
+        ᝅᙃ = 0
+        With ᙲᙃ.Tables(ᙂ.ip)
+            ᝈᙃ = .Rows.Count = 0
+            ᝇᙃ = If(ᝈᙃ OrElse IsDBNull(.Rows(0)(0)), Nothing, CStr(.Rows(0)(0)))
+        End With
     End Sub
 
     Private Sub CreateNewView()
@@ -435,7 +472,10 @@ Partial Public Class frmMain
             Next
             ' ReDim Preserve grows the array up to index viewNumber and keeps the existing
             ' entries.
+            ' The view scripts are gstrView, which Load_Database fills and the script pane reads.
+            ᙂ.ᙒ = gstrView
             ReDim Preserve ᙂ.ᙒ(viewNumber)
+            gstrView = ᙂ.ᙒ
             Dim viewNode As New TreeNode(frmNewView.NewViewName)
             viewNode.Tag = "View" & viewNumber
             ᙂ.ᙒ(viewNumber) = ""

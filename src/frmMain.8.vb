@@ -74,7 +74,7 @@ Partial Public Class frmMain
                 ' BindingSource1 in DataGridView1, and the option, print and filter buttons are
                 ' enabled only on that path.
                 If _IncludeMultiTablesOnFly Then
-                    target.SetDataBinding(objDS, gstrTableName)
+                    EditTable(objDS, clickNodeTag)
                     target.Dock = DockStyle.Fill
                     DataGridView1.Dock = DockStyle.None
                     btnOptions.Enabled = False

@@ -167,6 +167,8 @@ Namespace Global.System.Data.OleDb
                         values(i) = If(textual(i) And Not reader.IsDBNull(i), reader.GetString(i), reader.GetValue(i))
                     Catch ex As InvalidCastException
                         values(i) = reader.GetValue(i)
+                        ' Oracle's LONG is long text, which SQLite's own reading takes for a number.
+                        If oracle AndAlso reader.GetDataTypeName(i).ToUpperInvariant() = "LONG" AndAlso Not TypeOf values(i) Is DBNull Then values(i) = reader.GetString(i)
                     Catch ex As FormatException
                         values(i) = reader.GetString(i)
                     End Try

@@ -89,6 +89,7 @@ Public Class GridColumnTests
                                      memo.Close()
                                  End Sub)
         host.AddColumn(New DataGridMemoColumn("Query"), "Query")
+        Application.DoEvents()
         Assert.Equal("Query", caption)
         Assert.Equal("select 2", host.Table.Rows(0)("Query"))
         host.Dispose()
