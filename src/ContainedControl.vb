@@ -200,7 +200,9 @@ Partial Public Class ᡂ : Inherits System.Windows.Forms.UserControl
                 If Except <> 3 Then
                     With azh
                         .Visible = True
-                        .DataSource = ណᙃ
+                        ' Mono's DataGrid follows a link only from a cell, and a DataSet's list of
+                        ' tables has none, so the grid opens at the first table.
+                        .SetDataBinding(ណᙃ, If(ណᙃ.Tables.Count > 0, ណᙃ.Tables(0).TableName, ""))
                         'Set the color of the DataGrid control.
                         .BackgroundColor = Color.Lavender
                         .CaptionBackColor = Color.SlateBlue

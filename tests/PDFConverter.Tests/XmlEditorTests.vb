@@ -57,6 +57,7 @@ Public Class XmlEditorTests
         Assert.Contains("<Title>Learning XML</Title>", editor.ᣡᙂ.Text)
         Assert.Equal(2, editor.ᤇᙂ.DataSet.Tables("Book").Rows.Count)
         Assert.Same(editor.ᤇᙂ.DataSet, editor.azh.DataSource)
+        Assert.Equal("Book", editor.azh.DataMember)
         Assert.Equal("Schema:", editor.ᤅᙂ.Nodes(0).Text)
         Assert.NotNull(SchemaNode("Author"))
     End Sub
