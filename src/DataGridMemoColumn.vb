@@ -5,6 +5,7 @@
 Public Class DataGridMemoColumn
     Inherits DataGridColumnStyle
     Private _MemoCaption As String = ""
+    Private _closedRow As Integer = -1, _closedAt As Integer
 
     ''' <summary>
     ''' Create a new Datagrid memo column
@@ -67,6 +68,9 @@ Public Class DataGridMemoColumn
 
 
     Protected Overrides Sub Edit(ByVal Source As System.Windows.Forms.CurrencyManager, ByVal Rownum As Integer, ByVal Bounds As System.Drawing.Rectangle, ByVal [ReadOnly] As Boolean, ByVal InstantText As String, ByVal CellIsVisible As Boolean)
+        ' Mono's grid calls Edit twice for one click on a cell it scrolls into view, the second time as
+        ' soon as the first window closes: that call opens no second window.
+        If Rownum = _closedRow AndAlso Environment.TickCount - _closedAt < 200 Then Exit Sub
         'Edit only if the cell is visible
         If CellIsVisible And [ReadOnly] Then
             ' A read-only cell opens the memo viewer, and nothing is written back.
@@ -75,6 +79,7 @@ Public Class DataGridMemoColumn
             viewer.rchtbMemo.Text = ConvertToString(GetColumnValueAtRow(Source, Rownum))
             viewer.ShowDialog()
             viewer.Dispose()
+            _closedRow = Rownum : _closedAt = Environment.TickCount
         ElseIf CellIsVisible Then
             ' create  a new memo text box
             Dim memo As New frmMemoTxtBox
@@ -88,6 +93,7 @@ Public Class DataGridMemoColumn
 
             ' display it for the user
             memo.ShowDialog()
+            _closedRow = Rownum : _closedAt = Environment.TickCount
 
             ' copy its contents
             txt = memo.rchtbMemo.Text

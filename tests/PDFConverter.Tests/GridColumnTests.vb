@@ -95,6 +95,28 @@ Public Class GridColumnTests
     End Sub
 
     <Fact>
+    Public Sub MemoColumnOpensOneWindowWhenTheGridEditsTwiceForOneClick()
+        Dim host As New GridHost("Query", "select 1")
+        Dim opened As Integer = 0
+        Dim closer As New Timer With {.Interval = 50}
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms
+                                        If f.Modal AndAlso f.Visible Then opened += 1 : f.Close() : Return
+                                    Next
+                                End Sub
+        closer.Start()
+        Dim col As New DataGridMemoColumn("Query")
+        host.AddColumn(col, "Query")
+        ' Mono's grid asks again as the window closes when the click scrolled the cell into view.
+        GetType(DataGridColumnStyle).GetMethod("Edit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing,
+            {GetType(CurrencyManager), GetType(Integer), GetType(Rectangle), GetType(Boolean), GetType(String), GetType(Boolean)}, Nothing).
+            Invoke(col, {host.Manager(), 0, host.Grid.GetCellBounds(0, 0), False, Nothing, True})
+        closer.Stop()
+        Assert.Equal(1, opened)
+        host.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub LabelColumnPaintsAndShowsItsLabelOverTheGrid()
         Dim host As New GridHost("Notes", "long text")
         Dim col As New DataGridLabelColumn
