@@ -162,7 +162,7 @@ Partial Public Class frmMain
                         Catch
                             txtFalse = False
                         End Try
-                        XONE = XONE + lPos
+                        XONE = XONE + lPos + FieldDelimiterLen - 1
                         lCnt = lCnt + 1
                     Loop
                     ' In ODBC mode the column count equals the number of delimiters in the header.

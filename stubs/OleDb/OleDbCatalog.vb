@@ -15,10 +15,10 @@ Namespace Global.System.Data.OleDb
         Private Const Tables As String = " FROM main.sqlite_master m JOIN pragma_table_xinfo(m.name) p WHERE m.type IN ('table', 'view') AND m.name NOT LIKE 'sqlite%'"
 
         Private ReadOnly Oracle As String() = {
-            "CREATE TEMP VIEW all_tables AS SELECT u.name COLLATE NOCASE AS OWNER, m.name COLLATE NOCASE AS TABLE_NAME FROM main.sqlite_master m, ora_user u WHERE m.type = 'table' AND m.name NOT LIKE 'sqlite%'",
+            "CREATE TEMP VIEW all_tables AS SELECT u.name COLLATE NOCASE AS OWNER, m.name COLLATE NOCASE AS TABLE_NAME FROM main.sqlite_master m, ora_user u WHERE m.type = 'table' AND m.name NOT LIKE 'sqlite%' AND lower(m.name) NOT IN ('user_source', 'user_synonyms')",
             "CREATE TEMP VIEW all_views AS SELECT u.name COLLATE NOCASE AS OWNER, m.name COLLATE NOCASE AS VIEW_NAME, length(m.sql) AS TEXT_LENGTH, substr(m.sql, instr(upper(replace(replace(m.sql, char(10), ' '), char(13), ' ')), ' AS ') + 4) AS TEXT FROM main.sqlite_master m, ora_user u WHERE m.type = 'view'",
-            "CREATE TEMP VIEW all_synonyms AS SELECT NULL AS OWNER, NULL AS SYNONYM_NAME, NULL AS TABLE_OWNER, NULL AS TABLE_NAME, NULL AS DB_LINK WHERE 0",
-            "CREATE TEMP VIEW all_source AS SELECT NULL AS OWNER, NULL AS NAME, NULL AS TYPE, NULL AS LINE, NULL AS TEXT WHERE 0",
+            "CREATE TEMP VIEW all_synonyms AS SELECT u.name COLLATE NOCASE AS OWNER, s.SYNONYM_NAME, s.TABLE_OWNER, s.TABLE_NAME, s.DB_LINK FROM main.user_synonyms s, ora_user u",
+            "CREATE TEMP VIEW all_source AS SELECT u.name COLLATE NOCASE AS OWNER, s.NAME, s.TYPE, s.LINE, s.TEXT FROM main.user_source s, ora_user u",
             "CREATE TEMP VIEW user_triggers AS SELECT m.name AS TRIGGER_NAME, CASE WHEN m.s LIKE '% INSTEAD OF %' THEN 'INSTEAD OF' WHEN m.s LIKE '% AFTER %' THEN 'AFTER EACH ROW' ELSE 'BEFORE EACH ROW' END AS TRIGGER_TYPE, " &
                 "CASE WHEN m.s LIKE '% INSERT %' THEN 'INSERT' WHEN m.s LIKE '% UPDATE %' THEN 'UPDATE' ELSE 'DELETE' END AS TRIGGERING_EVENT, u.name AS TABLE_OWNER, 'TABLE' AS BASE_OBJECT_TYPE, m.tbl_name AS TABLE_NAME, NULL AS COLUMN_NAME, " &
                 "'REFERENCING NEW AS NEW OLD AS OLD' AS REFERENCING_NAMES, CASE WHEN instr(m.s, ' WHEN ') BETWEEN 1 AND instr(m.s, ' BEGIN ') THEN trim(substr(m.sql, instr(m.s, ' WHEN ') + 5, instr(m.s, ' BEGIN ') - instr(m.s, ' WHEN ') - 5)) END AS WHEN_CLAUSE, " &
@@ -46,6 +46,13 @@ Namespace Global.System.Data.OleDb
             "CREATE TEMP VIEW systypes AS SELECT typename AS name, CAST(dense_rank() OVER (ORDER BY typename) AS INTEGER) AS xtype, CAST(dense_rank() OVER (ORDER BY typename) AS INTEGER) AS xusertype FROM (SELECT DISTINCT typename FROM ss_columns)",
             "CREATE TEMP VIEW syscolumns AS SELECT c.id, c.colid, c.name, t.xtype, c.length, c.length AS prec, c.scale, c.isnullable, c.cdefault, NULL AS domain, NULL AS offset, NULL AS status, c.iscomputed FROM ss_columns c JOIN systypes t ON t.name = c.typename"}
 
+        ' SQLite has no packages, procedures, functions or synonyms: a database made for the purpose holds them as
+        ' rows of its own tables user_source and user_synonyms, shaped as Oracle's views of those names; a file
+        ' without them has none.
+        Private ReadOnly Held As New Dictionary(Of String, String) From {
+            {"user_source", "(SELECT NULL AS NAME, NULL AS TYPE, NULL AS LINE, NULL AS TEXT WHERE 0)"},
+            {"user_synonyms", "(SELECT NULL AS SYNONYM_NAME, NULL AS TABLE_OWNER, NULL AS TABLE_NAME, NULL AS DB_LINK WHERE 0)"}}
+
         ' Oracle's views name the connected user as the owner of every object.
         Friend Sub Create(ByVal connection As OleDbConnection, ByVal user As String)
             Using command As New SqliteCommand("CREATE TEMP TABLE ora_user (name TEXT); INSERT INTO ora_user VALUES (?)", connection.Sqlite)
@@ -53,9 +60,30 @@ Namespace Global.System.Data.OleDb
                 command.ExecuteNonQuery()
             End Using
             For Each view As String In If(connection.Dialect = "Oracle", Oracle, SqlServer)
+                For Each table As String In Held.Keys
+                    Using command As New SqliteCommand("SELECT count(*) FROM main.sqlite_master WHERE type = 'table' AND lower(name) = ?", connection.Sqlite)
+                        command.Parameters.Add(New SqliteParameter() With {.Value = table})
+                        If CLng(command.ExecuteScalar()) = 0 Then view = view.Replace("main." & table, Held(table))
+                    End Using
+                Next
                 ' Read whole first: SQLite's planner can lose rows when a query's conditions reach into the pragma functions.
                 Dim body As Integer = view.IndexOf(" AS ") + 4
                 Using command As New SqliteCommand(view.Substring(0, body) & "WITH x AS MATERIALIZED (" & view.Substring(body) & ") SELECT * FROM x", connection.Sqlite)
+                    command.ExecuteNonQuery()
+                End Using
+            Next
+            If connection.Dialect <> "Oracle" Then Return
+            ' Oracle finds a synonym's table under the synonym's name.
+            Dim synonyms As New List(Of String)
+            Using command As New SqliteCommand("SELECT 'CREATE TEMP VIEW ""' || replace(SYNONYM_NAME, '""', '""""') || '"" AS SELECT * FROM main.""' || replace(TABLE_NAME, '""', '""""') || '""' FROM all_synonyms", connection.Sqlite)
+                Using reader As SqliteDataReader = command.ExecuteReader()
+                    While reader.Read()
+                        synonyms.Add(reader.GetString(0))
+                    End While
+                End Using
+            End Using
+            For Each synonym As String In synonyms
+                Using command As New SqliteCommand(synonym, connection.Sqlite)
                     command.ExecuteNonQuery()
                 End Using
             Next

@@ -29,6 +29,12 @@ Public Class DatabaseTreeTests
                                        "INSERT INTO EMP VALUES (7369, 'SMITH', 20), (7782, 'CLARK', 10), (7839, 'KING', 10)"}
                 Activator.CreateInstance(form.GetType().Assembly.GetType("System.Data.OleDb.OleDbCommand"), sql, connection).ExecuteNonQuery()
             Next
+            ' Oracle's packages and synonyms, held as the README says.
+            For Each sql As String In If(name = "ORCL", {"CREATE TABLE user_source (NAME, TYPE, LINE, TEXT)", "CREATE TABLE user_synonyms (SYNONYM_NAME, TABLE_OWNER, TABLE_NAME, DB_LINK)",
+                                                         "INSERT INTO user_source VALUES ('EMP_PKG', 'PACKAGE', 2, 'END;'), ('EMP_PKG', 'PACKAGE', 1, 'PACKAGE EMP_PKG AS '), ('RAISE_SAL', 'PROCEDURE', 1, 'PROCEDURE RAISE_SAL IS BEGIN NULL; END;')",
+                                                         "INSERT INTO user_synonyms VALUES ('STAFF', 'SCOTT', 'EMP', NULL)"}, {})
+                Activator.CreateInstance(form.GetType().Assembly.GetType("System.Data.OleDb.OleDbCommand"), sql, connection).ExecuteNonQuery()
+            Next
             connection.Close()
         Next
     End Sub
@@ -114,7 +120,12 @@ Public Class DatabaseTreeTests
         Assert.Equal({"DEPT", "EMP"}, Texts(Tree.Nodes(1)))
         Assert.Equal({"Fields", "Constraints", "Indexes", "Properties"}, Texts(Tree.Nodes(1).Nodes(1)))
         Assert.Equal({"EMP_NAMES"}, Texts(Tree.Nodes(3)))
+        Assert.Equal({"STAFF"}, Texts(Tree.Nodes(2)))
+        Assert.Equal({"RAISE_SAL"}, Texts(Tree.Nodes(4)))
+        Assert.Equal({"EMP_PKG"}, Texts(Tree.Nodes(6)))
         Assert.Equal({"EMP_DEPT_TRG"}, Texts(Tree.Nodes(7)))
+        Assert.Empty(Click(Tree.Nodes(2).Nodes(0)))
+        Assert.Equal(3, CType(Field("BindingSource1"), BindingSource).Count)
         Assert.Equal("Source: Oracle - ORCL.SCOTT", CType(Field("lblSource"), Label).Text)
     End Sub
 
@@ -181,6 +192,8 @@ Public Class DatabaseTreeTests
         Assert.Equal({"Columns = 3", "Rows = 3"}, Texts(emp.Nodes(3)))
         Click(Tree.Nodes(7).Nodes(0))
         Assert.StartsWith("BEGIN SELECT RAISE(ABORT, 'no such dept')", CType(Field("rchScript"), RichTextBox).Text)
+        Click(Tree.Nodes(6).Nodes(0))
+        Assert.Equal("PACKAGE EMP_PKG AS END;", CType(Field("rchScript"), RichTextBox).Text)
         OpenDatabase(1, "sa", "localhost", "Shop")
         Assert.Empty(Click(Tree.Nodes(1).Nodes(0).Nodes(0)))
         Assert.Equal({"DEPTNO", "DNAME", "LOC"}, Texts(Tree.Nodes(1).Nodes(0).Nodes(0)))

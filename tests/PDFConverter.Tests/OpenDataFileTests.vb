@@ -172,6 +172,16 @@ Public Class OpenDataFileTests
     End Sub
 
     <Fact>
+    Public Sub OdbcExportIsSplitAtItsDelimiterAndUnquoted()
+        Dim form = NewMain()
+        form.GetType().GetField("ODBCTableName", Flags).SetValue(form, "people")
+        ' TEMP.csv as stubs/SystemXML writes it.
+        Dim export As String = NewFile("TEMP.csv", """id""^|^""name""^|^" & vbLf & """1""^|^""Ann""^|^" & vbLf)
+        Assert.Equal("", Answered(Sub() form.GetType().GetMethod("ReadSource", Flags).Invoke(form, {export})))
+        Assert.Equal("Columns = 2, Rows = 1: id, name", Table(form, "people"))
+    End Sub
+
+    <Fact>
     Public Sub EmptyFileGivesTheProgramsMessagesAndAWrongDelimiterKeepsEachLineWhole()
         Dim form = NewMain(delimited:=True)
         Dim empty As String = NewFile("empty.csv", "")
