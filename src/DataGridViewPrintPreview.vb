@@ -110,8 +110,12 @@ Public Class DataGridViewPrintPreview
             dgvprint.Footer = dgvprintInit.Footer
             dgvprint.FooterFont = dgvprintInit.FooterFont
             dgvprint.FooterAlignment = dgvprintInit.FooterAlignment
-            ' Raises PrintPage repeatedly until the handler sets HasMorePages to False.
+            ' Raises PrintPage repeatedly until the handler sets HasMorePages to False, on the printer
+            ' rather than the preview's controller that Mono leaves on the document.
+            Document.PrintController = New StandardPrintController
             Document.Print()
+            ' Takes this dialog's handler off the shared document again, so later prints draw the rows once.
+            printDocument1 = Nothing
 
         Catch ex As Exception
             Return

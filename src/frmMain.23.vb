@@ -222,6 +222,9 @@ Partial Public Class frmMain
                     dgvPrint.Title = .Title
                     dgvPrint.TitleFont = New System.Drawing.Font("Arial", 14, System.Drawing.FontStyle.Bold)
                     dgvPrint.PrintFooter = False
+                    ' Mono's preview and print dialog leave their own controller on the document, so a print
+                    ' after a preview went to the preview, and a preview after a print to the printer.
+                    PrintDocument2.PrintController = New System.Drawing.Printing.StandardPrintController
                     Select Case .Result
                         Case 1
                             If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then PrintDocument2.Print()

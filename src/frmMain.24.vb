@@ -111,7 +111,8 @@ Partial Public Class frmMain
 
         Catch ex As Exception
         End Try
-
+        ' Mono's grid does not repaint a header whose style changes.
+        DataGridView1.Invalidate()
     End Sub
 
     Private Sub menuColumn5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuColumn5.Click 'Unique
@@ -309,7 +310,8 @@ Partial Public Class frmMain
 
     ''' <summary>Mono's grid shows no header's ContextMenuStrip, so a right click on a header opens the column menu here.</summary>
     Private Sub DataGridView1_ColumnHeaderMouseClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles DataGridView1.ColumnHeaderMouseClick
-        If e.Button = MouseButtons.Right AndAlso Not menuColumn.Visible Then menuColumn.Show(Cursor.Position)
+        ' Mono raises CellMouseEnter for body cells only, so ms is set here to the clicked header's column.
+        If e.Button = MouseButtons.Right AndAlso Not menuColumn.Visible Then ms = e.ColumnIndex : menuColumn.Show(Cursor.Position)
     End Sub
 
     Private Sub DataGridView1_DataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs) Handles DataGridView1.DataBindingComplete

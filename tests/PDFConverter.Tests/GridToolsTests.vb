@@ -76,8 +76,10 @@ Public Class GridToolsTests
         Return Grid(form).Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).Select(Function(c) c.Name).ToArray()
     End Function
 
+    ''' <summary>Right-clicks the column's header, as the user opens the column menu, and picks the item.</summary>
     Private Shared Sub Menu(ByVal form As PDFConverter.frmMain, ByVal item As Integer, ByVal column As Integer)
-        SetField(form, "ms", column)
+        Run(form, "DataGridView1_ColumnHeaderMouseClick", form, New DataGridViewCellMouseEventArgs(column, -1, 0, 0, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0)))
+        CType(Field(form, "menuColumn"), ContextMenuStrip).Close()
         Run(form, "menuColumn" & item & "_Click", form, EventArgs.Empty)
     End Sub
 
@@ -193,6 +195,43 @@ Public Class GridToolsTests
         Assert.Equal({"Oslo 10", "Oslo 40", "Oslo 70"}, Rows(form))
     End Sub
 
+    <Fact>
+    Public Sub PrintFromThePreviewGoesToThePrinterWithEveryPage()
+        Dim form = ShowSales(True)
+        PDFConverter.LicenseData.usingDemo = False
+        Dim kept = GetAllSettings("PDFConverter", "PrinterOptions")
+        Dim document As Drawing.Printing.PrintDocument = Field(form, "PrintDocument2")
+        Dim onPreview As New List(Of Boolean)
+        Dim previewed As Integer = -1
+        AddHandler document.PrintPage, Sub(sender, e) onPreview.Add(document.PrintController.IsPreview)
+        WhenShown(Of PDFConverter.frmPrint)(Sub(dialog) Field(dialog, "btnPreview").PerformClick())
+        ' Mono has no printer without CUPS, and neither previews nor prints then.
+        Dim printer As Boolean = New Drawing.Printing.PrinterSettings().IsValid
+        Dim pressPrint As Action(Of PDFConverter.DataGridViewPrintPreview) = Nothing
+        pressPrint = Sub(preview)
+                         ' Once the preview has drawn its pages, its Print button prints them.
+                         If printer AndAlso onPreview.Count = 0 Then WhenShown(pressPrint) : Return
+                         previewed = onPreview.Count
+                         onPreview.Clear()
+                         Run(preview, "btnPrint_Click", preview, EventArgs.Empty)
+                         preview.Close()
+                     End Sub
+        WhenShown(pressPrint)
+        Try
+            Run(form, "btnPrint_Click", form, EventArgs.Empty)
+            Assert.NotEqual(-1, previewed)
+            If printer Then
+                Assert.True(previewed > 0)
+                Assert.Equal(Enumerable.Repeat(False, previewed), onPreview)
+            End If
+        Finally
+            DeleteSetting("PDFConverter", "PrinterOptions")
+            For row As Integer = 0 To If(kept Is Nothing, -1, kept.GetUpperBound(0))
+                SaveSetting("PDFConverter", "PrinterOptions", kept(row, 0), kept(row, 1))
+            Next
+        End Try
+    End Sub
+
     ''' <summary>Picks the operators, types the values and presses Filter in a condition dialog.</summary>
     Private Shared Sub Answer(ByVal dialog As Form, ByVal condition As String, ByVal value As String, Optional ByVal condition2 As String = "", Optional ByVal value2 As String = "")
         Field(dialog, "ComboBox1").Text = condition
@@ -203,6 +242,7 @@ Public Class GridToolsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         PDFConverter.LicenseData.gblnNotRegistered = True
+        PDFConverter.LicenseData.usingDemo = True
     End Sub
 
 End Class
