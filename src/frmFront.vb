@@ -5,8 +5,8 @@
 Public Class frmFront
     Inherits Form
 
-    Private WithEvents btnStart As New Button With {.Text = "&Start", .DialogResult = DialogResult.OK}
-    Private WithEvents btnExit As New Button With {.Text = "E&xit"}
+    Private WithEvents btnStart As New Button With {.Text = "Start", .DialogResult = DialogResult.OK}
+    Private WithEvents btnExit As New Button With {.Text = "Exit"}
 
     Public Sub New()
         Text = "PDF Converter"

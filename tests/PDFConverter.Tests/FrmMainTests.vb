@@ -85,7 +85,7 @@ Public Class FrmMainTests
                                     Dim front = Application.OpenForms.OfType(Of PDFConverter.frmFront)().FirstOrDefault()
                                     If front IsNot Nothing AndAlso exitSecond < 0 Then
                                         exitSecond = Now.Second
-                                        front.Controls.OfType(Of Button)().First(Function(b) b.Text = "E&xit").PerformClick()
+                                        front.Controls.OfType(Of Button)().First(Function(b) b.Text = "Exit").PerformClick()
                                     End If
                                     For Each ad In Application.OpenForms.OfType(Of PDFConverter.frmAd)().ToArray()
                                         advert = ad

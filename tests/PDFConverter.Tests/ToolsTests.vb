@@ -14,7 +14,7 @@ Public Class ToolsTests
         Dim forms As Object = GetType(PDFConverter.frmMain).Assembly.GetType("PDFConverter.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
         Dim form As PDFConverter.frmMain = forms.GetType().GetProperty("frmMain").GetValue(forms)
         If Not form.Visible Then
-            Using Answer("PDF Converter", "&Start")
+            Using Answer("PDF Converter", "Start")
                 form.Show()
             End Using
         End If
