@@ -64,22 +64,6 @@ Public Class ToolsTests
         Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(Controls(c)))
     End Function
 
-    Private Shared ReadOnly sections() As String = {"Options", "Positions", "XSLSetup", "Find", "ConnectDB", "XMLtags"}
-
-    Private Shared Function KeepSettings() As Object()
-        Return sections.Select(Function(section) CObj(GetAllSettings("PDFConverter", section))).ToArray()
-    End Function
-
-    Private Shared Sub RestoreSettings(ByVal kept As Object())
-        For i As Integer = 0 To sections.Length - 1
-            If kept(i) IsNot Nothing Then
-                For row As Integer = 0 To kept(i).GetUpperBound(0)
-                    SaveSetting("PDFConverter", sections(i), kept(i)(row, 0), kept(i)(row, 1))
-                Next
-            End If
-        Next
-    End Sub
-
     ''' <summary>Closes the main window as the user does, and starts a new one that reads the settings back.</summary>
     Private Shared Function Restart(ByVal form As PDFConverter.frmMain) As PDFConverter.frmMain
         ' The unregistered version's modal advert on closing is not what these tests look at.
@@ -92,7 +76,7 @@ Public Class ToolsTests
 
     <Fact>
     Public Sub OptionsAreAppliedToTheMainWindowAndKeptAfterRestart()
-        Dim kept = KeepSettings()
+        Dim kept = FrmMainTests.KeepSettings()
         Try
             Dim form = Main()
             Run(form, "LoadGlobVars")
@@ -114,7 +98,7 @@ Public Class ToolsTests
             Assert.True(Field(again, "_IncludeMultiTablesOnFly"))
             SetField(form, "_IncludeMultiTablesOnFly", False)
         Finally
-            RestoreSettings(kept)
+            FrmMainTests.RestoreSettings(kept)
         End Try
     End Sub
 
@@ -138,7 +122,7 @@ Public Class ToolsTests
 
     <Fact>
     Public Sub TagSetupWritesTheMainWindowsTagsKeptAfterRestart()
-        Dim kept = KeepSettings()
+        Dim kept = FrmMainTests.KeepSettings()
         Try
             Dim form = Main()
             Run(form, "LoadGlobVars")
@@ -153,7 +137,7 @@ Public Class ToolsTests
             Assert.Equal("sheet", Field(form, "_XML_EndTable"))
             Assert.Equal("sheet", Field(Restart(form), "_XML_EndTable"))
         Finally
-            RestoreSettings(kept)
+            FrmMainTests.RestoreSettings(kept)
         End Try
     End Sub
 
