@@ -207,10 +207,19 @@ Public Class GridToolsTests
         WhenShown(Of PDFConverter.frmPrint)(Sub(dialog) Field(dialog, "btnPreview").PerformClick())
         ' Mono has no printer without CUPS, and neither previews nor prints then.
         Dim printer As Boolean = New Drawing.Printing.PrinterSettings().IsValid
+        ' Without one, Mono's preview says so in an Error box, which the user closes first.
+        Dim answered As Boolean = printer
+        Dim noPrinter As New Timer With {.Interval = 50, .Enabled = Not printer}
+        AddHandler noPrinter.Tick, Sub()
+                                       For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Text = "Error").ToArray()
+                                           box.Close()
+                                           answered = True
+                                       Next
+                                   End Sub
         Dim pressPrint As Action(Of PDFConverter.DataGridViewPrintPreview) = Nothing
         pressPrint = Sub(preview)
-                         ' Once the preview has drawn its pages, its Print button prints them.
-                         If printer AndAlso onPreview.Count = 0 Then WhenShown(pressPrint) : Return
+                         ' Once the preview has drawn its pages, or been told there is no printer, its Print button prints them.
+                         If Not answered OrElse printer AndAlso onPreview.Count = 0 Then WhenShown(pressPrint) : Return
                          previewed = onPreview.Count
                          onPreview.Clear()
                          Run(preview, "btnPrint_Click", preview, EventArgs.Empty)
@@ -225,6 +234,7 @@ Public Class GridToolsTests
                 Assert.Equal(Enumerable.Repeat(False, previewed), onPreview)
             End If
         Finally
+            noPrinter.Dispose()
             DeleteSetting("PDFConverter", "PrinterOptions")
             For row As Integer = 0 To If(kept Is Nothing, -1, kept.GetUpperBound(0))
                 SaveSetting("PDFConverter", "PrinterOptions", kept(row, 0), kept(row, 1))
