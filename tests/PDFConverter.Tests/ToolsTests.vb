@@ -96,9 +96,10 @@ Public Class ToolsTests
             Assert.Equal(123, Field(again, "_LineWidth"))
             Assert.Equal(delimited, Field(again, "_Delimited"))
             Assert.True(Field(again, "_IncludeMultiTablesOnFly"))
-            SetField(form, "_IncludeMultiTablesOnFly", False)
         Finally
             FrmMainTests.RestoreSettings(kept)
+            ' The shared main window goes back to the kept options' view for the tests after this one.
+            Run(Main(), "LoadGlobVars")
         End Try
     End Sub
 
@@ -246,6 +247,8 @@ Public Class ToolsTests
         Dim form = Main()
         SetField(form, "_IncludeMultiTablesOnFly", True)
         Try
+            ' The grid lets go of the list first, as the program does, or Mono's grid moves its current row in an empty list.
+            CType(Field(form, "_DataGridView1"), DataGridView).DataSource = Nothing
             CType(Field(form, "_BindingSource1"), BindingSource).DataSource = Nothing
             OpenPeople()
             SetField(form, "_XML_EndDatabase", "db") : SetField(form, "_XML_EndTable", "|SourceTableName|") : SetField(form, "_XML_EndRecord", "row")
