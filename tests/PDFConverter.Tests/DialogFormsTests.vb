@@ -120,6 +120,8 @@ Public Class DialogFormsTests
 
     <Fact>
     Public Sub NewTableScriptIsReturnedAndOfferedAgain()
+        ' The open database is an Oracle one.
+        PDFConverter.ᙂ.ka = 0
         Dim f As New frmNewTable
         f.Show()
         Assert.Contains("Oracle", Find(f, "Label1").Text)
