@@ -20,6 +20,8 @@ Public Class FrmMainTests
 
     Friend Shared Sub RestoreSettings(ByVal kept As Object())
         For i As Integer = 0 To sections.Length - 1
+            ' Settings the test wrote and the user did not have go too.
+            If GetAllSettings("PDFConverter", sections(i)) IsNot Nothing Then DeleteSetting("PDFConverter", sections(i))
             If kept(i) IsNot Nothing Then
                 For row As Integer = 0 To kept(i).GetUpperBound(0)
                     SaveSetting("PDFConverter", sections(i), kept(i)(row, 0), kept(i)(row, 1))
