@@ -20,13 +20,15 @@ Public Class FrmMainTests
 
     Friend Shared Sub RestoreSettings(ByVal kept As Object())
         For i As Integer = 0 To sections.Length - 1
-            ' Settings the test wrote and the user did not have go too.
-            If GetAllSettings("PDFConverter", sections(i)) IsNot Nothing Then DeleteSetting("PDFConverter", sections(i))
-            If kept(i) IsNot Nothing Then
-                For row As Integer = 0 To kept(i).GetUpperBound(0)
-                    SaveSetting("PDFConverter", sections(i), kept(i)(row, 0), kept(i)(row, 1))
-                Next
-            End If
+            RestoreSection(sections(i), kept(i))
+        Next
+    End Sub
+
+    ''' <summary>Puts a section back as kept: settings the test wrote and the user did not have go too.</summary>
+    Friend Shared Sub RestoreSection(ByVal section As String, ByVal kept As String(,))
+        If GetAllSettings("PDFConverter", section) IsNot Nothing Then DeleteSetting("PDFConverter", section)
+        For row As Integer = 0 To If(kept Is Nothing, -1, kept.GetUpperBound(0))
+            SaveSetting("PDFConverter", section, kept(row, 0), kept(row, 1))
         Next
     End Sub
 

@@ -235,10 +235,7 @@ Public Class GridToolsTests
             End If
         Finally
             noPrinter.Dispose()
-            DeleteSetting("PDFConverter", "PrinterOptions")
-            For row As Integer = 0 To If(kept Is Nothing, -1, kept.GetUpperBound(0))
-                SaveSetting("PDFConverter", "PrinterOptions", kept(row, 0), kept(row, 1))
-            Next
+            FrmMainTests.RestoreSection("PrinterOptions", kept)
         End Try
     End Sub
 

@@ -53,12 +53,7 @@ Public Class SavePdfTests
             Assert.False(CType(Member(form, "chbLandscape"), CheckBox).Checked)
         Finally
             IO.File.Delete(pdf)
-            DeleteSetting("PDFConverter", "Options")
-            If kept IsNot Nothing Then
-                For row As Integer = 0 To kept.GetUpperBound(0)
-                    SaveSetting("PDFConverter", "Options", kept(row, 0), kept(row, 1))
-                Next
-            End If
+            FrmMainTests.RestoreSection("Options", kept)
         End Try
     End Sub
 

@@ -114,10 +114,7 @@ Public Class ToolsTests
             Assert.Equal({"a.exe | /opt/a.exe"}, CType(Find(micros, "chListBox"), CheckedListBox).Items.Cast(Of String).ToArray())
             micros.Close()
         Finally
-            DeleteSetting("PDFConverter", "Micros")
-            For row As Integer = 0 To If(kept Is Nothing, -1, kept.GetUpperBound(0))
-                SaveSetting("PDFConverter", "Micros", kept(row, 0), kept(row, 1))
-            Next
+            FrmMainTests.RestoreSection("Micros", kept)
         End Try
     End Sub
 
