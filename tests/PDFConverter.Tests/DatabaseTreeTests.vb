@@ -45,13 +45,11 @@ Public Class DatabaseTreeTests
     End Sub
 
     Private Function Run(ByVal name As String, ParamArray args() As Object) As Object
-        Return form.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, args)
+        Return GridToolsTests.Run(form, name, args)
     End Function
 
     Private Function Field(ByVal name As String) As Object
-        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
-        Dim member As FieldInfo = form.GetType().GetField(name, flags)
-        Return If(member IsNot Nothing, member.GetValue(form), form.GetType().GetProperty(name, flags).GetValue(form))
+        Return GridToolsTests.Field(form, name)
     End Function
 
     ''' <summary>Answers every modal window while it runs: frmOpenDB is filled in as a user would and OK

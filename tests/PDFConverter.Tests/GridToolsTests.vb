@@ -11,12 +11,12 @@ Public Class GridToolsTests
     Private Const Members As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public
     Private Shared ReadOnly Program As Assembly = GetType(PDFConverter.frmMain).Assembly
 
-    Private Shared Function Run(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
+    Friend Shared Function Run(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
         Return target.GetType().GetMethod(name, Members).Invoke(target, args)
     End Function
 
     ''' <summary>A field, or a control the designer declares WithEvents.</summary>
-    Private Shared Function Field(ByVal target As Object, ByVal name As String) As Object
+    Friend Shared Function Field(ByVal target As Object, ByVal name As String) As Object
         Dim member As FieldInfo = target.GetType().GetField(name, Members)
         If member Is Nothing Then Return target.GetType().GetProperty(name, Members).GetValue(target)
         Return member.GetValue(target)
