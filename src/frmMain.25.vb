@@ -421,6 +421,9 @@ Partial Public Class frmMain
 
     Private Sub btnSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSettings.Click, btnSettingsHide.Click
         pnlSettings.Visible = (sender Is btnSettings)
+        ' The window is laid out again, so the grid takes the tab's height and a shown pane its scroll range.
+        frmMain_Resize(sender, e)
+        If pnlSettings.Visible Then pnlSettings.PerformLayout()
     End Sub
 
     Private Sub cbxDateTimeFontName_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxDateTimeFontName.SelectedIndexChanged

@@ -10,6 +10,7 @@ Partial Class frmOptions
     Friend WithEvents cbxDateTime As System.Windows.Forms.ComboBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Panel7 As System.Windows.Forms.Panel
+    Friend WithEvents Panel8 As System.Windows.Forms.Panel
     Friend WithEvents Panel6 As System.Windows.Forms.Panel
     Friend WithEvents ProgressBar3 As System.Windows.Forms.Panel
     Friend WithEvents Label5 As System.Windows.Forms.Label
@@ -18,6 +19,7 @@ Partial Class frmOptions
     Friend WithEvents txbxWordWdth As System.Windows.Forms.TextBox
     Friend WithEvents lblWordWdth As System.Windows.Forms.Label
     Friend WithEvents chbAllowHdr As System.Windows.Forms.CheckBox
+    Friend WithEvents chbMultiTables As System.Windows.Forms.CheckBox
     Private components As System.ComponentModel.IContainer
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents ProgressBar4 As System.Windows.Forms.Panel
@@ -48,6 +50,7 @@ Partial Class frmOptions
         Me.cbxDateTime = New System.Windows.Forms.ComboBox
         Me.Label1 = New System.Windows.Forms.Label
         Me.Panel7 = New System.Windows.Forms.Panel
+        Me.Panel8 = New System.Windows.Forms.Panel
         Me.Panel6 = New System.Windows.Forms.Panel
         Me.ProgressBar3 = New System.Windows.Forms.Panel
         Me.Label5 = New System.Windows.Forms.Label
@@ -56,6 +59,7 @@ Partial Class frmOptions
         Me.txbxWordWdth = New System.Windows.Forms.TextBox
         Me.lblWordWdth = New System.Windows.Forms.Label
         Me.chbAllowHdr = New System.Windows.Forms.CheckBox
+        Me.chbMultiTables = New System.Windows.Forms.CheckBox
         Me.ProgressBar8 = New System.Windows.Forms.Panel
         Me.btnHelp = New PDFConverter.Button
         Me.btnCancel = New PDFConverter.Button
@@ -81,7 +85,7 @@ Partial Class frmOptions
         Me.Panel1.Location = New System.Drawing.Point(0, 0)
         Me.Panel1.Name = "Panel1"
         Me.HelpProvider1.SetShowHelp(Me.Panel1, True)
-        Me.Panel1.Size = New System.Drawing.Size(412, 338)
+        Me.Panel1.Size = New System.Drawing.Size(412, 362)
         Me.Panel1.TabIndex = 2
         '
         'Panel2
@@ -92,6 +96,7 @@ Partial Class frmOptions
         Me.Panel2.Controls.Add(Me.cbxDateTime)
         Me.Panel2.Controls.Add(Me.Label1)
         Me.Panel2.Controls.Add(Me.Panel7)
+        Me.Panel2.Controls.Add(Me.Panel8)
         Me.Panel2.Controls.Add(Me.Panel6)
         Me.Panel2.Controls.Add(Me.ProgressBar3)
         Me.Panel2.Controls.Add(Me.Label5)
@@ -100,10 +105,11 @@ Partial Class frmOptions
         Me.Panel2.Controls.Add(Me.txbxWordWdth)
         Me.Panel2.Controls.Add(Me.lblWordWdth)
         Me.Panel2.Controls.Add(Me.chbAllowHdr)
+        Me.Panel2.Controls.Add(Me.chbMultiTables)
         Me.Panel2.Dock = System.Windows.Forms.DockStyle.Top
         Me.Panel2.Location = New System.Drawing.Point(0, 0)
         Me.Panel2.Name = "Panel2"
-        Me.Panel2.Size = New System.Drawing.Size(408, 281)
+        Me.Panel2.Size = New System.Drawing.Size(408, 305)
         Me.Panel2.TabIndex = 32
         '
         'Panel4
@@ -184,6 +190,14 @@ Partial Class frmOptions
         Me.Panel7.Size = New System.Drawing.Size(390, 1)
         Me.Panel7.TabIndex = 110
         '
+        'Panel8
+        '
+        Me.Panel8.BackColor = System.Drawing.Color.Silver
+        Me.Panel8.Location = New System.Drawing.Point(5, 271)
+        Me.Panel8.Name = "Panel8"
+        Me.Panel8.Size = New System.Drawing.Size(390, 1)
+        Me.Panel8.TabIndex = 118
+        '
         'Panel6
         '
         Me.Panel6.BackColor = System.Drawing.Color.Silver
@@ -255,10 +269,19 @@ Partial Class frmOptions
         Me.chbAllowHdr.Text = "With Excel workbooks or delimited source(txt,csv...), is the first row considered " & _
             "to be the header row for PDF?"
         '
+        'chbMultiTables
+        '
+        Me.chbMultiTables.Location = New System.Drawing.Point(11, 276)
+        Me.chbMultiTables.Name = "chbMultiTables"
+        Me.HelpProvider1.SetShowHelp(Me.chbMultiTables, True)
+        Me.chbMultiTables.Size = New System.Drawing.Size(371, 20)
+        Me.chbMultiTables.TabIndex = 117
+        Me.chbMultiTables.Text = "Multiple tables (check tables in the tree, edit rows in the grid)"
+        '
         'ProgressBar8
         '
         Me.ProgressBar8.BackColor = System.Drawing.Color.Silver
-        Me.ProgressBar8.Location = New System.Drawing.Point(4, 331)
+        Me.ProgressBar8.Location = New System.Drawing.Point(4, 355)
         Me.ProgressBar8.Name = "ProgressBar8"
         Me.ProgressBar8.Size = New System.Drawing.Size(400, 1)
         Me.ProgressBar8.TabIndex = 28
@@ -270,7 +293,7 @@ Partial Class frmOptions
         Me.btnHelp.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnHelp.Image = Nothing
         Me.btnHelp.ImageAlign = PDFConverter.Button.ImageAligns.Left
-        Me.btnHelp.Location = New System.Drawing.Point(285, 294)
+        Me.btnHelp.Location = New System.Drawing.Point(285, 318)
         Me.btnHelp.Name = "btnHelp"
         Me.btnHelp.Size = New System.Drawing.Size(94, 29)
         Me.btnHelp.TabIndex = 16
@@ -283,7 +306,7 @@ Partial Class frmOptions
         Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnCancel.Image = Nothing
         Me.btnCancel.ImageAlign = PDFConverter.Button.ImageAligns.Left
-        Me.btnCancel.Location = New System.Drawing.Point(158, 294)
+        Me.btnCancel.Location = New System.Drawing.Point(158, 318)
         Me.btnCancel.Name = "btnCancel"
         Me.btnCancel.Size = New System.Drawing.Size(93, 29)
         Me.btnCancel.TabIndex = 15
@@ -296,7 +319,7 @@ Partial Class frmOptions
         Me.btnOk.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnOk.Image = Nothing
         Me.btnOk.ImageAlign = PDFConverter.Button.ImageAligns.Left
-        Me.btnOk.Location = New System.Drawing.Point(30, 294)
+        Me.btnOk.Location = New System.Drawing.Point(30, 318)
         Me.btnOk.Name = "btnOk"
         Me.btnOk.Size = New System.Drawing.Size(93, 29)
         Me.btnOk.TabIndex = 14
@@ -305,7 +328,7 @@ Partial Class frmOptions
         'ProgressBar4
         '
         Me.ProgressBar4.BackColor = System.Drawing.Color.Silver
-        Me.ProgressBar4.Location = New System.Drawing.Point(4, 284)
+        Me.ProgressBar4.Location = New System.Drawing.Point(4, 308)
         Me.ProgressBar4.Name = "ProgressBar4"
         Me.ProgressBar4.Size = New System.Drawing.Size(400, 1)
         Me.ProgressBar4.TabIndex = 8
@@ -317,7 +340,7 @@ Partial Class frmOptions
         'frmOptions
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
-        Me.ClientSize = New System.Drawing.Size(412, 338)
+        Me.ClientSize = New System.Drawing.Size(412, 362)
         Me.Controls.Add(Me.Panel1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)

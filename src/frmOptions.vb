@@ -34,6 +34,7 @@ Public Class frmOptions
         txbxDelimit.Enabled = chbDelimit.Checked
         chbAllowHdr.Checked = frmMain._AllowHdr
         chbxOffice.Checked = frmMain._UseMsWord
+        chbMultiTables.Checked = frmMain._IncludeMultiTablesOnFly
         rbFastXls1.Checked = fastMode
         rbFastXls2.Checked = Not fastMode
         If fastMode Then
@@ -46,8 +47,9 @@ Public Class frmOptions
         ' Any exception in this block is swallowed, so the remaining settings are skipped and the
         ' dialog stays open.
         Try
-            ' The main view follows the multiple-tables option, which no control on this form sets. It is
-            ' applied before the new choices below are saved.
+            ' The main view follows the multiple-tables option. It is applied before the new choices
+            ' below are saved.
+            frmMain._IncludeMultiTablesOnFly = chbMultiTables.Checked
             frmMain.tvwData.CheckBoxes = frmMain._IncludeMultiTablesOnFly
             frmMain.DataGridView1.Visible = Not frmMain._IncludeMultiTablesOnFly
             frmMain.BindingNavigator1.Visible = Not frmMain._IncludeMultiTablesOnFly

@@ -18,6 +18,13 @@ Public Class ToolsTests
                 form.Show()
             End Using
         End If
+        If Field(form, "_IncludeMultiTablesOnFly") Then
+            ' The tests work in the single-table view, whatever mode the user keeps: Options, untick, OK.
+            CType(Field(form, "_ToolStripMenuItem18"), ToolStripMenuItem).PerformClick()
+            Dim options = Opened(Of PDFConverter.frmOptions)()
+            Find(options, "chbMultiTables").Checked = False
+            Find(options, "btnOk").PerformClick()
+        End If
         Return form
     End Function
 
@@ -86,7 +93,8 @@ Public Class ToolsTests
             Run(options, "txbxWordWdth_Leave", options, EventArgs.Empty)
             Find(options, "chbDelimit").Checked = Not Field(form, "_Delimited")
             Dim delimited As Boolean = Find(options, "chbDelimit").Checked
-            SetField(form, "_IncludeMultiTablesOnFly", True)
+            Assert.Equal(Field(form, "_IncludeMultiTablesOnFly"), Find(options, "chbMultiTables").Checked)
+            Find(options, "chbMultiTables").Checked = True
             Find(options, "btnOk").PerformClick()
             Assert.True(options.IsDisposed)
             Assert.True(CType(Field(form, "_tvwData"), TreeView).CheckBoxes)
@@ -101,6 +109,20 @@ Public Class ToolsTests
             ' The shared main window goes back to the kept options' view for the tests after this one.
             Run(Main(), "LoadGlobVars")
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub HidingThePdfPaneGivesTheGridTheTabAndSettingsBringsItBackScrolling()
+        OpenPeople()
+        Dim form = Main()
+        Dim pane = CType(Field(form, "_pnlSettings"), Panel)
+        ' The user scrolls down to Hide.
+        pane.AutoScrollPosition = New Drawing.Point(0, 100)
+        Field(form, "_btnSettingsHide").PerformClick()
+        Assert.Equal(form.TabPage1.Height - form.BindingNavigator1.Height, form.DataGridView1.Height)
+        Field(form, "_btnSettings").PerformClick()
+        Assert.True(pane.Visible)
+        Assert.True(pane.VerticalScroll.Visible)
     End Sub
 
     <Fact>
