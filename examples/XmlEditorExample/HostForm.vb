@@ -48,7 +48,7 @@ Public Class HostForm
     End Sub
 
     ''' <summary>
-    ''' Prints the file as last saved, shown first in a preview.
+    ''' Prints the file as last saved on the default printer. (Mono's preview does not print.)
     ''' </summary>
     Public Sub PrintDocument()
         If fileName = "" Then Exit Sub
@@ -62,9 +62,12 @@ Public Class HostForm
                                            End While
                                            e.HasMorePages = lineIndex < lines.Length
                                        End Sub
-        Using preview As New PrintPreviewDialog With {.Document = document}
-            preview.ShowDialog(Me)
-        End Using
+        ' With no printer Print throws; the control would then look for another host up the parents and fail.
+        Try
+            document.Print()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        End Try
     End Sub
 
     Public Shared Sub Main(ByVal args() As String)

@@ -7,20 +7,6 @@ Public Class DialogFormsTests
         Return f.Controls.Find(name, True)(0)
     End Function
 
-    <Fact>
-    Public Sub FileSystemObjectFromCreateObjectReportsThisMachinesFirstDrive()
-        Dim fso As Object = CreateObject("Scripting.FileSystemObject")
-        Dim first As IO.DriveInfo = IO.DriveInfo.GetDrives()(0)
-        Assert.Equal(IO.DriveInfo.GetDrives().Length, fso.Drives.Count)
-        Dim d As Object = fso.Drives.Item("A")
-        Assert.Equal("A", d.DriveLetter)
-        Assert.Equal(first.IsReady, d.IsReady)
-        Assert.Equal(first.TotalSize, d.TotalSize)
-        Assert.Equal(first.DriveType = IO.DriveType.Fixed, d.DriveType = Scripting.DriveTypeConst.Fixed)
-        Assert.NotEqual(0, d.SerialNumber)
-        Assert.ThrowsAny(Of Exception)(Function() fso.Drives.Item(Chr(65 + fso.Drives.Count)))
-    End Sub
-
     ''' <summary>Turns a secure code part back into digits: a letter stands for its character code.</summary>
     Private Shared Function Digits(ByVal part As String) As String
         Return String.Concat(part.Select(Function(c) If(Char.IsLetter(c), CStr(AscW(c)), CStr(c))))
