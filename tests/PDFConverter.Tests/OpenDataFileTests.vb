@@ -53,6 +53,8 @@ Public Class OpenDataFileTests
 
     ''' <summary>Clicks File > Open and answers as below.</summary>
     Private Shared Function OpenFile(ByVal form As PDFConverter.frmMain, ByVal fileName As String, Optional ByVal fast As Boolean = True) As String
+        ' The dialog opens in the file's folder, not in the one Mono's dialog last used, which may be gone (Mono then shows an error first).
+        form.dlgOpen.InitialDirectory = Path.GetDirectoryName(fileName)
         Return Answered(Sub() form.GetType().GetMethod("OpenToolStripMenuItem_Click", Flags).Invoke(form, {Nothing, EventArgs.Empty}), fileName, fast)
     End Function
 
