@@ -1,6 +1,7 @@
 ' Stand-in for Microsoft Word's automation interface (Microsoft.Office.Interop.Word), which this
 ' machine does not have: only the members the program calls. Documents.Open reads the text of a
-' .docx (its word/document.xml paragraphs) or, for any other file, the runs of printable text.
+' .docx (its word/document.xml paragraphs) or of a Word 97-2003 .doc (the main text of its pieces,
+' a compound file read through OpenMcdf); any other file gives OpenMcdf's error, as Word gives its own.
 Imports System.IO
 Imports System.IO.Compression
 Imports System.Text.RegularExpressions
@@ -47,10 +48,38 @@ Namespace Global.Microsoft.Office.Interop.Word
                     text = String.Join(vbCr, paras) & vbCr
                 End Using
             Else
-                Dim raw As String = System.Text.Encoding.GetEncoding(1252).GetString(File.ReadAllBytes(path))
-                text = String.Join(vbCr, Regex.Matches(raw, "[\x20-\x7E\xA0-\xFF\t]{4,}").Cast(Of Match).Select(Function(m) m.Value)) & vbCr
+                ' WordDocument's header names the table stream (0Table or 1Table), the main text's length
+                ' and the Clx: the piece table, after any Prc, lists where each piece of the text lies.
+                Using root As OpenMcdf.RootStorage = OpenMcdf.RootStorage.OpenRead(path)
+                    Dim words As Byte() = ReadAll(root.OpenStream("WordDocument"))
+                    Dim table As Byte() = ReadAll(root.OpenStream(If((BitConverter.ToUInt16(words, &HA) And &H200) <> 0, "1Table", "0Table")))
+                    Dim pos As Integer = BitConverter.ToInt32(words, &H1A2)
+                    While table(pos) = 1
+                        pos += 3 + BitConverter.ToInt16(table, pos + 1)
+                    End While
+                    Dim pieces As Integer = (BitConverter.ToInt32(table, pos + 1) - 4) \ 12
+                    pos += 5
+                    Dim sb As New System.Text.StringBuilder
+                    For i As Integer = 0 To pieces - 1
+                        Dim cp As Integer = BitConverter.ToInt32(table, pos + 4 * i)
+                        Dim count As Integer = BitConverter.ToInt32(table, pos + 4 * i + 4) - cp
+                        Dim fc As Integer = BitConverter.ToInt32(table, pos + 4 * (pieces + 1) + 8 * i + 2)
+                        If (fc And &H40000000) <> 0 Then
+                            sb.Append(System.Text.Encoding.GetEncoding(1252).GetString(words, (fc And &H3FFFFFFF) \ 2, count))
+                        Else
+                            sb.Append(System.Text.Encoding.Unicode.GetString(words, fc, 2 * count))
+                        End If
+                    Next
+                    text = sb.ToString(0, Math.Min(BitConverter.ToInt32(words, &H4C), sb.Length))
+                End Using
             End If
         End Sub
+
+        Private Shared Function ReadAll(ByVal stream As Stream) As Byte()
+            Dim copy As New MemoryStream()
+            stream.CopyTo(copy)
+            Return copy.ToArray()
+        End Function
 
         Public Sub Activate()
         End Sub

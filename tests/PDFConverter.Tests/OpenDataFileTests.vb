@@ -157,6 +157,14 @@ Public Class OpenDataFileTests
         Assert.Equal("", OpenFile(form, docx))
         Assert.Equal("DataBase Type=MS Word", CType(Member(form, "tvwData"), TreeView).Nodes(0).Nodes(0).Nodes(0).Text)
         Assert.Equal("Columns = 1, Rows = 3: report", Table(form, "report"))
+
+        ' minutes.doc is a Word 97 document of four paragraphs, none longer than the program's default line width.
+        form.GetType().GetField("_LineWidth", Flags).SetValue(form, 80)
+        Assert.Equal("", OpenFile(form, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "minutes.doc")))
+        Dim tree As TreeView = Member(form, "tvwData")
+        Assert.Equal("", Answered(Sub() tree.SelectedNode = tree.Nodes(0).Nodes(1)))
+        Assert.Equal({"Minutes of the meeting", "Ann opened the meeting.", "Bob read the budget.", "The meeting closed at noon."},
+                     CType(Member(form, "objDS"), DataSet).Tables("minutes").Rows.Cast(Of DataRow)().Select(Function(r) r(0)))
     End Sub
 
     <Fact>
