@@ -109,6 +109,7 @@ Partial Public Class ᡂ
                 End If
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Assign XSD Schema")
         End Try
     End Sub
 
