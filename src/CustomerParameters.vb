@@ -215,7 +215,7 @@ Partial Public Class ᡂ
             Catch ex As Exception
 
             End Try
-            If simpleTypeAtt IsNot Nothing Then
+            If simpleTypeAtt IsNot Nothing AndAlso simpleTypeAtt IsNot att.AttributeType Then
                 Dim attSimpleType As TreeNode = DecodeSchema2(simpleTypeAtt, ret)
                 attSimpleType.Text = "Simple Type"
             End If
@@ -763,7 +763,8 @@ Partial Public Class ᡂ
 
         End If
 
-        ' Every public property of type XmlSchemaObjectCollection on obj is walked, and its items
+        ' Every public property of type XmlSchemaObjectCollection on obj, unless obj is a choice
+        ' whose items were added above, is walked, and its items
         ' are placed under ret. This is how schema Items and Includes, annotation Items,
         ' attributes, redefine Items and identity constraint Fields reach the tree. An object
         ' matching no branch, such as an XmlSchema, adds no node but still has its collections
@@ -774,7 +775,7 @@ Partial Public Class ᡂ
             Dim prop As PropertyInfo = properties(i)
             ' The comparison is on the exact full name, so properties whose type derives from
             ' XmlSchemaObjectCollection are not walked.
-            If prop.PropertyType.FullName = "System.Xml.Schema.XmlSchemaObjectCollection" Then
+            If prop.PropertyType.FullName = "System.Xml.Schema.XmlSchemaObjectCollection" AndAlso co Is Nothing Then
                 Dim theCollection As XmlSchemaObjectCollection = DirectCast(prop.GetValue(obj, Nothing), XmlSchemaObjectCollection)
                 For Each itCollection As XmlSchemaObject In theCollection
                     DecodeSchema2(itCollection, ret)
