@@ -112,6 +112,7 @@ Public Class DataGridComboBox
             buttonColorValue = value
             ' The brush is rebuilt on each set so painting uses the new color; Invalidate forces
             ' the repaint.
+            If Not buttonBrush Is Nothing Then buttonBrush.Dispose()
             buttonBrush = New System.Drawing.SolidBrush(ButtonColor)
             Invalidate()
         End Set
@@ -220,6 +221,7 @@ Public Class DataGridComboBox
                 End If
             Next
 
+            If Not DictionaryDataGridForm Is Nothing Then DictionaryDataGridForm.Dispose()
             DictionaryDataGridForm = New frmDG
 
             With DictionaryDataGridForm
@@ -289,7 +291,7 @@ Public Class DataGridComboBox
                 .StartRow = x.Text
                 .ShowDialog()
                 ' Linked values are copied only when ChildFields(0) is not empty.
-                If Not ((Me.ChildFields(0)) = "") Then
+                If Not Me.ChildFields Is Nothing AndAlso Not ((Me.ChildFields(0)) = "") Then
 
                     Try
                         ' GetChanges returns Nothing when the table has no changes. Reading Rows
@@ -318,7 +320,7 @@ Public Class DataGridComboBox
                             ' current-row values. ChildFields(j) pairs with MasterFields(j), for
                             ' at most 256 pairs. The copy stops at the first empty child name.
                             For Each Me.currentRow In Me.sourceTable.Rows
-                                For j = 0 To 255
+                                For j = 0 To Math.Min(255, Me.ChildFields.Length - 1)
                                     If Not ((Me.ChildFields(j)) = "") Then
                                         Me.currentRow.Item(Me.ChildFields(j)) = Me.parentTable.Rows(Me.parentGrid.CurrentRowIndex)(Me.MasterFields(j))
                                     Else
