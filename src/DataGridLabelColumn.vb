@@ -230,11 +230,12 @@ Public Class DataGridLabelColumn
         ' The count includes the final search that returns -1, so two matches give 3.
         While foundChr <> -1
             While foundChr <> -1
-                foundChr = dats.Text.IndexOf("r\n", foundChr + 1)
+                foundChr = dats.Text.IndexOf(ControlChars.CrLf, Math.Min(foundChr + 1, dats.Text.Length))
                 intNumLines += 1
             End While
         End While
 
+        Return (DataGridTableStyle.DataGrid.Font.Height * intNumLines) + MinWid
     End Function
 
     'Returns the size necessary to display the contents of the cell
@@ -310,6 +311,8 @@ Public Class DataGridLabelColumn
 
         'Forward the publicized information to the method intentend for its use...
         DrawCell(g, Bounds, sData, solid_BackBrush, Solid_ForeBrush, AlignToRight)
+        solid_BackBrush.Dispose()
+        Solid_ForeBrush.Dispose()
     End Sub
 
     'Paint routine that supports RTL (bad homonym... RTL... LTR... BIDI text)
@@ -486,6 +489,10 @@ Public Class DataGridLabelColumn
 
     Private Sub Label_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label.MouseLeave
         RaiseEvent MouseLeave(Me, e)
+    End Sub
+
+    Private Sub Label_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label.MouseDown
+        RaiseEvent MouseDown(Me, e)
     End Sub
 
     Private Sub Label_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label.MouseMove
