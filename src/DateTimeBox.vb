@@ -38,7 +38,7 @@ Partial Public Class DateTimeBox
     ''' </summary>
     Protected Overloads Overrides Function ProcessKeyPreview(ByRef m As Message) As Boolean
         Try
-            If CType(box, DateTimeTextBox).forNavigation = True Then
+            If CType(box, DateTimeTextBox).forNavigation = True AndAlso m.Msg = &H101 Then
 
                 Select Case m.WParam.ToInt32()
                     Case Keys.Enter
@@ -72,7 +72,7 @@ Partial Public Class DateTimeBox
                             If cell.ColumnNumber + 1 <> grid.VisibleColumnCount And box.SelectionStart >= box.TextLength Then
                                 moveDirection = "END"
                             End If
-                        ElseIf CType(box, DateTimeTextBox).SelectionStart = 0 Then
+                        Else
                             readyToMove = True
                         End If
 
