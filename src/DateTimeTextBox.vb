@@ -178,8 +178,8 @@ Public Class DateTimeTextBox
             Select Case Stencil
                 Case Stencils.HHMM12, Stencils.HHMMSS12
                     Dim x As DateTimeBox
-                    x = CType(Me.Parent, DateTimeBox)
-                    x.AMPM.Visible = True
+                    x = TryCast(Me.Parent, DateTimeBox)
+                    If x IsNot Nothing Then x.AMPM.Visible = True
             End Select
 
             Select Case Stencil
@@ -196,6 +196,7 @@ Public Class DateTimeTextBox
 
     Protected Overrides Sub OnGotFocus(ByVal e As System.EventArgs)
         strBeforeEditing = Me.Text
+        MyBase.OnGotFocus(e)
     End Sub
 
     Protected Overrides Sub OnLostFocus(ByVal e As System.EventArgs)
@@ -207,9 +208,9 @@ Public Class DateTimeTextBox
                 Exit Sub
             End If
             If Stencil = Stencils.HHMM12 Or Stencil = Stencils.HHMM24 Or Stencil = Stencils.HHMMSS12 Or Stencil = Stencils.HHMMSS24 Then
-                ' An hour equal to the limit (12 or 24) passes, and so does 00. A CInt failure on
+                ' Hours 00 to 23 pass in 24-hour stencils and 01 to 12 in 12-hour ones. A CInt failure on
                 ' a non-numeric slice lands in the Catch and leaves the text as it is.
-                If CInt(Me.Text.Substring(0, 2)) > IIf(Stencil = Stencils.HHMM12 Or Stencil = Stencils.HHMMSS12, 12, 24) Then
+                If CInt(Me.Text.Substring(0, 2)) > IIf(Stencil = Stencils.HHMM12 Or Stencil = Stencils.HHMMSS12, 12, 23) Or (CInt(Me.Text.Substring(0, 2)) = 0 And (Stencil = Stencils.HHMM12 Or Stencil = Stencils.HHMMSS12)) Then
                     Me.Text = strBeforeEditing
                     Exit Sub
                 End If
@@ -259,6 +260,8 @@ Public Class DateTimeTextBox
                 End If
             End If
         Catch ex As Exception
+        Finally
+            MyBase.OnLostFocus(e)
         End Try
     End Sub
 
@@ -267,6 +270,7 @@ Public Class DateTimeTextBox
         ' KeyPress sees the text before the character goes in. The checks on the finished value
         ' therefore run on key up, after the character is in Text.
         CollapseOnKeyUp(Me, e)
+        MyBase.OnKeyUp(e)
     End Sub
 
     ''' <summary>
@@ -290,7 +294,7 @@ Public Class DateTimeTextBox
                 End If
 
                 If Stencil = Stencils.HHMM12 Or Stencil = Stencils.HHMM24 Or Stencil = Stencils.HHMMSS12 Or Stencil = Stencils.HHMMSS24 Then
-                    If CInt(Me.Text.Substring(0, 2)) > IIf(Stencil = Stencils.HHMM12 Or Stencil = Stencils.HHMMSS12, 12, 24) Then
+                    If CInt(Me.Text.Substring(0, 2)) > IIf(Stencil = Stencils.HHMM12 Or Stencil = Stencils.HHMMSS12, 12, 23) Then
                         ErrorMessage(IIf(Me.ErrMessageMaxHours = "", "Not more than " + IIf(Stencil = Stencils.HHMM12 Or Stencil = Stencils.HHMMSS12, "12", "24") + "!", Me.ErrMessageMaxHours))
                     End If
                     If CInt(Me.Text.Substring(3, 2)) > 59 Then
@@ -355,6 +359,9 @@ Public Class DateTimeTextBox
             If Not components Is Nothing Then
                 components.Dispose()
             End If
+            If Not tt Is Nothing Then
+                tt.Dispose()
+            End If
         End If
         MyBase.Dispose(disposing)
     End Sub
@@ -391,6 +398,7 @@ Public Class DateTimeTextBox
             End If
         Catch ex As Exception
         End Try
+        MyBase.OnKeyPress(e)
     End Sub
 
     ''' <summary>
@@ -442,8 +450,8 @@ Public Class DateTimeTextBox
                         ' swallowed.
                         If lastDelim > 1 And days.Text = "2" And (Stencil = Stencils.HHMM12 Or Stencil = Stencils.HHMMSS12) Then
                             Dim x As DateTimeBox
-                            x = CType(Me.Parent, DateTimeBox)
-                            x.AMPM.Text = IIf(x.AMPM.Text = "AM", "PM", "AM")
+                            x = TryCast(Me.Parent, DateTimeBox)
+                            If x IsNot Nothing Then x.AMPM.Text = IIf(x.AMPM.Text = "AM", "PM", "AM")
                         End If
                         e.Handled = True
                         Exit Sub
@@ -582,8 +590,8 @@ Public Class DateTimeTextBox
             ' flips AM/PM instead of raising the numeric-only message.
             If Not Char.IsDigit(e.KeyChar) And (Stencil = Stencils.HHMM12 Or Stencil = Stencils.HHMMSS12) Then
                 Dim x As DateTimeBox
-                x = CType(Me.Parent, DateTimeBox)
-                x.AMPM.Text = IIf(x.AMPM.Text = "AM", "PM", "AM")
+                x = TryCast(Me.Parent, DateTimeBox)
+                If x IsNot Nothing Then x.AMPM.Text = IIf(x.AMPM.Text = "AM", "PM", "AM")
                 e.Handled = True
                 Exit Sub
             End If
@@ -673,10 +681,10 @@ Public Class DateTimeTextBox
                                         Me.Text = fooFmt.Text.Insert(8, "")
                                         daysPassed.Text += 1
                                     End If
-                                    ' No year is passed, so February is checked against the
-                                    ' current year. On failure, the typed digit stays and only the
+                                    ' The typed year is passed, so February is checked against
+                                    ' that year. On failure, the typed digit stays and only the
                                     ' tooltip shows.
-                                    If Not ValidMonthDay(CInt(Microsoft.VisualBasic.Replace(Me.Text.Substring(5, 2), Me.DelimiterChar, "")), CInt(buferStr)) Then
+                                    If Not ValidMonthDay(CInt(Microsoft.VisualBasic.Replace(Me.Text.Substring(5, 2), Me.DelimiterChar, "")), CInt(buferStr), CInt(Me.Text.Substring(0, 4))) Then
                                         ErrorMessage(IIf(Me.ErrMessageRightDay = "", "Make sure this month has that day", Me.ErrMessageRightDay))
                                     Else
                                         If days.Text = "2" Then daysPassed.Text += 1
@@ -951,7 +959,7 @@ Public Class DateTimeTextBox
                             yr = dat.Year
                         Else
                             ' Two-digit years above 29 become 19yy, and the rest become 20yy.
-                            yr = IIf(yr > 29, "19", "20") + CStr(yr)
+                            yr = IIf(yr > 29, 1900, 2000) + yr
                         End If
                     End If
                     ' Leap year means divisible by 4 and either not by 100 or by 400. 2000 gives
