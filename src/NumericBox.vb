@@ -37,7 +37,7 @@ Public Class NumericBox
         Try
             ' The editor must sit directly in a DataGrid; any other parent makes the cast
             ' throw, the catch swallows it and no move is recorded.
-            If (box.forNavigation = True) Then
+            If (box.forNavigation = True AndAlso m.Msg = &H101) Then
                 Select Case m.WParam.ToInt32()
                     Case Keys.Enter
                         Dim dgrevent As DataGrid = CType(Parent, DataGrid)
@@ -69,9 +69,7 @@ Public Class NumericBox
                                 _ars = "END"
                             End If
                         Else
-                            If (box.SelectionStart = 0) Then
-                                firstForKeyboardNav = True
-                            End If
+                            firstForKeyboardNav = True
                         End If
                     Case Keys.Home
                         If (firstForKeyboardNav = True) Then
