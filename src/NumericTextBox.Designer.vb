@@ -19,7 +19,8 @@ Private ErrorMessage As ToolTip
 Private components As System.ComponentModel.Container = Nothing
 
 Private Sub InitializeComponent()
-    ErrorMessage = New System.Windows.Forms.ToolTip()
+    components = New System.ComponentModel.Container()
+    ErrorMessage = New System.Windows.Forms.ToolTip(components)
 
     Me.ResumeLayout()
 
