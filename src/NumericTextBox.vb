@@ -28,6 +28,7 @@ End Sub
 ''' </summary>
 Protected Overrides Sub OnGotFocus(ByVal e As System.EventArgs)
     LastText = Text
+    MyBase.OnGotFocus(e)
 End Sub
 ''' <summary>
 ''' Rules run in order: minimum, maximum, decimal places, non-zero. Only the first failing rule
@@ -66,6 +67,8 @@ Protected Overrides Sub OnLostFocus(ByVal e As System.EventArgs)
             End If
         End If
     Catch ex As Exception
+    Finally
+        MyBase.OnLostFocus(e)
     End Try
 End Sub
 
@@ -74,6 +77,7 @@ End Sub
 ''' </summary>
 Protected Overrides Sub OnKeyUp(ByVal e As System.Windows.Forms.KeyEventArgs)
     OnTextChange(Me, e)
+    MyBase.OnKeyUp(e)
 End Sub
 
 Private Sub OnTextChange(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.TextChanged
@@ -236,8 +240,8 @@ End Sub
 Protected Overrides Sub OnKeyPress(ByVal e As System.Windows.Forms.KeyPressEventArgs)
     Try
         ErrorMessage.SetToolTip(Me, "")
-        ' Backspace bypasses every rule below.
-        If e.KeyChar = Chr(8) Then
+        ' Backspace and the copy, paste and cut keys bypass every rule below.
+        If e.KeyChar = Chr(8) Or e.KeyChar = Chr(3) Or e.KeyChar = Chr(22) Or e.KeyChar = Chr(24) Then
             e.Handled = False
             Exit Sub
         End If
@@ -277,7 +281,7 @@ Protected Overrides Sub OnKeyPress(ByVal e As System.Windows.Forms.KeyPressEvent
 
         If e.KeyChar <> mDelimiterChar Then
             If mDecimalLength <> 0 And PointCaretPos.Text > 0 Then
-                If StartCaretPos.Text >= mDecimalLength And Me.SelectionStart > PointCaretPos.Text Then
+                If StartCaretPos.Text >= mDecimalLength And Me.SelectionStart >= PointCaretPos.Text Then
                     e.Handled = True
                     SetErrorMessage(IIf(ErrMessageDigits = "", "Please enter " & mDecimalLength & " digits after dot only", ErrMessageDigits))
                     Exit Sub
@@ -323,6 +327,8 @@ Protected Overrides Sub OnKeyPress(ByVal e As System.Windows.Forms.KeyPressEvent
             End If
         End If
     Catch ex As Exception
+    Finally
+        MyBase.OnKeyPress(e)
     End Try
 End Sub
 
