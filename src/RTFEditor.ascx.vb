@@ -38,15 +38,15 @@ Partial Public Class ᡂ
                 Dim Endpos As Integer = rtb.SelectionStart
                 Dim StartPos As Integer = InStrRev(Microsoft.VisualBasic.Left(rtb.Text, Endpos), "<")
                 ' Endpos counts characters left of the caret while StartPos is 1-based, so at
-                ' least four characters from "<" to the caret are needed. For example, "<p>"
+                ' least three characters from "<" to the caret are needed. For example, "<>"
                 ' produces nothing.
-                If StartPos > 0 And Endpos - StartPos > 2 Then
+                If StartPos > 0 And Endpos - StartPos > 1 Then
                     Dim Spaces As Integer = InStr(Microsoft.VisualBasic.Mid(rtb.Text, StartPos, Endpos - StartPos + 1), " ")
                     If Spaces = 0 Then Spaces = InStr(Microsoft.VisualBasic.Mid(rtb.Text, StartPos, Endpos - StartPos + 1), ">")
                     If Spaces > 0 Then
-                        ' Example: for "<div>" the slice up to ">" is "div>", Replace strips the
-                        ' ">", and "</div>" plus a line feed is inserted at the caret.
-                        Dim sTag As String = "</" & Replace(Microsoft.VisualBasic.Mid(rtb.Text, StartPos + 1, Spaces - 1), ">", "") & ">" & vbLf
+                        ' Example: for "<div>" the slice before ">" is "div", and "</div>" plus a
+                        ' line feed is inserted at the caret.
+                        Dim sTag As String = "</" & Replace(Microsoft.VisualBasic.Mid(rtb.Text, StartPos + 1, Spaces - 2), ">", "") & ">" & vbLf
                         ' Assigning Text replaces the whole contents and resets the selection, so
                         ' the caret is put back at Endpos, just before the inserted tag.
                         rtb.Text = Microsoft.VisualBasic.Left(rtb.Text, Endpos) & sTag & Microsoft.VisualBasic.Mid(rtb.Text, Endpos + 1)
@@ -373,7 +373,7 @@ Partial Public Class ᡂ
             ' And evaluates both sides, so a Nothing SelectedNode throws on .Tag and the Catch
             ' turns the click into a no-op. The top node and nodes tagged "!TopStrings!" are never
             ' cut. The node is copied before it is deleted.
-            If ᤇᙂ.DBtrVw.SelectedNode IsNot ᤇᙂ.DBtrVw.TopNode And InStr(ᤇᙂ.DBtrVw.SelectedNode.Tag, "!TopStrings!") = 0 Then
+            If ᤇᙂ.DBtrVw.SelectedNode IsNot ᤇᙂ.DBtrVw.Nodes(0) And InStr(ᤇᙂ.DBtrVw.SelectedNode.Tag, "!TopStrings!") = 0 Then
                 ᤇᙂ.CopyXMLNode(ᤇᙂ.DBtrVw.SelectedNode)
                 ᤇᙂ.DeleteXMLNode(ᤇᙂ.DBtrVw.SelectedNode)
                 ᤘ.Image = ឤᙃ.StringImage(ឤᙃ.gifCut)
