@@ -40,6 +40,7 @@ Public Class TextEdit
 
     Protected Overrides Function ProcessKeyMessage(ByRef m As Message) As Boolean
         Me.PreProcessKey = m.WParam.ToInt32
+        Return MyBase.ProcessKeyMessage(m)
     End Function
 
 End Class
