@@ -38,7 +38,7 @@ Public Class XmlSchemaObjectAsString
                 ' follows.
                 FirstStringLength = InStr(Mid(Rch.Text, I), vbLf)
                 Length = Rch.Text.Length - Start + 1
-                S = Mid(Rch.Text, Start)
+                S = Mid(Rch.Text, Math.Max(Start, 1))
                 J = InStr(S, ">")
                 K = InStr(S, " ")
                 ' The tag name ends at the first ">" or space, whichever comes first. If neither
@@ -46,7 +46,7 @@ Public Class XmlSchemaObjectAsString
                 I = IIf(J < K And J > 0, J, K)
                 TagName = Trim(Replace(Replace(Mid(S, 1, I - 1), "<", ""), vbLf, ""))
                 TagType = IIf(InStrRev(Mid(S, 1, FirstStringLength + 1), " />") = 0, 1, 2)
-            ElseIf obj.LineNumber < Rch.Lines.Length Then
+            ElseIf obj.LineNumber <= Rch.Lines.Length Then
                 S = Replace(Replace(Rch.Text, vbCrLf, vbLf), vbCr, vbLf)
                 ' Skips LineNumber − 1 lines, leaving L1 as the offset of the object's line.
                 ' Example: with LineNumber 3 and first lines of 10 and 15 characters plus line
@@ -88,6 +88,7 @@ Adjust:
                     K = InStr(Mid(Rch.Text, Start + Length), "</" & TagName & ">")
                     If K = 0 Then Exit Sub
                     J1 = InStr(Mid(Rch.Text, Start + Length + K), vbLf)
+                    If J1 = 0 Then J1 = Len(Mid(Rch.Text, Start + Length + K)) + 1
                     Length = Length + (J1 + K - 1)
                     NoSchema = False
                     S2 = Mid(Rch.Text, 1, Start - 1) & Mid(Rch.Text, Start + Length)
@@ -118,6 +119,10 @@ Adjust:
                     Finally
                         si.Close()
                         si.Dispose()
+                        Try
+                            Kill(AppPh & AppFname)
+                        Catch ex2 As Exception
+                        End Try
                     End Try
 
                     If NoSchema Then GoTo Adjust
@@ -154,7 +159,7 @@ Adjust:
     End Function
     Public Function Copy() As String
         If Length > 0 Then
-            Copy = Mid(Rch.Text, Start, Length)
+            Copy = Mid(Rch.Text, Math.Max(Start, 1), Length)
         Else
             Copy = ""
         End If
@@ -169,7 +174,7 @@ Adjust:
                 Else
                     ' The opening line's " />" becomes ">", followed by the pasted text, a line
                     ' feed and a new closing tag. Returns False if the opening line has no " />".
-                    I = InStrRev(Mid(Rch.Text, Start, FirstStringLength), " />")
+                    I = InStrRev(Mid(Rch.Text, Math.Max(Start, 1), FirstStringLength), " />")
                     If I = 0 Then Return False
                     Rch.Text = Mid(Rch.Text, 1, Start + I - 1) & ">" & PasteStr & vbLf & "</" & TagName & ">" & _
                                 Mid(Rch.Text, Start + FirstStringLength)
