@@ -46,9 +46,8 @@ Partial Public Class ᡂ
                 ' would share a file.
                 tempFile = ᙂ.kh & "Temp" & Replace(Replace(Now.TimeOfDay.ToString, ":", ""), ".", "") & ".xsd"
                 Try
-                    ' Binary mode writes from the start of the file without shortening it, so an
-                    ' older, longer file of the same name would leave trailing bytes; failure to
-                    ' delete is ignored.
+                    ' Any older file of the same name is removed first; failure to delete is
+                    ' ignored.
                     Kill(tempFile)
                 Catch ex As Exception
                 End Try
@@ -58,10 +57,7 @@ Partial Public Class ᡂ
                     ' in is kept as typed.
                     Dim schemaText As String = Replace(Mid(ᣡᙂ.Text, 1, IIf(Len(ᣡᙂ.Text) > 200, 200, Len(ᣡᙂ.Text))), " encoding=""utf-16""", " encoding=""utf-8""") _
                                     + IIf(Len(ᣡᙂ.Text) > 200, Mid(ᣡᙂ.Text, 201), "")
-                    Dim streamNum As Integer = FreeFile()
-                    FileOpen(streamNum, tempFile, OpenMode.Binary)
-                    FilePut(streamNum, schemaText)
-                    FileClose(streamNum)
+                    File.WriteAllText(tempFile, schemaText, System.Text.Encoding.UTF8)
                     reader = New StreamReader(tempFile, System.Text.Encoding.UTF8)
                     'Read validate and compile the schema
                     Dim handler As New System.Xml.Schema.ValidationEventHandler(AddressOf ᢗᙂ)
@@ -94,7 +90,7 @@ Partial Public Class ᡂ
                     Return False
                 End Try
             Catch ex As Exception
-                reader.Close()
+                If reader IsNot Nothing Then reader.Close()
                 ᡊ(ex.Message)
                 Return False
             Finally
@@ -177,10 +173,10 @@ Partial Public Class ᡂ
             .SelectionLength = 1
             ពᙃ = True
             ' ពᙃ is set around the recolouring so adp records no undo step for it; រᙃ then
-            ' remembers the spot so the next edit clears the red.
+            ' remembers the spot, counted from 1, so the next edit clears the red.
             .SelectionBackColor = Color.Red
             ពᙃ = False
-            រᙃ = .SelectionStart
+            រᙃ = .SelectionStart + 1
             .Focus()
         End With
     End Sub
@@ -510,6 +506,7 @@ Partial Public Class ᡂ
             ᣡᙂ.SaveFile(file, RichTextBoxStreamType.PlainText)
             ᙂ.jz = False
         Catch ex As System.Exception
+            MessageBox.Show(ex.Message, "Save", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 End Class
