@@ -16,8 +16,8 @@ Partial Class ᡂ
             .BeginUpdate()
 
             .Items.Add("<!-- comments -->")
-            ' VB string literals have no escape sequences, so "\n" is inserted as two characters,
-            ' a backslash and an n, not as a line break.
+            ' VB string literals have no escape sequences, so the list shows "\n", and
+            ' InsertSelectedMarkup turns it into a line feed.
             .Items.Add("<![CDATA[\nany characters (including markup)\n]]>")
             .Items.Add("<![IGNORE[\nmarkup declarations\n]]>")
             .Items.Add("<![INCLUDE[\nmarkup declarations\n]]>")
@@ -442,6 +442,7 @@ Partial Class ᡂ
 
 
     Private Sub InsertSelectedMarkup()
+        If ᙒᙂ.SelectedItem Is Nothing Then Exit Sub
         ' i is the caret index before the text is replaced.
         Dim i As Integer
         With ᣡᙂ
@@ -449,12 +450,12 @@ Partial Class ᡂ
             ' Tag holds the prefix set by ShowAutoComplete, and its length is how many characters
             ' before the caret get replaced. An empty prefix means a plain insert at the caret.
             If ᙒᙂ.Tag = "" Then
-                .Text = Mid(.Text, 1, i) & ᙒᙂ.SelectedItem.ToString & Mid(.Text, i + 1)
+                .Text = Mid(.Text, 1, i) & Replace(ᙒᙂ.SelectedItem.ToString, "\n", vbLf) & Mid(.Text, i + 1)
             Else
                 ' With text "ab" & vbLf & "<di", caret 6 and prefix "<di" (length 3), the text is
                 ' rebuilt as Mid(text, 1, 3) & "<div></div>" & Mid(text, 7), giving "ab" & vbLf &
                 ' "<div></div>".
-                .Text = Mid(.Text, 1, i - Len(ᙒᙂ.Tag)) & ᙒᙂ.SelectedItem.ToString & Mid(.Text, i + 1)
+                .Text = Mid(.Text, 1, i - Len(ᙒᙂ.Tag)) & Replace(ᙒᙂ.SelectedItem.ToString, "\n", vbLf) & Mid(.Text, i + 1)
             End If
             .Refresh()
             ' Assigning .Text moves the caret, so it is put back at the old index i. After a
