@@ -122,10 +122,10 @@ Public Class frmDG
                             For Each col In Tbl.Columns
                                 ColAdded = True
                                 strCol = col.ColumnName
-                                ' VB's And evaluates both operands, so ChildFields needs at least
-                                ' one element whenever allDictionaryColumns is nonzero. Otherwise
+                                ' AndAlso reads ChildFields only when allDictionaryColumns is 2,
+                                ' and then ChildFields needs at least one element. Otherwise
                                 ' the exception ends the whole load silently.
-                                If allDictionaryColumns = 2 And ChildFields(0) <> "" Then
+                                If allDictionaryColumns = 2 AndAlso ChildFields(0) <> "" Then
                                     For x As Integer = 0 To ChildFields.Length - 1
                                         ' The exclusion list ends at the first empty entry.
                                         If ChildFields(x) = "" Then
@@ -411,16 +411,24 @@ Public Class frmDG
     End Sub
 
     Private Sub btnOK_mouseenter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOk.MouseEnter
+        Dim oldImage As Image = btnOk.Image
         btnOk.Image = StringImage(OKGoImageString)
+        If Not oldImage Is Nothing Then oldImage.Dispose()
     End Sub
     Private Sub btnOK_mouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOk.MouseLeave
+        Dim oldImage As Image = btnOk.Image
         btnOk.Image = StringImage(OKImageString)
+        If Not oldImage Is Nothing Then oldImage.Dispose()
     End Sub
     Private Sub btnCancel_mouseenter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.MouseEnter
+        Dim oldImage As Image = btnCancel.Image
         btnCancel.Image = StringImage(CancelGoImageString)
+        If Not oldImage Is Nothing Then oldImage.Dispose()
     End Sub
     Private Sub btnCancel_mouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.MouseLeave
+        Dim oldImage As Image = btnCancel.Image
         btnCancel.Image = StringImage(CancelImageString)
+        If Not oldImage Is Nothing Then oldImage.Dispose()
     End Sub
 
     ''' <summary>
