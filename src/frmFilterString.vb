@@ -20,8 +20,10 @@ Public Class frmFilterString
 			' Format is # op^|^'value'. Mid starts at 3 to skip the # prefix; e.g. in #
 			' contains^|^'abc', ^|^ is at 11, so Mid(x, 3, 8) gives contains.
 			Me.ComboBox1.Text = Mid(Xpresn, 3, InStr(Xpresn, "^|^") - 3)
-			' Strips every quote, including any the user typed inside the value.
-			Me.TextBox1.Text = Replace(Mid(Xpresn, InStr(Xpresn, "^|^") + 3), "'", "")
+			' Strips only the quotes that wrap the value.
+			Dim v As String = Mid(Xpresn, InStr(Xpresn, "^|^") + 3)
+			If v.Length >= 2 AndAlso v.StartsWith("'") AndAlso v.EndsWith("'") Then v = v.Substring(1, v.Length - 2)
+			Me.TextBox1.Text = v
 		End If
 	End Sub
 
