@@ -160,12 +160,12 @@ Public Class frmFind
             Dim blnPresent As Boolean = False, PrevRec As Integer, i As Integer
 
             If vi_str <> String.Empty Then
-                blnPresent = InStr(nv.RecFind, vi_str & " ^" & Chr(28)) > 0
+                blnPresent = InStr(" ^" & Chr(28) & nv.RecFind, " ^" & Chr(28) & vi_str & " ^" & Chr(28)) > 0
 
                 If blnPresent = False Then
                     nv.RecFind = vi_str & " ^" & Chr(28) & nv.RecFind
 
-                    PrevRec = 1
+                    PrevRec = -2
                     For i = 1 To 15
                         PrevRec = InStr(PrevRec + 3, nv.RecFind, " ^" & Chr(28))
                         If PrevRec = 0 Or i > 15 Then Exit For
@@ -204,12 +204,12 @@ Public Class frmFind
         Try
             Dim blnPresent As Boolean = False, PrevRec As Integer, i As Integer
             If vi_str <> String.Empty Then
-                blnPresent = InStr(nv.RecRepl, vi_str & " ^" & Chr(28)) > 0
+                blnPresent = InStr(" ^" & Chr(28) & nv.RecRepl, " ^" & Chr(28) & vi_str & " ^" & Chr(28)) > 0
 
                 If blnPresent = False Then
                     nv.RecRepl = vi_str & " ^" & Chr(28) & nv.RecRepl
 
-                    PrevRec = 1
+                    PrevRec = -2
                     For i = 1 To 15
                         PrevRec = InStr(PrevRec + 3, nv.RecRepl, " ^" & Chr(28))
                         If PrevRec = 0 Or i > 15 Then Exit For
