@@ -41,7 +41,7 @@ Partial Public Class frmMain
                 End If
             Next
             If (reqKey) Then
-                R.CreateSubKey("SOFTWARE")                        'create subkey
+                R.CreateSubKey("SOFTWARE").Close()                'create subkey
             End If
 
             ' Reopened with writable True because CreateSubKey below writes under SOFTWARE. If
@@ -57,7 +57,7 @@ Partial Public Class frmMain
                 End If
             Next
             If (reqKey) Then
-                R.CreateSubKey("DrareRen")
+                R.CreateSubKey("DrareRen").Close()
             End If
             ' Opened writable so that PDFConverter can be created under it.
             rDrareRen = R.OpenSubKey("DrareRen", True)
@@ -71,7 +71,7 @@ Partial Public Class frmMain
                 End If
             Next
             If (reqKey) Then
-                rDrareRen.CreateSubKey("PDFConverter")          'create subkey
+                rDrareRen.CreateSubKey("PDFConverter").Close()  'create subkey
             End If
             ' A writable handle is needed here because SetValue throws UnauthorizedAccessException
             ' on a key opened read-only.
@@ -79,6 +79,7 @@ Partial Public Class frmMain
             ' ExecutablePath is the full path including the file name, not just the folder. It is
             ' rewritten on every start.
             rPDFConverter.SetValue("rootDir", Application.ExecutablePath)
+            rPDFConverter.Close() : rDrareRen.Close() : R.Close()
         Catch ex As Exception
             ' Windows Vista (NT 6) and later refuse these writes to a user without administrator rights.
             If Environment.OSVersion.Platform = PlatformID.Win32NT And Environment.OSVersion.Version.Major >= 6 Then
