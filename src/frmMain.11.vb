@@ -164,9 +164,15 @@ Partial Public Class frmMain
             ' OpenSubKey returns Nothing for a missing key, so the next call throws. The Catch
             ' below then shows the install message.
             sw = hklm.OpenSubKey("SOFTWARE")
-            rs = sw.OpenSubKey("DrareRen")
-            xfa = rs.OpenSubKey("XMLFoxAdvance")
-            sPath = CType(xfa.GetValue("rootDir"), String)
+            Using sw
+                rs = sw.OpenSubKey("DrareRen")
+                Using rs
+                    xfa = rs.OpenSubKey("XMLFoxAdvance")
+                    Using xfa
+                        sPath = CType(xfa.GetValue("rootDir"), String)
+                    End Using
+                End Using
+            End Using
 
         Catch exXMLFoxPath As Exception
 
