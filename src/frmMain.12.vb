@@ -75,30 +75,34 @@ Partial Public Class frmMain
                     ' Create a data adapter and command object for our query.
                     Dim da As New OleDbDataAdapter
                     Dim cmd As OleDbCommand
-                    With da
-                        ' This mapping names the filled table "ScnrSets" so it can be looked up by
-                        ' that name below.
-                        .TableMappings.Add("Table", "ScnrSets")
-                        Dim strQuery As String
-                        ' OleDb binds ? placeholders by position, not by name, so the parameters
-                        ' must be added in this order.
-                        strQuery = "Select * from ScnrSets where fileName=? and tableName=? order by ColIdx"
+                    Try
+                        With da
+                            ' This mapping names the filled table "ScnrSets" so it can be looked up by
+                            ' that name below.
+                            .TableMappings.Add("Table", "ScnrSets")
+                            Dim strQuery As String
+                            ' OleDb binds ? placeholders by position, not by name, so the parameters
+                            ' must be added in this order.
+                            strQuery = "Select * from ScnrSets where fileName=? and tableName=? order by ColIdx"
 
-                        cmd = New OleDbCommand(strQuery, sqlCon)
-                        cmd.CommandType = CommandType.Text
-                        cmd.Parameters.AddWithValue("@fileName", If(_selectedFileToApply, ""))
-                        ' Single quotes become double quotes before the lookup, so stored
-                        ' tableName keys must use the same substitution.
-                        cmd.Parameters.AddWithValue("@tableName", If(Replace(_selectedTableName, "'", Chr(34)), ""))
-                        .SelectCommand = cmd
+                            cmd = New OleDbCommand(strQuery, sqlCon)
+                            cmd.CommandType = CommandType.Text
+                            cmd.Parameters.AddWithValue("@fileName", If(_selectedFileToApply, ""))
+                            ' Single quotes become double quotes before the lookup, so stored
+                            ' tableName keys must use the same substitution.
+                            cmd.Parameters.AddWithValue("@tableName", If(Replace(_selectedTableName, "'", Chr(34)), ""))
+                            .SelectCommand = cmd
 
-                        ' Fill the DataSet.
-                        .Fill(ds)
+                            ' Fill the DataSet.
+                            .Fill(ds)
 
-                        ' Clean up objects
-                        .Dispose()
-                    End With
-                    cmd.Cancel()
+                            ' Clean up objects
+                            .Dispose()
+                        End With
+                        cmd.Cancel()
+                    Finally
+                        sqlCon.Close()
+                    End Try
 
                     Dim dt As DataTable = ds.Tables("ScnrSets")
                     Dim dr As DataRow
@@ -313,12 +317,12 @@ Partial Public Class frmMain
                         xsltTag += "<xsl:value-of select=""$Str-1""/>"
                         xsltTag += "<xsl:value-of select=""substring-before($String, $MnemCode)""/>"
                         xsltTag += "<xsl:choose>"
-                        ' The loop matches codes 0001 to 0243. A code containing 4-digit i1 is
-                        ' written as character i1+12; for example, '0020' gives &#32;. The test is
+                        ' The loop matches hex codes 0001 to 00F3. A code containing i1 as 4 hex
+                        ' digits is written as character i1; for example, '0020' gives &#32;. The test is
                         ' contains, not equality, and the first matching when wins.
                         For i1 As Integer = 1 To 243
-                            xsltTag += "<xsl:when test=""contains($MnemCode, '" + CStr(i1).PadLeft(4, Char.Parse("0")) + "')"">"
-                            xsltTag += "&#" & Trim(CStr(i1 + 12)) & ";"
+                            xsltTag += "<xsl:when test=""contains($MnemCode, '" + Hex(i1).PadLeft(4, Char.Parse("0")) + "')"">"
+                            xsltTag += "&#" & Trim(CStr(i1)) & ";"
                             xsltTag += "</xsl:when>"
                         Next
                         xsltTag += "</xsl:choose>"
