@@ -173,10 +173,11 @@ NEXT_CONVERSION:
                 Xls_cmd = New OleDb.OleDbCommand("SELECT * FROM [" & sheet_name & "]", Xls_Dat_Conn)
                 xlsreader = Xls_cmd.ExecuteReader
                 Dim tableSchemaTable As DataTable = xlsreader.GetSchemaTable()
-                ' The column count is capped at 254 so column indexes stay inside Xls_Fld_Types.
-                Xls_Col_Names(sht_Indx + 1, 3) = IIf(tableSchemaTable.Rows.Count > 254, 254, tableSchemaTable.Rows.Count)
+                ' The column count is capped at 255 so column indexes stay inside Xls_Fld_Types.
+                Xls_Col_Names(sht_Indx + 1, 3) = IIf(tableSchemaTable.Rows.Count > 255, 255, tableSchemaTable.Rows.Count)
                 f1 = 0
                 For Each drSchemRow In tableSchemaTable.Rows
+                    If f1 > 254 Then Exit For
                     For Each dcTable In tableSchemaTable.Columns
                         If dcTable.ColumnName = "DataType" Then
                             ' Mid from position 8 drops the "System." prefix of the type name, so
@@ -208,7 +209,7 @@ NEXT_CONVERSION:
 
             Xls_Data_Adapter.Dispose()
             Xls_cmd.Cancel()
-            xlsreader.Close()
+            If xlsreader IsNot Nothing Then xlsreader.Close()
             Xls_Dat_Conn.Close()
             Return False
         End Try
@@ -413,8 +414,9 @@ NEXT_CONVERSION:
                 End If
 
                 'create mbd table
-                GetTables = "Create table " & Xls_Col_Names(sht_Indx, 1) & " ("
+                GetTables = "Create table [" & Xls_Col_Names(sht_Indx, 1) & "] ("
                 For f1 = 0 To Xls_Col_Names(sht_Indx, 3) - 1
+                    If Xls_Fld_Names(f1) = "" Then Xls_Fld_Names(f1) = "F" & (f1 + 1)
                     Fld_Nm = Xls_Fld_Names(f1)
                     ' A column with no data still gets a length of at least 1.
                     Xls_Lenghts(f1) = IIf(CInt(Xls_Lenghts(f1)) = 0, "1", Xls_Lenghts(f1))
@@ -457,7 +459,7 @@ NEXT_CONVERSION:
                     Try
                         bFieldNamesChanged = True
                         'try to create a table with "_fielD_" string at the end of the field name
-                        GetTables = "Create table " & Xls_Col_Names(sht_Indx, 1) & " ("
+                        GetTables = "Create table [" & Xls_Col_Names(sht_Indx, 1) & "] ("
                         For f1 = 0 To Xls_Col_Names(sht_Indx, 3) - 1
                             ' Names of 57 characters or more get no suffix, so a suffixed name is
                             ' at most 56 + 7 = 63 characters, within Jet's 64-character limit.
@@ -524,7 +526,7 @@ NEXT_CONVERSION:
                         'copy it to mbd
                         'Insert into Table Values(Nov, 4)
 
-                        GetTables = "Insert into " & Xls_Col_Names(sht_Indx, 1) & " values ("
+                        GetTables = "Insert into [" & Xls_Col_Names(sht_Indx, 1) & "] values ("
                         'one placeholder for each stored cell value of the row
                         Dim Row_Vals As List(Of Object) = Xls_Vals(f1)
                         Dim Row_Cnt As Integer = 0

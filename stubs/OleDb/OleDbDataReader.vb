@@ -210,7 +210,8 @@ Namespace Global.System.Data.OleDb
             If Not connection.Sheets.TryGetValue(query.Groups(1).Value, sheet) Then
                 Throw New OleDbException("The Microsoft Jet database engine could not find the object '" & query.Groups(1).Value & "$'.", Nothing)
             End If
-            Dim width As Integer = sheet.Select(Function(r) r.Length).DefaultIfEmpty(0).Max()
+            ' Jet gives an empty sheet one column, F1.
+            Dim width As Integer = Math.Max(1, sheet.Select(Function(r) r.Length).DefaultIfEmpty(0).Max())
             Dim firstRow As Integer = 1, lastRow As Integer = sheet.Count, firstColumn As Integer = 1, lastColumn As Integer = width
             If query.Groups(2).Success Then
                 firstColumn = ColumnNumber(query.Groups(2).Value) : firstRow = CInt(query.Groups(3).Value)
