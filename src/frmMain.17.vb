@@ -238,6 +238,9 @@ Partial Public Class frmMain
                                 End If
                                 Exit While
                             End If
+                        Else
+                            ifRet = 0
+                            Exit While
                         End If
 
                         ' Names containing "Print_" are dropped, and the count is lowered to
