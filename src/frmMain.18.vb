@@ -72,8 +72,7 @@ Partial Public Class frmMain
             Exit Function
         End Try
 
-        ' xx keeps this file length until the plain-text insert loop, which uses it as its end
-        ' bound. Do not reuse xx in between.
+        ' xx holds the file length for the empty-file check below.
         xx = FileLen(exportfile)
         If xx = 0 Then
             MessageBox.Show(strFileName & " file is empty!", "Error",
@@ -351,8 +350,6 @@ Partial Public Class frmMain
                                             ArrFldTy(iCol) = "Text"
                                         End Try
                                     End If
-                                ElseIf ArrFldTy(iCol) = "" Then
-                                    ArrFldTy(iCol) = "Text"
                                 End If
 
                                 ' ArrLen starts as Nothing, which CInt reads as 0. Lengths are
@@ -373,7 +370,7 @@ Partial Public Class frmMain
                     ArrLen(iCol) = IIf(CInt(ArrLen(iCol)) = 0, "1", ArrLen(iCol))
                     If ArrFldTy(iCol) = "Long" Then
                         since = "Double"
-                    ElseIf ArrFldTy(iCol) = "Text" Then
+                    ElseIf ArrFldTy(iCol) = "Text" Or ArrFldTy(iCol) = "" Then
                         since = "Text(" & Trim(ArrLen(iCol)) & ")"
                     Else
                         since = ArrFldTy(iCol)
@@ -396,21 +393,25 @@ Partial Public Class frmMain
                     bTableExists = True
                     sName = sName & "_"
                     CreateSql = "Create table " & sName & " ("
-                    For iCol = 0 To lCnt - 1
-                        iType = ArrFldName(iCol)
-                        iType = iType & IIf(ArrFldName(iCol).ToString.Length < 57, "_fielD_", "")
-                        ArrLen(iCol) = IIf(CInt(ArrLen(iCol)) = 0, "1", ArrLen(iCol))
-                        If ArrFldTy(iCol) = "Long" Then
-                            since = "Double"
-                        ElseIf ArrFldTy(iCol) = "Text" Then
-                            since = "Text(" & Trim(ArrLen(iCol)) & ")"
-                        Else
-                            since = ArrFldTy(iCol)
-                        End If
-                        If CInt(ArrLen(iCol)) > 255 Then since = "Memo"
-                        CreateSql = CreateSql & iType & " " & since & _
-                                    IIf(iCol = lCnt - 1, ")", ", ")
-                    Next
+                    If Not _Delimited And Not ODBC Then
+                        CreateSql = CreateSql & sName & " Text(255))"
+                    Else
+                        For iCol = 0 To lCnt - 1
+                            iType = ArrFldName(iCol)
+                            iType = iType & IIf(ArrFldName(iCol).ToString.Length < 57, "_fielD_", "")
+                            ArrLen(iCol) = IIf(CInt(ArrLen(iCol)) = 0, "1", ArrLen(iCol))
+                            If ArrFldTy(iCol) = "Long" Then
+                                since = "Double"
+                            ElseIf ArrFldTy(iCol) = "Text" Or ArrFldTy(iCol) = "" Then
+                                since = "Text(" & Trim(ArrLen(iCol)) & ")"
+                            Else
+                                since = ArrFldTy(iCol)
+                            End If
+                            If CInt(ArrLen(iCol)) > 255 Then since = "Memo"
+                            CreateSql = CreateSql & iType & " " & since & _
+                                        IIf(iCol = lCnt - 1, ")", ", ")
+                        Next
+                    End If
 
                     Dim dbCmd As OleDbCommand = New OleDbCommand(CreateSql, dbConn)
                     dbCmd.ExecuteNonQuery()
@@ -433,8 +434,8 @@ Partial Public Class frmMain
                 Do While (True)
                     lNext = InStr(Mid(TextLine, lPos), vbLf)
                     If lNext = 0 Then Exit Do
-                    ' Stops once the position passes the original file length held in xx.
-                    If lPos + 1 > xx Then Exit Do '=========reaches the end of file! ===========
+                    ' Stops once the position passes the buffer length.
+                    If lPos + 1 > Len(TextLine) Then Exit Do '=========reaches the end of file! ===========
                     x = Replace(Mid(TextLine, lPos, lNext - 1), vbLf, "")
                     LenX = Len(x)
                     If LenX <= _LineWidth Then
@@ -459,7 +460,7 @@ Partial Public Class frmMain
                         LenAdd = 1
                         LenDsp = _LineWidth
                         Do While (True)
-                            If LenAdd - LenDsp > LenX Then Exit Do
+                            If LenAdd > LenX Then Exit Do
                             LenDsp = _LineWidth
                             If Not (Strings.Right(Mid(x, LenAdd, LenDsp), 1) = " " Or Mid(x, LenAdd + LenDsp, 1) = " ") _
                                 Then

@@ -171,8 +171,8 @@ Public Class OpenDataFileTests
     Public Sub TextFileLinesAreWrappedAtTheLineWidthAndCsvIsSplitUnderItsHeader()
         Dim form = NewMain()
         Assert.Equal("", OpenFile(form, NewFile("notes.txt", "short line" & vbCrLf & "a line longer than twenty characters" & vbCrLf & "last" & vbCrLf)))
-        ' The long line is wrapped into two rows at a space, with an empty row after them.
-        Assert.Equal("Columns = 1, Rows = 5: notes", Table(form, "notes"))
+        ' The long line is wrapped into two rows at a space.
+        Assert.Equal("Columns = 1, Rows = 4: notes", Table(form, "notes"))
 
         form = NewMain(delimited:=True)
         Assert.Equal("", OpenFile(form, NewFile("people.csv", "Name,Age,Born" & vbCrLf & "Ann,31,1/2/1990" & vbCrLf & "Bob,42,3/4/1980" & vbCrLf)))
