@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Security
 Imports System.Xml
 Imports System.Data.OleDb
 
@@ -45,6 +46,9 @@ Partial Public Class frmMain
             i = 1
         End If
 
+        Dim cnData As OleDbConnection = Nothing
+        Dim dr As OleDbDataReader = Nothing
+
         Try
 
             Me.prgrBar.Visible = True
@@ -67,9 +71,8 @@ Partial Public Class frmMain
                 End If
 
                 sQuery = "SELECT * FROM " & IIf(FileIni.Provider <> 5 And FileIni.Provider <> 7, "[", "") & strTableName & IIf(FileIni.Provider <> 5 And FileIni.Provider <> 7, "]", "")
-                Dim cnData As New OleDbConnection(FileIni.strConn)
+                cnData = New OleDbConnection(FileIni.strConn)
                 Dim cmd As New OleDbCommand(sQuery, cnData)
-                Dim dr As OleDbDataReader
 
                 cnData.Open()
                 dr = cmd.ExecuteReader()
@@ -196,6 +199,8 @@ Partial Public Class frmMain
             ShowScript("DTD module", strDtd)
 
         Catch ex As Exception
+            If dr IsNot Nothing Then dr.Close()
+            If cnData IsNot Nothing Then cnData.Close()
             Me.prgrBar.Visible = False
             Me.lblPrg.Visible = False
 
@@ -282,6 +287,10 @@ Partial Public Class frmMain
             i = 1
         End If
 
+        Dim ac As OleDbConnection = Nothing
+        Dim cnData As OleDbConnection = Nothing
+        Dim dr As OleDbDataReader = Nothing
+
         Try
 
             If booProg = True Then
@@ -297,7 +306,7 @@ Partial Public Class frmMain
             ' SchePath is joined directly to the file name, so it must end with a path separator.
             llVfp = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strPgPath & "TableSet.mdb"
 
-            Dim ac As New OleDbConnection(llVfp)
+            ac = New OleDbConnection(llVfp)
             Dim sSQL As String
             sSQL = "Select * from Sets"
 
@@ -406,11 +415,10 @@ Partial Public Class frmMain
                 ' Only providers 5 and 7 get the table name without square brackets. Every other
                 ' provider gets it bracketed, so names with spaces or symbols still parse.
                 sQuery = "SELECT * FROM " & IIf(FileIni.Provider <> 5 And FileIni.Provider <> 7, "[", "") & strTableName & IIf(FileIni.Provider <> 5 And FileIni.Provider <> 7, "]", "")
-                Dim cnData As New OleDbConnection(FileIni.strConn)
+                cnData = New OleDbConnection(FileIni.strConn)
                 Dim booHas As Boolean = True
 
                 Dim cmd As New OleDbCommand(sQuery, cnData)
-                Dim dr As OleDbDataReader
 
                 cnData.Open()
                 dr = cmd.ExecuteReader()
@@ -482,7 +490,7 @@ Partial Public Class frmMain
                             cmd1.Cancel()
                         Catch ex As Exception
 
-                            Exit Sub
+                            Throw
                         End Try
                     Else
                         Try
@@ -539,7 +547,7 @@ Partial Public Class frmMain
                             Next
                         Catch ex As Exception
 
-                            Exit Sub
+                            Throw
                         End Try
                     End If
 
@@ -589,7 +597,7 @@ Partial Public Class frmMain
 
 
                     Catch ex As Exception
-                        Exit Sub
+                        Throw
                     End Try
 
                     VulomeDataset.AcceptChanges()
@@ -606,7 +614,7 @@ Partial Public Class frmMain
                                 iXl &= "<lookup-key>" & vbNewLine
                             End If
 
-                            iXl &= vbTab & "<column name=""" & iRow("ColumnName").ToString & """ />" & vbNewLine
+                            iXl &= vbTab & "<column name=""" & SecurityElement.Escape(iRow("ColumnName").ToString) & """ />" & vbNewLine
                             booK = False
                         End If
                     Next
@@ -624,19 +632,19 @@ Partial Public Class frmMain
                         ' Rows without a column name produce no column element.
                         If Not iRow("ColumnName").ToString() = String.Empty Then
 
-                            iXl &= vbTab & "<column name=""" & iRow("ColumnName").ToString & """ type=""" & iRow("Type").ToString & """"
+                            iXl &= vbTab & "<column name=""" & SecurityElement.Escape(iRow("ColumnName").ToString) & """ type=""" & SecurityElement.Escape(iRow("Type").ToString) & """"
 
                             If Not iRow("Constant").ToString() = String.Empty Then
-                                iXl &= " constant=""" & iRow("Constant").ToString & """"
+                                iXl &= " constant=""" & SecurityElement.Escape(iRow("Constant").ToString) & """"
                             End If
 
 
                             If Not iRow("Virtual").ToString() = String.Empty Then
-                                iXl &= " virtual=""" & iRow("Virtual").ToString & """"
+                                iXl &= " virtual=""" & SecurityElement.Escape(iRow("Virtual").ToString) & """"
                             End If
 
                             If Not iRow("Translate_").ToString() = String.Empty Then
-                                iXl &= " translate=""" & iRow("Translate_").ToString & """"
+                                iXl &= " translate=""" & SecurityElement.Escape(iRow("Translate_").ToString) & """"
                             End If
 
 
@@ -645,7 +653,7 @@ Partial Public Class frmMain
                                 ' Double quotes in the stored query become single quotes. Each
                                 ' line break is followed by three tabs so continuation lines
                                 ' indent under the query.
-                                iXl = iXl & vbTab & vbTab & "<query " & Replace(Replace(iRow("Query").ToString, """", "'"), vbNewLine, vbNewLine & vbTab & vbTab & vbTab)
+                                iXl = iXl & ">" & vbNewLine & vbTab & vbTab & "<query>" & Replace(SecurityElement.Escape(Replace(iRow("Query").ToString, """", "'")), vbNewLine, vbNewLine & vbTab & vbTab & vbTab)
                                 iXl = iXl & vbNewLine & vbTab & vbTab & "</query>" & vbNewLine & vbTab & "</column>" & vbNewLine
                             Else
                                 iXl = iXl & " />" & vbNewLine
@@ -709,7 +717,7 @@ Partial Public Class frmMain
                                 sType = "decimal"
                         End Select
 
-                        iXl = iXl & vbNewLine & vbTab & "<column name=""" & sCol & """ type=""" & sType & """ />"
+                        iXl = iXl & vbNewLine & vbTab & "<column name=""" & SecurityElement.Escape(sCol) & """ type=""" & sType & """ />"
 
 
                     Next
@@ -756,6 +764,9 @@ Partial Public Class frmMain
 
         Catch ex As Exception
 
+            If dr IsNot Nothing Then dr.Close()
+            If cnData IsNot Nothing Then cnData.Close()
+            If ac IsNot Nothing Then ac.Close()
             If booProg = True Then
                 Me.prgrBar.Visible = False
                 Me.lblPrg.Visible = False
