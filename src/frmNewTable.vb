@@ -43,7 +43,7 @@ Public Class frmNewTable
     End Sub
 
     Private Sub rtxBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles rtxBox.KeyDown
-        If e.KeyCode = Keys.Return Then btnOk.PerformClick()
+        If e.KeyCode = Keys.Return AndAlso e.Control Then btnOk.PerformClick()
         If e.KeyCode = Keys.Escape Then btnCancel.PerformClick()
         If e.KeyCode = Keys.F1 Then btnHelp.PerformClick()
     End Sub
