@@ -104,6 +104,8 @@ Public Class frmScenario
                 tableSetConnection.Open()
                 dbReader = tableSetCommand2.ExecuteReader()
                 dtSchema = dbReader.GetSchemaTable()
+                dbReader.Close()
+                tableSetConnection.Close()
             Else
                 dataTReader = frmMain.ShownTable().CreateDataReader()
                 dtSchema = dataTReader.GetSchemaTable()
@@ -117,6 +119,7 @@ Public Class frmScenario
                     AddScenarioKeys(scConnCommand)
                     scConnCommand.CommandType = CommandType.Text
                     .SelectCommand = scConnCommand
+                    If dsTableSet.Tables.Contains("ScnrSets") Then dsTableSet.Tables("ScnrSets").Clear()
                     .Fill(dsTableSet)
                     .Dispose()
                     scConnCommand.Cancel()
@@ -334,6 +337,7 @@ Public Class frmScenario
             btnRefresh.PerformClick()
         Catch ex As Exception
             MessageBox.Show("Cannot open XML transformation Scenario." & vbLf & ex.Message, "PDF Converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            scConnection.Close()
             Close()
         End Try
     End Sub
