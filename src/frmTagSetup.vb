@@ -59,6 +59,7 @@ Private inpDBtag As String = "    "
             ' Loading is still False here, so this selection does not reload the lists.
             cbxSchema.SelectedIndex = OpTagsListIndex
         Catch ex As Exception
+            cbxSchema.endupdate()
         End Try
         Loading = True
         btnRefresh.PerformClick()
