@@ -159,17 +159,19 @@ Public Class frmTransXSetTbl
             MessageBox.Show("Cannot open Table Settings for TransX Schema." & vbLf _
             & EXP.Message, "PDF Converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' Any load failure closes the dialog, so nothing is written.
+            connection.Close()
             Me.Close()
         End Try
     End Sub
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
+        Dim trans As OleDbTransaction = connection.BeginTransaction()
         Try
             Dim cmdApp As OleDb.OleDbCommand
             ' Saving replaces every Sets row for this file and table pair: delete first, then
             ' insert the current grid rows.
             Dim strQuery As String = "Delete from Sets where fileName=? and tableName=?"
-            cmdApp = New OleDbCommand(strQuery, connection)
+            cmdApp = New OleDbCommand(strQuery, connection, trans)
             cmdApp.Parameters.AddWithValue("@fileName", If(strFileName, String.Empty))
             ' Quotes are replaced the same way here and in the insert, so the delete matches the
             ' rows written earlier.
@@ -177,41 +179,53 @@ Public Class frmTransXSetTbl
             cmdApp.ExecuteNonQuery()
             cmdApp.Cancel()
         Catch EXP As Exception
+            trans.Rollback()
+            MessageBox.Show("Cannot save Table Settings for TransX Schema." & vbLf _
+            & EXP.Message, "PDF Converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
         End Try
         ' This removes rows marked deleted from Rows; reading a deleted row's items in the loop
         ' would throw.
         TransXSet.Tables("TempSet").AcceptChanges()
-        For Each row As Data.DataRow In TransXSet.Tables("TempSet").Rows
-            ' OLE DB parameters are positional, so values must be added in the same order as the
-            ' placeholders: fileName, tableName, then TempSet columns in table order. With no
-            ' column list, Sets must have that same column order.
-            Dim strQuery As String = "Insert into Sets values (?,?,"
-            Dim cmdApp As OleDb.OleDbCommand
-            cmdApp = New OleDbCommand(String.Empty, connection)
-            cmdApp.Parameters.AddWithValue("@fileName", If(strFileName, String.Empty))
-            cmdApp.Parameters.AddWithValue("@tableName", If(Replace(strTableName, "'", Chr(34)), String.Empty))
-            Dim intCount As Int32 = 0
-            For Each aColumn As Data.DataColumn In TransXSet.Tables("TempSet").Columns
-                Dim strId As String = row.Item(intCount).ToString
-                If strId Is String.Empty Then
-                    ' An empty value becomes a literal Null with no parameter, so placeholders and
-                    ' parameters stay aligned.
-                    strId = "Null,"
-                ElseIf Mid(aColumn.DataType.ToString, 8) = "Double" Then
-                    strId = "?,"
-                    cmdApp.Parameters.AddWithValue("@p" & intCount, row.Item(intCount))
-                Else
-                    strId = "?,"
-                    cmdApp.Parameters.AddWithValue("@p" & intCount, row.Item(intCount).ToString)
-                End If
-                strQuery += strId
-                intCount += 1
-            Next aColumn
-            ' This drops the trailing comma, e.g. "(?,?,?,Null," becomes "(?,?,?,Null)".
-            strQuery = Mid(strQuery, 1, Len(strQuery) - 1) & ")"
-            cmdApp.CommandText = strQuery
-            cmdApp.ExecuteNonQuery()
-        Next row
+        Try
+            For Each row As Data.DataRow In TransXSet.Tables("TempSet").Rows
+                ' OLE DB parameters are positional, so values must be added in the same order as the
+                ' placeholders: fileName, tableName, then TempSet columns in table order. With no
+                ' column list, Sets must have that same column order.
+                Dim strQuery As String = "Insert into Sets values (?,?,"
+                Dim cmdApp As OleDb.OleDbCommand
+                cmdApp = New OleDbCommand(String.Empty, connection, trans)
+                cmdApp.Parameters.AddWithValue("@fileName", If(strFileName, String.Empty))
+                cmdApp.Parameters.AddWithValue("@tableName", If(Replace(strTableName, "'", Chr(34)), String.Empty))
+                Dim intCount As Int32 = 0
+                For Each aColumn As Data.DataColumn In TransXSet.Tables("TempSet").Columns
+                    Dim strId As String = row.Item(intCount).ToString
+                    If strId Is String.Empty Then
+                        ' An empty value becomes a literal Null with no parameter, so placeholders and
+                        ' parameters stay aligned.
+                        strId = "Null,"
+                    ElseIf Mid(aColumn.DataType.ToString, 8) = "Double" Then
+                        strId = "?,"
+                        cmdApp.Parameters.AddWithValue("@p" & intCount, row.Item(intCount))
+                    Else
+                        strId = "?,"
+                        cmdApp.Parameters.AddWithValue("@p" & intCount, row.Item(intCount).ToString)
+                    End If
+                    strQuery += strId
+                    intCount += 1
+                Next aColumn
+                ' This drops the trailing comma, e.g. "(?,?,?,Null," becomes "(?,?,?,Null)".
+                strQuery = Mid(strQuery, 1, Len(strQuery) - 1) & ")"
+                cmdApp.CommandText = strQuery
+                cmdApp.ExecuteNonQuery()
+            Next row
+            trans.Commit()
+        Catch EXP As Exception
+            trans.Rollback()
+            MessageBox.Show("Cannot save Table Settings for TransX Schema." & vbLf _
+            & EXP.Message, "PDF Converter", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
         TransXSet.Dispose()
         TransXDA.Dispose()
         connection.Close()

@@ -24,6 +24,11 @@ Namespace Global.System.Data.OleDb
             Me.Connection = connection
         End Sub
 
+        ' SQLite's transaction belongs to the connection, so the command runs in it.
+        Public Sub New(ByVal commandText As String, ByVal connection As OleDbConnection, ByVal transaction As OleDbTransaction)
+            Me.New(commandText, connection)
+        End Sub
+
         Public Function ExecuteReader() As OleDbDataReader
             Return New OleDbDataReader(Run())
         End Function

@@ -1,4 +1,4 @@
-' Stand-in for System.Data.OleDb.OleDbConnection, which Mono does not implement. The providers the
+' Stand-in for System.Data.OleDb.OleDbConnection and OleDbTransaction, which Mono does not implement. The providers the
 ' program names get a small working replacement: a Jet 4.0 database ("Data Source=x.mdb") is a SQLite
 ' file at that path (Mono.Data.Sqlite over libsqlite3); a Jet "Excel 8.0" source is read with
 ' ExcelDataReader; an MSDAORA or SQLOLEDB server is a SQLite file named after its Data Source (SQL
@@ -88,6 +88,11 @@ Namespace Global.System.Data.OleDb
             Close()
         End Sub
 
+        ' The statements run until Commit or Rollback form one SQLite transaction.
+        Public Function BeginTransaction() As OleDbTransaction
+            Return New OleDbTransaction(Sqlite.BeginTransaction())
+        End Function
+
         ' Only OleDbSchemaGuid.Tables is asked for; restrictions are catalog, schema, table name, table type.
         Public Function GetOleDbSchemaTable(ByVal schema As Guid, ByVal restrictions As Object()) As DataTable
             If State = ConnectionState.Closed Then Throw New InvalidOperationException("Invalid operation. The connection is closed.")
@@ -145,6 +150,22 @@ Namespace Global.System.Data.OleDb
             Return book
         End Function
 
+    End Class
+
+    Public Class OleDbTransaction
+        Private ReadOnly _sqlite As SqliteTransaction
+
+        Friend Sub New(ByVal sqlite As SqliteTransaction)
+            _sqlite = sqlite
+        End Sub
+
+        Public Sub Commit()
+            _sqlite.Commit()
+        End Sub
+
+        Public Sub Rollback()
+            _sqlite.Rollback()
+        End Sub
     End Class
 
 End Namespace
