@@ -4,6 +4,8 @@ Option Explicit On
 Public Class frmXlsConvertMode
     Inherits System.Windows.Forms.Form
 
+    Private originalFastMode As Boolean
+
 #Region " Windows Form Designer generated code "
 
     Public Sub New()
@@ -21,6 +23,7 @@ Public Class frmXlsConvertMode
     ''' writes fastMode back.
     ''' </summary>
     Private Sub frmXlsConvertMode_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        originalFastMode = fastMode
         Me.rbFastXls1.Checked = fastMode
         Me.rbFastXls2.Checked = Not (fastMode)
 
@@ -54,6 +57,7 @@ Public Class frmXlsConvertMode
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        fastMode = originalFastMode
         Me.Close()
     End Sub
 
