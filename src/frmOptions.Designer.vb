@@ -335,7 +335,7 @@ Partial Class frmOptions
         '
         'HelpProvider1
         '
-        Me.HelpProvider1.HelpNamespace = "C:\Works\Visual Studio Projects\PDFConverter\bin\PDFConverterHelp.chm"
+        Me.HelpProvider1.HelpNamespace = System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "PDFConverterHelp.chm")
         '
         'frmOptions
         '
