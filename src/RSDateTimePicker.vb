@@ -14,9 +14,9 @@ Public Class RSDateTimePicker
     End Sub
 
     Protected Overrides Function ProcessKeyMessage(ByRef m As System.Windows.Forms.Message) As Boolean
-        ' Keeps the WParam of the key message. There is no Return, so False results and the base
-        ' handling is not called.
+        ' Keeps the WParam of the key message, then the base handling runs.
         PreProcessKey = m.WParam.ToInt32
+        Return MyBase.ProcessKeyMessage(m)
 
     End Function
 End Class

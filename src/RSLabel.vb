@@ -15,9 +15,9 @@ Public Class RSLabel
 
     Protected Overrides Function ProcessKeyMessage(ByRef m As System.Windows.Forms.Message) As Boolean
 
-        ' Keeps the WParam of the key message. There is no Return, so the result is False and the
-        ' base handling is not called.
+        ' Keeps the WParam of the key message, then the base handling runs.
         PreProcessKey = m.WParam.ToInt32
+        Return MyBase.ProcessKeyMessage(m)
 
     End Function
 

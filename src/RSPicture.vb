@@ -20,5 +20,6 @@ Public Class RSPicture
     ''' </summary>
     Protected Overrides Function ProcessKeyMessage(ByRef m As Message) As Boolean
         PreProcessKey = m.WParam.ToInt32()
+        Return MyBase.ProcessKeyMessage(m)
     End Function
 End Class
