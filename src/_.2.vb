@@ -263,6 +263,7 @@ Partial Public Class ᡂ
                 SubSubRegKey = SubRegKey.OpenSubKey("DrareRen")
                 Dim subsubkey As Microsoft.Win32.RegistryKey = SubSubRegKey.OpenSubKey("XMLFox")
                 rootDir = CStr(subsubkey.GetValue("rootDir"))
+                subsubkey.Close() : SubSubRegKey.Close() : SubRegKey.Close()
             Catch ex As Exception
                 ' Cancel simply returns. OK tries to open the website and reports a failure in a
                 ' warning box.

@@ -374,6 +374,7 @@ Partial Public Class frmMain
             R = S.OpenSubKey("DrareRen")
             F = R.OpenSubKey("XMLFoxAdvance")
             fAdvance = CStr(F.GetValue("rootDir"))
+            F.Close() : R.Close() : S.Close()
         Catch ex As Exception
             If MessageBox.Show(sMsg, "XMLFox Advance interface error", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = Windows.Forms.DialogResult.OK Then
                 Try
