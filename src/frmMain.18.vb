@@ -271,9 +271,9 @@ Partial Public Class frmMain
 
             Refresh()
             ShowProgress(50, "Read from Text file")
-            CreateSql = "Create table " & sName & " ("
+            CreateSql = "Create table [" & sName & "] ("
             If Not _Delimited And Not ODBC Then
-                CreateSql = CreateSql & sName & " Text(255)"
+                CreateSql = CreateSql & "[" & sName & "] Text(255)"
 
             Else
                 If lCntDel <> 0 Then
@@ -392,9 +392,9 @@ Partial Public Class frmMain
                 Try
                     bTableExists = True
                     sName = sName & "_"
-                    CreateSql = "Create table " & sName & " ("
+                    CreateSql = "Create table [" & sName & "] ("
                     If Not _Delimited And Not ODBC Then
-                        CreateSql = CreateSql & sName & " Text(255))"
+                        CreateSql = CreateSql & "[" & sName & "] Text(255))"
                     Else
                         For iCol = 0 To lCnt - 1
                             iType = ArrFldName(iCol)
@@ -440,7 +440,7 @@ Partial Public Class frmMain
                     LenX = Len(x)
                     If LenX <= _LineWidth Then
                         Dim StrTemp() As String =
-                                {"Insert into ", sName, " values (?)"}
+                                {"Insert into [", sName, "] values (?)"}
                         CreateSql = String.Concat(StrTemp)
                         Try
                             Dim dbCmd As OleDbCommand = New OleDbCommand(CreateSql, dbConn)
@@ -468,7 +468,7 @@ Partial Public Class frmMain
                                 If LenDsp = 0 Or LenDsp < CInt(_LineWidth / 2) Then LenDsp = _LineWidth
                             End If
                             Dim StrTemp() As String =
-                                    {"Insert into ", sName, " values (?)"}
+                                    {"Insert into [", sName, "] values (?)"}
                             CreateSql = String.Concat(StrTemp)
                             Try
                                 Dim dbCmd As OleDbCommand = New OleDbCommand(CreateSql, dbConn)
@@ -490,7 +490,7 @@ Partial Public Class frmMain
                 If lCntDel <> 0 Then
                     For iRow = IIf(_AllowHdr, 2, 1) To lCntDel
 
-                        CreateSql = "Insert into " & sName & " values ("
+                        CreateSql = "Insert into [" & sName & "] values ("
 
                         For iCol = 0 To lCnt - 1
                             ' OLE DB binds ? placeholders by position, so the parameter names

@@ -170,7 +170,7 @@ Partial Public Class frmMain
 			Conn.Open()
 			Me.Refresh()
 			ShowProgress(50, "Read from Word file")
-			Dim Str As String = "Create table " + hd + " (" + hd + " Text(255))"
+			Dim Str As String = "Create table [" + hd + "] ([" + hd + "] Text(255))"
 			Try
 				Dim cmmd As OleDbCommand = New OleDbCommand(Str, Conn)
 				cmmd.ExecuteNonQuery()
@@ -203,7 +203,7 @@ Partial Public Class frmMain
 				s = Len(st)
 
 				If s <= _LineWidth Then
-					Str = "Insert into " + hd + " values (?)"
+					Str = "Insert into [" + hd + "] values (?)"
 					Try
 						Dim cmmd As OleDbCommand = New OleDbCommand(Str, Conn)
 						cmmd.Parameters.AddWithValue("@val", st)
@@ -227,7 +227,7 @@ Partial Public Class frmMain
 							End If
 						End If
 
-						Str = "Insert into " + hd + " values (?)"
+						Str = "Insert into [" + hd + "] values (?)"
 
 
 						Try

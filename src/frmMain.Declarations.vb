@@ -160,7 +160,7 @@ Partial Public Class frmMain
     ''' <summary>Loads the selected table, view or synonym gstrTableName into objDS.</summary>
     Private Sub dataGridFilling()
         If objDS.Tables.Contains(gstrTableName) Then objDS.Tables.Remove(gstrTableName)
-        Using da As New OleDb.OleDbDataAdapter("SELECT * FROM " & gstrTableName, gstrConnectionString)
+        Using da As New OleDb.OleDbDataAdapter("SELECT * FROM " & IIf(glngDatabase <> 5, "[", "") & gstrTableName & IIf(glngDatabase <> 5, "]", ""), gstrConnectionString)
             da.Fill(objDS, gstrTableName)
         End Using
     End Sub
