@@ -218,7 +218,7 @@ Partial Public Class frmMain
 					j = 1
 					a = _LineWidth
 					While (1)
-						If (j - a > s) Then Exit While
+						If j > s Then Exit While
 						a = _LineWidth
 						If Not (Strings.Right(Mid(st, CInt(j), a), 1) = " " Or Mid(st, CInt(j + a), 1) = " ") Then
 							a = InStrRev(Mid(st, CInt(j), a), " ")
