@@ -362,6 +362,7 @@ Partial Public Class ᡂ
             ᤃᙂ.SelectedIndex = 1
             ឤᙃ.ShowImage(ᡒ, ឤᙃ.StringImage(ឤᙃ.gifAssignTo))
         Catch generalEx As Exception
+            MsgBox(generalEx.Message, MsgBoxStyle.Exclamation, "Assign XSD Schema")
         End Try
     End Sub
     Private Sub គᙃ(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᡒ.MouseEnter
