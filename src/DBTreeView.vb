@@ -343,7 +343,7 @@ Public Class DBTreeView
     ''' The root and the top-string nodes are never deleted here.
     ''' </summary>
     Public Sub DeleteXMLNode(ByVal currNode As TreeNode)
-        If Not currNode Is DBtrVw.TopNode And InStr(currNode.Tag, "!TopStrings!") = 0 Then
+        If Not currNode Is DBtrVw.Nodes(0) And InStr(currNode.Tag, "!TopStrings!") = 0 Then
             Try
                 'delete row
 
@@ -395,7 +395,7 @@ Public Class DBTreeView
     ''' MemoryText. CanPaste and PasteXMLNode branch on this value.
     ''' </summary>
     Public Sub CopyXMLNode(ByVal currNode As TreeNode)
-        If Not currNode Is DBtrVw.TopNode And InStr(currNode.Tag, "!TopStrings!") = 0 Then
+        If Not currNode Is DBtrVw.Nodes(0) And InStr(currNode.Tag, "!TopStrings!") = 0 Then
             Try
 
                 'copy row
@@ -509,7 +509,7 @@ Public Class DBTreeView
 
         If InStr(currNode.Tag, "!TopStrings!") = 0 Then
             Try
-                If Mid(currNode.Tag, 1, 7) = "^TABLE!" Or currNode Is DBtrVw.TopNode Then
+                If Mid(currNode.Tag, 1, 7) = "^TABLE!" Or currNode Is DBtrVw.Nodes(0) Then
 
                     'paste row
                     Dim intPosX As Integer = InStr(currNode.Tag, "^ROW!")
@@ -856,7 +856,7 @@ Public Class DBTreeView
                         Case "Edit"
                             mnui.Enabled = DBtrVw.SelectedNode.GetNodeCount(True) = 0
                         Case "Insert"
-                            mnui.Enabled = Not DBtrVw.SelectedNode Is DBtrVw.TopNode And InStr(Me.strFullPath, "!TopStrings!") = 0
+                            mnui.Enabled = Not DBtrVw.SelectedNode Is DBtrVw.Nodes(0) And InStr(Me.strFullPath, "!TopStrings!") = 0
                             If mnui.Enabled Then
                                 For Each mnuj As MenuItem In mnui.MenuItems
                                     Dim txt As String = mnuj.Text
@@ -871,13 +871,13 @@ Public Class DBTreeView
                                 Next
                             End If
                         Case "Cut"
-                            mnui.Enabled = Not DBtrVw.SelectedNode Is DBtrVw.TopNode And InStr(Me.strFullPath, "!TopStrings!") = 0
+                            mnui.Enabled = Not DBtrVw.SelectedNode Is DBtrVw.Nodes(0) And InStr(Me.strFullPath, "!TopStrings!") = 0
                         Case "Copy"
-                            mnui.Enabled = Not DBtrVw.SelectedNode Is DBtrVw.TopNode And InStr(Me.strFullPath, "!TopStrings!") = 0
+                            mnui.Enabled = Not DBtrVw.SelectedNode Is DBtrVw.Nodes(0) And InStr(Me.strFullPath, "!TopStrings!") = 0
                         Case "Paste"
                             mnui.Enabled = Me.CanPaste(DBtrVw.SelectedNode)
                         Case "Delete"
-                            mnui.Enabled = Not DBtrVw.SelectedNode Is DBtrVw.TopNode And InStr(Me.strFullPath, "!TopStrings!") = 0
+                            mnui.Enabled = Not DBtrVw.SelectedNode Is DBtrVw.Nodes(0) And InStr(Me.strFullPath, "!TopStrings!") = 0
                         Case "Find"
                             mnui.Enabled = True
                         Case "Find Next"

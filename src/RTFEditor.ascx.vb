@@ -383,7 +383,7 @@ Partial Public Class ᡂ
     End Sub
     Private Sub TreeCutButtonMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᤘ.MouseEnter
         Try
-            If ᤇᙂ.DBtrVw.SelectedNode IsNot ᤇᙂ.DBtrVw.TopNode And InStr(ᤇᙂ.DBtrVw.SelectedNode.Tag, "!TopStrings!") = 0 Then
+            If ᤇᙂ.DBtrVw.SelectedNode IsNot ᤇᙂ.DBtrVw.Nodes(0) And InStr(ᤇᙂ.DBtrVw.SelectedNode.Tag, "!TopStrings!") = 0 Then
                 ឤᙃ.ShowImage(ᤘ, ឤᙃ.StringImage(ឤᙃ.gifCut1))
                 If Not ᤇᙂ.TreeHasFocus Then ᤇᙂ.DBtrVw.Focus()
             End If
@@ -399,7 +399,7 @@ Partial Public Class ᡂ
     Private Sub TreeCopyButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᤆ.Click
         Try
             ' Same guard as cut: the top node and "!TopStrings!" nodes cannot be copied.
-            If ᤇᙂ.DBtrVw.SelectedNode IsNot ᤇᙂ.DBtrVw.TopNode And InStr(ᤇᙂ.DBtrVw.SelectedNode.Tag, "!TopStrings!") = 0 Then
+            If ᤇᙂ.DBtrVw.SelectedNode IsNot ᤇᙂ.DBtrVw.Nodes(0) And InStr(ᤇᙂ.DBtrVw.SelectedNode.Tag, "!TopStrings!") = 0 Then
                 ᤇᙂ.CopyXMLNode(ᤇᙂ.DBtrVw.SelectedNode)
                 ឤᙃ.ShowImage(ᤆ, ឤᙃ.StringImage(ឤᙃ.gifCopy))
             End If
@@ -408,7 +408,7 @@ Partial Public Class ᡂ
     End Sub
     Private Sub TreeCopyButtonMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᤆ.MouseEnter
         Try
-            If ᤇᙂ.DBtrVw.SelectedNode IsNot ᤇᙂ.DBtrVw.TopNode And InStr(ᤇᙂ.DBtrVw.SelectedNode.Tag, "!TopStrings!") = 0 Then
+            If ᤇᙂ.DBtrVw.SelectedNode IsNot ᤇᙂ.DBtrVw.Nodes(0) And InStr(ᤇᙂ.DBtrVw.SelectedNode.Tag, "!TopStrings!") = 0 Then
                 ឤᙃ.ShowImage(ᤆ, ឤᙃ.StringImage(ឤᙃ.gifCopy1))
                 If Not ᤇᙂ.TreeHasFocus Then ᤇᙂ.DBtrVw.Focus()
             End If

@@ -38,9 +38,8 @@ Partial Public Class ᡂ
                             ' Catch.
                             menuItem.Enabled = (Not tree.SelectedNode Is Nothing) And តᙃ = 1 And ឝᙃ.Length > 0
                         Case "Delete"
-                            ' IsNot compares references, so Delete is blocked only for the exact
-                            ' node object that TopNode returns.
-                            menuItem.Enabled = (Not tree.SelectedNode Is Nothing) And តᙃ = 1 And tree.SelectedNode IsNot tree.TopNode
+                            ' Delete is blocked for the tree's root.
+                            menuItem.Enabled = (Not tree.SelectedNode Is Nothing) And តᙃ = 1 AndAlso tree.SelectedNode IsNot tree.Nodes(0)
                         Case "Add"
 
                             '

@@ -322,9 +322,9 @@ Partial Public Class ᡂ
 
     Private Sub DeleteSelectedNode()
         ' Delete acts only while the tree has focus (set in GotFocus, cleared in LostFocus), only
-        ' when តᙃ is at most 1, and never on the first visible node. VB Or evaluates every
+        ' when តᙃ is at most 1, and never on the tree's root. VB Or evaluates every
         ' operand.
-        If Not ឡᙃ Or តᙃ > 1 Or ᤅᙂ.SelectedNode Is ᤅᙂ.TopNode Then Exit Sub
+        If Not ឡᙃ Or តᙃ > 1 Or ᤅᙂ.Nodes.Count = 0 OrElse ᤅᙂ.SelectedNode Is ᤅᙂ.Nodes(0) Then Exit Sub
         Try
             Dim previousNode As System.Windows.Forms.TreeNode
 

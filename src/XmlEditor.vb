@@ -274,8 +274,8 @@ Partial Public Class ᡂ
     End Sub
 
     Private Sub tvdbCut_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᣀᙂ.Click
-        ' Cut is refused for the tree's TopNode; copy and paste are not.
-        If Not ឡᙃ Or តᙃ > 1 Or ᤅᙂ.SelectedNode Is ᤅᙂ.TopNode Then Exit Sub
+        ' Cut is refused for the tree's root; copy and paste are not.
+        If Not ឡᙃ Or តᙃ > 1 Or ᤅᙂ.Nodes.Count = 0 OrElse ᤅᙂ.SelectedNode Is ᤅᙂ.Nodes(0) Then Exit Sub
 
         Dim objTemp As Xml.Schema.XmlSchemaObject
 

@@ -23,10 +23,10 @@ Partial Public Class frmMain
         Dim tn As String
         Dim strDtd As String
 
-        ' TopNode is Nothing until a data source has been loaded into the tree. The exception from
-        ' reading its Text is what triggers the message.
+        ' The tree has no node until a data source has been loaded into it. The exception from
+        ' reading its first node's Text is what triggers the message.
         Try
-            tn = Me.tvwData.TopNode.Text
+            tn = Me.tvwData.Nodes(0).Text
         Catch ex As Exception
             MessageBox.Show("Please open some Data Source first!", "PDF Converter", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
@@ -256,7 +256,7 @@ Partial Public Class frmMain
         Dim tn As String
 
         Try
-            tn = Me.tvwData.TopNode.Text
+            tn = Me.tvwData.Nodes(0).Text
         Catch ex As Exception
             MessageBox.Show("Please open some Data Source first!", "PDF Converter", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
