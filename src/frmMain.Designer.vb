@@ -156,7 +156,7 @@ Partial Class frmMain
         Me.tvwData.Dock = System.Windows.Forms.DockStyle.Fill
         Me.tvwData.ImageList = Me.imgTreeList
         Me.tvwData.ContextMenuStrip = Me.mnutvwData
-        ' The tree's menu: new table, new view and drop (frmMain.21, frmMain.22).
+        ' The tree's menu: new table, new view and drop (frmMain.DataGridEditing, frmMain.ScriptPane).
         Me.mnutvwData.Items.Add("New Table...", Nothing, AddressOf btnNewTable_Click).Name = "btnNewTable"
         Me.mnutvwData.Items.Add("New View...", Nothing, AddressOf CreateNewView).Name = "CreateNewView"
         Me.mnutvwData.Items.Add("Drop Table", Nothing, Sub() tableDrop(0)).Name = "tableDrop"
