@@ -130,6 +130,11 @@ Public Class DialogFormsTests
         Click(s, "btnFilter")
         Assert.Equal("# contains^|^'abc'", s.Xpresn)
         Assert.False(s.Visible)
+        ' Reopened with a saved value, only the wrapping quotes are stripped.
+        Dim again As New frmFilterString With {.Xpresn = "# =^|^'O'Brien'"}
+        again.Show()
+        Assert.Equal("O'Brien", Find(again, "TextBox1").Text)
+        again.Close()
 
         Dim d As New frmFilterDate
         d.Show()
@@ -174,6 +179,13 @@ Public Class DialogFormsTests
         Click(f, "btnOk")
         Assert.True(Field("gbl", "fastMode"))
         Assert.False(Field("gbl", "showDialogOnXlsConvert"))
+        ' Cancel keeps the mode the dialog opened with.
+        Field("gbl", "fastMode") = False
+        Dim cancelled As New frmXlsConvertMode
+        cancelled.Show()
+        CType(Find(cancelled, "rbFastXls1"), RadioButton).Checked = True
+        Click(cancelled, "btnCancel")
+        Assert.False(Field("gbl", "fastMode"))
     End Sub
 
     ''' <summary>Closes the first modal window that opens; returns a function giving its caption.</summary>

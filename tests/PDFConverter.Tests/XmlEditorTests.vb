@@ -84,6 +84,10 @@ Public Class XmlEditorTests
         Assert.StartsWith("5|", CStr(editor.ᥔ.Tag))
         Assert.Equal(4, editor.ᣡᙂ.GetLineFromCharIndex(editor.ᣡᙂ.SelectionStart))
         Assert.Equal(Color.Red.ToArgb(), editor.ᣡᙂ.SelectionBackColor.ToArgb())
+        ' A schema keeps its accented names through validation.
+        Open("books.xsd", BooksSchema.Replace("Author", "Autör"))
+        Assert.True(editor.ᢖᙂ(False))
+        Assert.Contains("name=""Autör""", editor.ᣡᙂ.Text)
     End Sub
 
     <Fact>
@@ -105,6 +109,14 @@ Public Class XmlEditorTests
         Open("books.xml", Books)
         editor.ᝀᙂ.PerformClick()
         Assert.Contains("<Author>P. Walmsley</Author>", editor.ᣡᙂ.Text)
+        ' A new find puts the last one in the history though an entry ends with it.
+        ImagingVariables.RecFind = "xab ^" & Chr(28)
+        ImagingVariables.FindStr = "ab"
+        Dim third As New frmFind With {.Text = "Find"}
+        third.Show()
+        third.cbxFind.Text = "Ray"
+        third.btnFind.PerformClick()
+        Assert.Contains("ab", third.cbxFind.Items.Cast(Of String)())
     End Sub
 
     <Fact>
@@ -131,6 +143,31 @@ Public Class XmlEditorTests
         editor.azq.PerformClick()
         Assert.Matches("<xs:sequence>\s*<xs:element name=""New_Element"" />", editor.ᣡᙂ.Text)
         Assert.NotNull(SchemaNode("New_Element"))
+    End Sub
+
+    <Fact>
+    Public Sub CopyingTheSchemaRootWorksWithoutAnXmlDeclaration()
+        Open("books.xsd", BooksSchema)
+        editor.ᣡᙂ.Text = Mid(BooksSchema, InStr(BooksSchema, "<xs:schema"))
+        editor.ᤅᙂ.SelectedNode = editor.ᤅᙂ.Nodes(0)
+        Raise(editor.ᤅᙂ, "OnGotFocus", EventArgs.Empty)
+        editor.ᣗᙂ.PerformClick()
+        Assert.StartsWith("<xs:schema", editor.ᣡᙂ.Text)
+    End Sub
+
+    <Fact>
+    Public Sub TheMarkupListInsertsTheChosenItem()
+        Open("books.xml", Books)
+        editor.ᣡᙂ.Text = Books & "<zz"
+        editor.ᣡᙂ.SelectionStart = editor.ᣡᙂ.TextLength
+        Raise(editor.ᢖ, "OnClick", EventArgs.Empty)
+        Raise(editor.ᙒᙂ, "OnKeyDown", New KeyEventArgs(Keys.Return))
+        Assert.Equal(Books & "<zz", editor.ᣡᙂ.Text)
+        editor.ᣡᙂ.Text = Books & "<![C"
+        editor.ᣡᙂ.SelectionStart = editor.ᣡᙂ.TextLength
+        Raise(editor.ᢖ, "OnClick", EventArgs.Empty)
+        Raise(editor.ᙒᙂ, "OnKeyDown", New KeyEventArgs(Keys.Return))
+        Assert.EndsWith("<![CDATA[" & vbLf & "any characters (including markup)" & vbLf & "]]>", editor.ᣡᙂ.Text)
     End Sub
 
     <Fact>
