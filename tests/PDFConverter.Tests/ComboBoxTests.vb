@@ -46,6 +46,20 @@ Public Class DataGridComboBoxTests
         combo.Release(Keys.F2)
         Assert.Equal(2, startRow)
         Assert.Equal("Paris", combo.Text)
+
+        ' Unset ChildFields with every column shown: the dialog is styled and the pick still comes back.
+        combo.ChildFields = Nothing
+        combo.allDictionaryColumns = 1
+        Dim styles As Integer = -1
+        GridHost.WhenDialogOpens(Sub(dictionary)
+                                     Dim grid As DataGrid = dictionary.Controls.Find("DataGrid1", True)(0)
+                                     styles = grid.TableStyles.Count
+                                     grid.CurrentRowIndex = 0
+                                     GridHost.Click(dictionary.Controls.Find("btnOk", True)(0))
+                                 End Sub)
+        combo.Release(Keys.F2)
+        Assert.Equal(1, styles)
+        Assert.Equal("Bergen", combo.Text)
         combo.FindForm.Dispose()
     End Sub
 

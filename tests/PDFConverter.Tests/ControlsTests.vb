@@ -59,11 +59,25 @@ Public Class DateTimeTextBoxTests
     End Sub
 
     <Fact>
+    Public Sub LeavingKeepsAClockTimeAndPutsBackAnHourPastTheClock()
+        Dim twelve As New TypedDateBox With {.Stencil = DateTimeTextBox.Stencils.HHMM12}
+        twelve.Type("1130")
+        twelve.LeaveBox()
+        Assert.Equal("11:30", twelve.Text)
+
+        Dim day As New TypedDateBox With {.Stencil = DateTimeTextBox.Stencils.HHMM24}
+        day.Type("2400")
+        day.LeaveBox()
+        Assert.Equal("", day.Text)
+    End Sub
+
+    <Fact>
     Public Sub LeapYearsFollowTheCenturyRule()
         Dim box As New DateTimeTextBox
         Assert.True(box.ValidMonthDay(2, 29, 2000))
         Assert.False(box.ValidMonthDay(2, 29, 1900))
         Assert.True(box.ValidMonthDay(2, 29, 24))
+        Assert.True(box.ValidMonthDay(2, 29, 0))
         Assert.False(box.ValidMonthDay(4, 31, 2024))
     End Sub
 
@@ -76,6 +90,14 @@ Public Class NumericTextBoxTests
         Dim box As New TypedNumberBox With {.DecimalLength = 2}
         box.Type("-12.3.45a-")
         Assert.Equal("-12.34", box.Text)
+        ' A digit right after the point of a full decimal part is refused; Ctrl+V is let through.
+        box.Text = "1.23"
+        box.SelectionStart = 2
+        box.Type("4")
+        Assert.Equal("1.23", box.Text)
+        Dim paste As New KeyPressEventArgs(Chr(22))
+        GridToolsTests.Run(box, "OnKeyPress", paste)
+        Assert.False(paste.Handled)
     End Sub
 
     <Fact>

@@ -102,6 +102,9 @@ Public Class GridColumnTests
         host.AddColumn(col, "Notes")
         Assert.Same(host.Grid, col.Label.Parent)
         Assert.Equal(host.Style.BackColor.ToArgb, host.CellColor(0, 0).ToArgb)
+        ' Each line of the value takes one font height; an empty value takes one line.
+        Assert.Equal(2 * host.Grid.Font.Height, GridToolsTests.Run(col, "GetPreferredHeight", Nothing, "a" & vbCrLf & "b"))
+        Assert.Equal(host.Grid.Font.Height, GridToolsTests.Run(col, "GetPreferredHeight", Nothing, ""))
         host.Dispose()
     End Sub
 

@@ -173,12 +173,21 @@ Public Class OpenDataFileTests
         Assert.Equal("", OpenFile(form, NewFile("notes.txt", "short line" & vbCrLf & "a line longer than twenty characters" & vbCrLf & "last" & vbCrLf)))
         ' The long line is wrapped into two rows at a space.
         Assert.Equal("Columns = 1, Rows = 4: notes", Table(form, "notes"))
+        ' A last line without a break is kept, and a name that starts with a digit is bracketed.
+        Assert.Equal("", OpenFile(form, NewFile("2024.txt", "first" & vbLf & "z")))
+        Assert.Equal("Columns = 1, Rows = 2: 2024", Table(form, "2024"))
 
         form = NewMain(delimited:=True)
         Assert.Equal("", OpenFile(form, NewFile("people.csv", "Name,Age,Born" & vbCrLf & "Ann,31,1/2/1990" & vbCrLf & "Bob,42,3/4/1980" & vbCrLf)))
         Assert.Equal("Columns = 3, Rows = 2: Name, Age, Born", Table(form, "people"))
         ' The PDF is named after the source, not after the temporary database it was converted to.
         Assert.Equal(Path.Combine(folder, "people"), Member(form, "IO_LeftPathAndFilename"))
+
+        ' An empty first value does not fix the column as text; the next value makes it a number.
+        Assert.Equal("", OpenFile(form, NewFile("ages.csv", "Name,Age" & vbLf & "Ann," & vbLf & "Bob,42" & vbLf)))
+        Dim tree As TreeView = Member(form, "tvwData")
+        Assert.Equal("", Answered(Sub() tree.SelectedNode = tree.Nodes(0).Nodes(1)))
+        Assert.Equal(GetType(Double), CType(Member(form, "objDS"), DataSet).Tables("ages").Columns("Age").DataType)
     End Sub
 
     <Fact>

@@ -213,6 +213,12 @@ Public Class ToolsTests
             menu.PerformClick()
         End Using
         Assert.Equal({"ID|ID|1", "Name|Who|2"}, Rows(folder, key))
+        ' Clear on a saved scenario rebuilds the default rows, which OK then saves.
+        Using clear = Answer("XML Transformation Scenario", "Clear"), confirm = Answer("PDF Converter", "OK"), ok = Answer("XML Transformation Scenario", "OK")
+            ok.Interval = 3000
+            menu.PerformClick()
+        End Using
+        Assert.Equal({"ID|ID|1", "Name|Name|2"}, Rows(folder, key))
     End Sub
 
     <Fact>
@@ -225,6 +231,19 @@ Public Class ToolsTests
         End Using
         Assert.Equal({"ID|number", "Name|string"}, Rows(folder, "Select ColumnName, Type from Sets where tableName='People'"))
         Assert.Contains("<column name=""Name"" type=""string"" />", Script(form))
+        ' A stored constant with "&" and a query give a schema that is well-formed XML.
+        Dim cn As Object = OleDb("OleDbConnection", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & folder & "TableSet.mdb")
+        cn.Open()
+        OleDb("OleDbCommand", "Update Sets set Constant='a&b', Query='select 1' where ColumnName='Name'", cn).ExecuteNonQuery()
+        cn.Close()
+        Using Answer("Table Settings for TransX Schema", "OK")
+            CType(Field(form, "_CreateTransXSchemaToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+        End Using
+        Dim schema As New Xml.XmlDocument
+        schema.LoadXml("<r>" & Script(form) & "</r>")
+        Dim column = schema.SelectSingleNode("//column[@name='Name']")
+        Assert.Equal("a&b", column.Attributes("constant").Value)
+        Assert.Equal("select 1", column.SelectSingleNode("query").InnerText.Trim())
     End Sub
 
     <Fact>
