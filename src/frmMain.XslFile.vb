@@ -109,7 +109,6 @@ Partial Public Class frmMain
                     Dim nCol As Integer
 
                     ds.Dispose()
-                    sqlCon.Close()
 
                     xsltTag += "<tr>" & vbLf & vbLf
                     ' RowPos is 1 for odd records and 0 for even ones, which drives the
