@@ -23,7 +23,7 @@ Partial Public Class ImagingVariables
     ''' <summary>
     ''' Puts the image on the button or menu item and releases the one it showed before.
     ''' </summary>
-    Public Sub ShowImage(ByVal box As Object, ByVal image As Image)
+    Public Shared Sub ShowImage(ByVal box As Object, ByVal image As Image)
         Dim oldImage As Image = box.Image
         box.Image = image
         If Not oldImage Is Nothing Then oldImage.Dispose()

@@ -59,16 +59,16 @@ Partial Public Class ᡂ
             End If
         Catch ex As Exception
         End Try
-        ឤᙃ.ShowImage(ᡀ, ឤᙃ.StringImage(ឤᙃ.gif2))
+        ImagingVariables.ShowImage(ᡀ, ឤᙃ.StringImage(ឤᙃ.gif2))
 
     End Sub
     Private Sub CloseTagMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᡀ.MouseEnter
-        If ᡀ.Tag = "1" Then ឤᙃ.ShowImage(ᡀ, ឤᙃ.StringImage(ឤᙃ.gif21))
+        If ᡀ.Tag = "1" Then ImagingVariables.ShowImage(ᡀ, ឤᙃ.StringImage(ឤᙃ.gif21))
         If Not អᙃ Then ᣡᙂ.Focus()
     End Sub
 
     Private Sub CloseTagMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᡀ.MouseLeave
-        If ᡀ.Tag = "1" Then ឤᙃ.ShowImage(ᡀ, ឤᙃ.StringImage(ឤᙃ.gif2))
+        If ᡀ.Tag = "1" Then ImagingVariables.ShowImage(ᡀ, ឤᙃ.StringImage(ឤᙃ.gif2))
     End Sub
 
     Private Sub OutdentClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᡪ.Click
@@ -134,16 +134,16 @@ Partial Public Class ᡂ
             End If
         Catch ex As Exception
         End Try
-        ឤᙃ.ShowImage(ᡪ, ឤᙃ.StringImage(ឤᙃ.gif3))
+        ImagingVariables.ShowImage(ᡪ, ឤᙃ.StringImage(ឤᙃ.gif3))
     End Sub
 
     Private Sub OutdentMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᡪ.MouseEnter
-        If ᡪ.Tag = "1" Then ឤᙃ.ShowImage(ᡪ, ឤᙃ.StringImage(ឤᙃ.gif31))
+        If ᡪ.Tag = "1" Then ImagingVariables.ShowImage(ᡪ, ឤᙃ.StringImage(ឤᙃ.gif31))
         If Not អᙃ Then ᣡᙂ.Focus()
     End Sub
 
     Private Sub OutdentMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᡪ.MouseLeave
-        If ᡪ.Tag = "1" Then ឤᙃ.ShowImage(ᡪ, ឤᙃ.StringImage(ឤᙃ.gif3))
+        If ᡪ.Tag = "1" Then ImagingVariables.ShowImage(ᡪ, ឤᙃ.StringImage(ឤᙃ.gif3))
         If Not អᙃ Then ᣡᙂ.Focus()
     End Sub
 
@@ -200,12 +200,12 @@ Partial Public Class ᡂ
     End Sub
 
     Private Sub IndentMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᢊ.MouseEnter
-        If ᢊ.Tag = "1" Then ឤᙃ.ShowImage(ᢊ, ឤᙃ.StringImage(ឤᙃ.gif41))
+        If ᢊ.Tag = "1" Then ImagingVariables.ShowImage(ᢊ, ឤᙃ.StringImage(ឤᙃ.gif41))
         If Not អᙃ Then ᣡᙂ.Focus()
     End Sub
 
     Private Sub IndentMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᢊ.MouseLeave
-        If ᢊ.Tag = "1" Then ឤᙃ.ShowImage(ᢊ, ឤᙃ.StringImage(ឤᙃ.gif4))
+        If ᢊ.Tag = "1" Then ImagingVariables.ShowImage(ᢊ, ឤᙃ.StringImage(ឤᙃ.gif4))
     End Sub
 
     Private Sub CutButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᡤ.Click
@@ -214,15 +214,15 @@ Partial Public Class ᡂ
             ' handlers move focus to the editor when អᙃ is False so the shortcut reaches it.
             System.Windows.Forms.SendKeys.Send("^X")
         End If
-        ឤᙃ.ShowImage(ᡤ, ឤᙃ.StringImage(ឤᙃ.gifCut))
+        ImagingVariables.ShowImage(ᡤ, ឤᙃ.StringImage(ឤᙃ.gifCut))
     End Sub
     Private Sub CutButtonMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᡤ.MouseEnter
-        If ᡤ.Tag = "1" Then ឤᙃ.ShowImage(ᡤ, ឤᙃ.StringImage(ឤᙃ.gifCut1))
+        If ᡤ.Tag = "1" Then ImagingVariables.ShowImage(ᡤ, ឤᙃ.StringImage(ឤᙃ.gifCut1))
         If Not អᙃ Then ᣡᙂ.Focus()
     End Sub
 
     Private Sub CutButtonMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᡤ.MouseLeave
-        If ᡤ.Tag = "1" Then ឤᙃ.ShowImage(ᡤ, ឤᙃ.StringImage(ឤᙃ.gifCut))
+        If ᡤ.Tag = "1" Then ImagingVariables.ShowImage(ᡤ, ឤᙃ.StringImage(ឤᙃ.gifCut))
     End Sub
 
     Private Sub CopyButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᡞ.Click
@@ -232,12 +232,12 @@ Partial Public Class ᡂ
     End Sub
 
     Private Sub CopyButtonMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᡞ.MouseEnter
-        If ᡞ.Tag = "1" Then ឤᙃ.ShowImage(ᡞ, ឤᙃ.StringImage(ឤᙃ.gifCopy1))
+        If ᡞ.Tag = "1" Then ImagingVariables.ShowImage(ᡞ, ឤᙃ.StringImage(ឤᙃ.gifCopy1))
         If Not អᙃ Then ᣡᙂ.Focus()
     End Sub
 
     Private Sub CopyButtonMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᡞ.MouseLeave
-        If ᡞ.Tag = "1" Then ឤᙃ.ShowImage(ᡞ, ឤᙃ.StringImage(ឤᙃ.gifCopy))
+        If ᡞ.Tag = "1" Then ImagingVariables.ShowImage(ᡞ, ឤᙃ.StringImage(ឤᙃ.gifCopy))
     End Sub
 
     Private Sub PasteButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᣂ.Click
@@ -247,12 +247,12 @@ Partial Public Class ᡂ
     End Sub
 
     Private Sub PasteButtonMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᣂ.MouseEnter
-        If ᣂ.Tag = "1" Then ឤᙃ.ShowImage(ᣂ, ឤᙃ.StringImage(ឤᙃ.gifPaste1))
+        If ᣂ.Tag = "1" Then ImagingVariables.ShowImage(ᣂ, ឤᙃ.StringImage(ឤᙃ.gifPaste1))
         If Not អᙃ Then ᣡᙂ.Focus()
     End Sub
 
     Private Sub PasteButtonMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᣂ.MouseLeave
-        If ᣂ.Tag = "1" Then ឤᙃ.ShowImage(ᣂ, ឤᙃ.StringImage(ឤᙃ.gifPaste))
+        If ᣂ.Tag = "1" Then ImagingVariables.ShowImage(ᣂ, ឤᙃ.StringImage(ឤᙃ.gifPaste))
     End Sub
 
     Private Sub UndoButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles azj.Click
@@ -264,19 +264,19 @@ Partial Public Class ᡂ
         Dim rtb As RSRichTextBox = ᣡᙂ
         rtb.Text = លᙃ
         rtb.SelectionStart = ឞᙃ
-        ឤᙃ.ShowImage(azj, ឤᙃ.StringImage(ឤᙃ.gifUndo0))
+        ImagingVariables.ShowImage(azj, ឤᙃ.StringImage(ឤᙃ.gifUndo0))
         ' Clearing Tag disables the button until something sets it back to "1", since click and
         ' hover both require Tag = "1".
         azj.Tag = ""
     End Sub
 
     Private Sub UndoButtonMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles azj.MouseEnter
-        If azj.Tag = "1" Then ឤᙃ.ShowImage(azj, ឤᙃ.StringImage(ឤᙃ.gifUndo1))
+        If azj.Tag = "1" Then ImagingVariables.ShowImage(azj, ឤᙃ.StringImage(ឤᙃ.gifUndo1))
         If Not អᙃ Then ᣡᙂ.Focus()
     End Sub
 
     Private Sub UndoButtonMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles azj.MouseLeave
-        If azj.Tag = "1" Then ឤᙃ.ShowImage(azj, ឤᙃ.StringImage(ឤᙃ.gifUndo))
+        If azj.Tag = "1" Then ImagingVariables.ShowImage(azj, ឤᙃ.StringImage(ឤᙃ.gifUndo))
     End Sub
 
     Private Sub FindButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᡰ.Click
@@ -284,15 +284,15 @@ Partial Public Class ᡂ
         If sender.Tag = "1" Then
             ᙕᙃ("Find")
         End If
-        ឤᙃ.ShowImage(ᡰ, ឤᙃ.StringImage(ឤᙃ.gifFind))
+        ImagingVariables.ShowImage(ᡰ, ឤᙃ.StringImage(ឤᙃ.gifFind))
     End Sub
 
     Private Sub FindButtonMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᡰ.MouseEnter
-        If ᡰ.Tag = "1" Then ឤᙃ.ShowImage(ᡰ, ឤᙃ.StringImage(ឤᙃ.gifFind1))
+        If ᡰ.Tag = "1" Then ImagingVariables.ShowImage(ᡰ, ឤᙃ.StringImage(ឤᙃ.gifFind1))
     End Sub
 
     Private Sub FindButtonMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᡰ.MouseLeave
-        If ᡰ.Tag = "1" Then ឤᙃ.ShowImage(ᡰ, ឤᙃ.StringImage(ឤᙃ.gifFind))
+        If ᡰ.Tag = "1" Then ImagingVariables.ShowImage(ᡰ, ឤᙃ.StringImage(ឤᙃ.gifFind))
     End Sub
 
     Private Sub ReplaceButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᣎ.Click
@@ -300,13 +300,13 @@ Partial Public Class ᡂ
         If sender.Tag = "1" Then
             ᙕᙃ("Replace")
         End If
-        ឤᙃ.ShowImage(ᣎ, ឤᙃ.StringImage(ឤᙃ.gifReplace))
+        ImagingVariables.ShowImage(ᣎ, ឤᙃ.StringImage(ឤᙃ.gifReplace))
     End Sub
     Private Sub ReplaceButtonMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᣎ.MouseEnter
-        If ᣎ.Tag = "1" Then ឤᙃ.ShowImage(ᣎ, ឤᙃ.StringImage(ឤᙃ.gifReplace1))
+        If ᣎ.Tag = "1" Then ImagingVariables.ShowImage(ᣎ, ឤᙃ.StringImage(ឤᙃ.gifReplace1))
     End Sub
     Private Sub ReplaceButtonMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᣎ.MouseLeave
-        If ᣎ.Tag = "1" Then ឤᙃ.ShowImage(ᣎ, ឤᙃ.StringImage(ឤᙃ.gifReplace))
+        If ᣎ.Tag = "1" Then ImagingVariables.ShowImage(ᣎ, ឤᙃ.StringImage(ឤᙃ.gifReplace))
 
     End Sub
 
@@ -315,13 +315,13 @@ Partial Public Class ᡂ
         If sender.Tag = "1" Then
             ᣡᙂ.Font = ᤇᙂ.FontClick("")
         End If
-        ឤᙃ.ShowImage(ᢄ, ឤᙃ.StringImage(ឤᙃ.gifFont))
+        ImagingVariables.ShowImage(ᢄ, ឤᙃ.StringImage(ឤᙃ.gifFont))
     End Sub
     Private Sub FontButtonMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᢄ.MouseEnter
-        If ᢄ.Tag = "1" Then ឤᙃ.ShowImage(ᢄ, ឤᙃ.StringImage(ឤᙃ.gifFont1))
+        If ᢄ.Tag = "1" Then ImagingVariables.ShowImage(ᢄ, ឤᙃ.StringImage(ឤᙃ.gifFont1))
     End Sub
     Private Sub FontButtonMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᢄ.MouseLeave
-        If ᢄ.Tag = "1" Then ឤᙃ.ShowImage(ᢄ, ឤᙃ.StringImage(ឤᙃ.gifFont))
+        If ᢄ.Tag = "1" Then ImagingVariables.ShowImage(ᢄ, ឤᙃ.StringImage(ឤᙃ.gifFont))
     End Sub
 
     Private Sub TreeFindButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᤀ.Click
@@ -330,15 +330,15 @@ Partial Public Class ᡂ
         If sender.Tag = "1" Then
             ᤇᙂ.FindClick("Find")
         End If
-        ឤᙃ.ShowImage(ᤀ, ឤᙃ.StringImage(ឤᙃ.gifFind))
+        ImagingVariables.ShowImage(ᤀ, ឤᙃ.StringImage(ឤᙃ.gifFind))
     End Sub
 
     Private Sub TreeFindButtonMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᤀ.MouseEnter
-        If ᤀ.Tag = "1" Then ឤᙃ.ShowImage(ᤀ, ឤᙃ.StringImage(ឤᙃ.gifFind1))
+        If ᤀ.Tag = "1" Then ImagingVariables.ShowImage(ᤀ, ឤᙃ.StringImage(ឤᙃ.gifFind1))
     End Sub
 
     Private Sub TreeFindButtonMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᤀ.MouseLeave
-        If ᤀ.Tag = "1" Then ឤᙃ.ShowImage(ᤀ, ឤᙃ.StringImage(ឤᙃ.gifFind))
+        If ᤀ.Tag = "1" Then ImagingVariables.ShowImage(ᤀ, ឤᙃ.StringImage(ឤᙃ.gifFind))
     End Sub
 
     Private Sub TreeReplaceButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles azl.Click
@@ -346,13 +346,13 @@ Partial Public Class ᡂ
         If sender.Tag = "1" Then
             ᤇᙂ.FindClick("Replace")
         End If
-        ឤᙃ.ShowImage(azl, ឤᙃ.StringImage(ឤᙃ.gifReplace))
+        ImagingVariables.ShowImage(azl, ឤᙃ.StringImage(ឤᙃ.gifReplace))
     End Sub
     Private Sub TreeReplaceButtonMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles azl.MouseEnter
-        If azl.Tag = "1" Then ឤᙃ.ShowImage(azl, ឤᙃ.StringImage(ឤᙃ.gifReplace1))
+        If azl.Tag = "1" Then ImagingVariables.ShowImage(azl, ឤᙃ.StringImage(ឤᙃ.gifReplace1))
     End Sub
     Private Sub TreeReplaceButtonMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles azl.MouseLeave
-        If azl.Tag = "1" Then ឤᙃ.ShowImage(azl, ឤᙃ.StringImage(ឤᙃ.gifReplace))
+        If azl.Tag = "1" Then ImagingVariables.ShowImage(azl, ឤᙃ.StringImage(ឤᙃ.gifReplace))
     End Sub
 
     Private Sub TreeFontButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᤞ.Click
@@ -360,13 +360,13 @@ Partial Public Class ᡂ
         If sender.Tag = "1" Then
             ᤇᙂ.DBtrVw.Font = ᤇᙂ.FontClick("Tree")
         End If
-        ឤᙃ.ShowImage(ᤞ, ឤᙃ.StringImage(ឤᙃ.gifFont))
+        ImagingVariables.ShowImage(ᤞ, ឤᙃ.StringImage(ឤᙃ.gifFont))
     End Sub
     Private Sub TreeFontButtonMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᤞ.MouseEnter
-        If ᤞ.Tag = "1" Then ឤᙃ.ShowImage(ᤞ, ឤᙃ.StringImage(ឤᙃ.gifFont1))
+        If ᤞ.Tag = "1" Then ImagingVariables.ShowImage(ᤞ, ឤᙃ.StringImage(ឤᙃ.gifFont1))
     End Sub
     Private Sub TreeFontButtonMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᤞ.MouseLeave
-        If ᤞ.Tag = "1" Then ឤᙃ.ShowImage(ᤞ, ឤᙃ.StringImage(ឤᙃ.gifFont))
+        If ᤞ.Tag = "1" Then ImagingVariables.ShowImage(ᤞ, ឤᙃ.StringImage(ឤᙃ.gifFont))
     End Sub
     Private Sub TreeCutButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᤘ.Click
         Try
@@ -376,7 +376,7 @@ Partial Public Class ᡂ
             If ᤇᙂ.DBtrVw.SelectedNode IsNot ᤇᙂ.DBtrVw.Nodes(0) And InStr(ᤇᙂ.DBtrVw.SelectedNode.Tag, "!TopStrings!") = 0 Then
                 ᤇᙂ.CopyXMLNode(ᤇᙂ.DBtrVw.SelectedNode)
                 ᤇᙂ.DeleteXMLNode(ᤇᙂ.DBtrVw.SelectedNode)
-                ឤᙃ.ShowImage(ᤘ, ឤᙃ.StringImage(ឤᙃ.gifCut))
+                ImagingVariables.ShowImage(ᤘ, ឤᙃ.StringImage(ឤᙃ.gifCut))
             End If
         Catch ex As Exception
         End Try
@@ -384,7 +384,7 @@ Partial Public Class ᡂ
     Private Sub TreeCutButtonMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᤘ.MouseEnter
         Try
             If ᤇᙂ.DBtrVw.SelectedNode IsNot ᤇᙂ.DBtrVw.Nodes(0) And InStr(ᤇᙂ.DBtrVw.SelectedNode.Tag, "!TopStrings!") = 0 Then
-                ឤᙃ.ShowImage(ᤘ, ឤᙃ.StringImage(ឤᙃ.gifCut1))
+                ImagingVariables.ShowImage(ᤘ, ឤᙃ.StringImage(ឤᙃ.gifCut1))
                 If Not ᤇᙂ.TreeHasFocus Then ᤇᙂ.DBtrVw.Focus()
             End If
         Catch ex As Exception
@@ -394,14 +394,14 @@ Partial Public Class ᡂ
     ''' Unlike the editor buttons, the tree cut and copy images reset on leave regardless of Tag.
     ''' </summary>
     Private Sub TreeCutButtonMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᤘ.MouseLeave
-        ឤᙃ.ShowImage(ᤘ, ឤᙃ.StringImage(ឤᙃ.gifCut))
+        ImagingVariables.ShowImage(ᤘ, ឤᙃ.StringImage(ឤᙃ.gifCut))
     End Sub
     Private Sub TreeCopyButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᤆ.Click
         Try
             ' Same guard as cut: the top node and "!TopStrings!" nodes cannot be copied.
             If ᤇᙂ.DBtrVw.SelectedNode IsNot ᤇᙂ.DBtrVw.Nodes(0) And InStr(ᤇᙂ.DBtrVw.SelectedNode.Tag, "!TopStrings!") = 0 Then
                 ᤇᙂ.CopyXMLNode(ᤇᙂ.DBtrVw.SelectedNode)
-                ឤᙃ.ShowImage(ᤆ, ឤᙃ.StringImage(ឤᙃ.gifCopy))
+                ImagingVariables.ShowImage(ᤆ, ឤᙃ.StringImage(ឤᙃ.gifCopy))
             End If
         Catch ex As Exception
         End Try
@@ -409,14 +409,14 @@ Partial Public Class ᡂ
     Private Sub TreeCopyButtonMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᤆ.MouseEnter
         Try
             If ᤇᙂ.DBtrVw.SelectedNode IsNot ᤇᙂ.DBtrVw.Nodes(0) And InStr(ᤇᙂ.DBtrVw.SelectedNode.Tag, "!TopStrings!") = 0 Then
-                ឤᙃ.ShowImage(ᤆ, ឤᙃ.StringImage(ឤᙃ.gifCopy1))
+                ImagingVariables.ShowImage(ᤆ, ឤᙃ.StringImage(ឤᙃ.gifCopy1))
                 If Not ᤇᙂ.TreeHasFocus Then ᤇᙂ.DBtrVw.Focus()
             End If
         Catch ex As Exception
         End Try
     End Sub
     Private Sub TreeCopyButtonMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ᤆ.MouseLeave
-        ឤᙃ.ShowImage(ᤆ, ឤᙃ.StringImage(ឤᙃ.gifCopy))
+        ImagingVariables.ShowImage(ᤆ, ឤᙃ.StringImage(ឤᙃ.gifCopy))
     End Sub
     Private Sub TreePasteButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles azk.Click
         Try
@@ -424,7 +424,7 @@ Partial Public Class ᡂ
             ' image unchanged.
             If ᤇᙂ.CanPaste(ᤇᙂ.DBtrVw.SelectedNode) Then
                 ᤇᙂ.PasteXMLNode(ᤇᙂ.DBtrVw.SelectedNode)
-                ឤᙃ.ShowImage(azk, ឤᙃ.StringImage(ឤᙃ.gifPaste))
+                ImagingVariables.ShowImage(azk, ឤᙃ.StringImage(ឤᙃ.gifPaste))
             End If
         Catch ex As Exception
         End Try

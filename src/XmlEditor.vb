@@ -20,7 +20,7 @@ Partial Public Class ᡂ
         Try
             ' The hover image changes only when the selected node accepts a paste.
             If ᤇᙂ.CanPaste(ᤇᙂ.DBtrVw.SelectedNode) Then
-                ឤᙃ.ShowImage(azk, ឤᙃ.StringImage(ឤᙃ.gifPaste1))
+                ImagingVariables.ShowImage(azk, ឤᙃ.StringImage(ឤᙃ.gifPaste1))
                 If Not ᤇᙂ.TreeHasFocus Then ᤇᙂ.DBtrVw.Focus()
             End If
         Catch ex As Exception
@@ -29,7 +29,7 @@ Partial Public Class ᡂ
     End Sub
 
     Private Sub miTreePaste_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles azk.MouseLeave
-        ឤᙃ.ShowImage(azk, ឤᙃ.StringImage(ឤᙃ.gifPaste))
+        ImagingVariables.ShowImage(azk, ឤᙃ.StringImage(ឤᙃ.gifPaste))
     End Sub
 
     Private Sub miEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᤒ.Click
@@ -37,7 +37,7 @@ Partial Public Class ᡂ
             ' GetNodeCount(True) counts all descendants, so only leaf nodes can be edited. With no
             ' selected node this throws and is ignored.
             If ᤇᙂ.DBtrVw.SelectedNode.GetNodeCount(True) = 0 Then
-                ឤᙃ.ShowImage(ᤒ, ឤᙃ.StringImage(ឤᙃ.TreeEdit))
+                ImagingVariables.ShowImage(ᤒ, ឤᙃ.StringImage(ឤᙃ.TreeEdit))
                 ᤇᙂ.StartNodeEdit(ᤇᙂ.DBtrVw.SelectedNode)
             End If
         Catch ex As Exception
@@ -48,7 +48,7 @@ Partial Public Class ᡂ
     Private Sub miEdit_MouseEnter1(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᤒ.MouseEnter
         Try
             If ᤇᙂ.DBtrVw.SelectedNode.GetNodeCount(True) = 0 Then
-                ឤᙃ.ShowImage(ᤒ, ឤᙃ.StringImage(ឤᙃ.TreeEdit1))
+                ImagingVariables.ShowImage(ᤒ, ឤᙃ.StringImage(ឤᙃ.TreeEdit1))
                 If Not ᤇᙂ.TreeHasFocus Then ᤇᙂ.DBtrVw.Focus()
             End If
         Catch ex As Exception
@@ -57,7 +57,7 @@ Partial Public Class ᡂ
     End Sub
 
     Private Sub miEdit_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᤒ.MouseLeave
-        ឤᙃ.ShowImage(ᤒ, ឤᙃ.StringImage(ឤᙃ.TreeEdit))
+        ImagingVariables.ShowImage(ᤒ, ឤᙃ.StringImage(ឤᙃ.TreeEdit))
     End Sub
 
     Private Sub miUndo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ងᙂ.Click

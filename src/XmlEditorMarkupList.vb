@@ -404,7 +404,7 @@ Partial Class ᡂ
             End With
         End If
 
-        ឤᙃ.ShowImage(ᢖ, ឤᙃ.StringImage(ឤᙃ.gif1))
+        ImagingVariables.ShowImage(ᢖ, ឤᙃ.StringImage(ឤᙃ.gif1))
 
     End Sub
 
@@ -412,13 +412,13 @@ Partial Class ᡂ
     Private Sub AutoCompleteButton_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᢖ.MouseEnter
         ' The image only changes while ᢖ.Tag is "1". MouseLeave and the end of ShowAutoComplete
         ' both switch back to gif1.
-        If ᢖ.Tag = "1" Then ឤᙃ.ShowImage(ᢖ, ឤᙃ.StringImage(ឤᙃ.gif11))
+        If ᢖ.Tag = "1" Then ImagingVariables.ShowImage(ᢖ, ឤᙃ.StringImage(ឤᙃ.gif11))
         ' Hovering moves focus to ᣡᙂ unless អᙃ is True.
         If Not អᙃ Then ᣡᙂ.Focus()
     End Sub
 
     Private Sub AutoCompleteButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᢖ.MouseLeave
-        If ᢖ.Tag = "1" Then ឤᙃ.ShowImage(ᢖ, ឤᙃ.StringImage(ឤᙃ.gif1))
+        If ᢖ.Tag = "1" Then ImagingVariables.ShowImage(ᢖ, ឤᙃ.StringImage(ឤᙃ.gif1))
     End Sub
 
 

@@ -35,13 +35,13 @@ Partial Public Class ᡂ
             Catch ex As Exception
             End Try
         Loop
-        ឤᙃ.ShowImage(ᢙ, ឤᙃ.StringImage(ឤᙃ.gifNewXML))
+        ImagingVariables.ShowImage(ᢙ, ឤᙃ.StringImage(ឤᙃ.gifNewXML))
     End Sub
     Private Sub afb(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᢙ.MouseEnter
-        ឤᙃ.ShowImage(ᢙ, ឤᙃ.StringImage(ឤᙃ.gifNewXML1))
+        ImagingVariables.ShowImage(ᢙ, ឤᙃ.StringImage(ឤᙃ.gifNewXML1))
     End Sub
     Private Sub afc(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᢙ.MouseLeave
-        ឤᙃ.ShowImage(ᢙ, ឤᙃ.StringImage(ឤᙃ.gifNewXML))
+        ImagingVariables.ShowImage(ᢙ, ឤᙃ.StringImage(ឤᙃ.gifNewXML))
     End Sub
     Private Sub ᝀᙃ(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᢢ.Click
         Dim current As Object = sender
@@ -53,13 +53,13 @@ Partial Public Class ᡂ
             Catch ex As Exception
             End Try
         Loop
-        ឤᙃ.ShowImage(ᢢ, ឤᙃ.StringImage(ឤᙃ.gifNewXSD))
+        ImagingVariables.ShowImage(ᢢ, ឤᙃ.StringImage(ឤᙃ.gifNewXSD))
     End Sub
     Private Sub afd(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᢢ.MouseEnter
-        ឤᙃ.ShowImage(ᢢ, ឤᙃ.StringImage(ឤᙃ.gifNewXSD1))
+        ImagingVariables.ShowImage(ᢢ, ឤᙃ.StringImage(ឤᙃ.gifNewXSD1))
     End Sub
     Private Sub afe(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᢢ.MouseLeave
-        ឤᙃ.ShowImage(ᢢ, ឤᙃ.StringImage(ឤᙃ.gifNewXSD))
+        ImagingVariables.ShowImage(ᢢ, ឤᙃ.StringImage(ឤᙃ.gifNewXSD))
     End Sub
     Private Sub aff(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᢨ.Click
         Dim current As Object = sender
@@ -71,13 +71,13 @@ Partial Public Class ᡂ
             Catch ex As Exception
             End Try
         Loop
-        ឤᙃ.ShowImage(ᢨ, ឤᙃ.StringImage(ឤᙃ.gifOpen))
+        ImagingVariables.ShowImage(ᢨ, ឤᙃ.StringImage(ឤᙃ.gifOpen))
     End Sub
     Private Sub afg(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᢨ.MouseEnter
-        ឤᙃ.ShowImage(ᢨ, ឤᙃ.StringImage(ឤᙃ.gifOpen1))
+        ImagingVariables.ShowImage(ᢨ, ឤᙃ.StringImage(ឤᙃ.gifOpen1))
     End Sub
     Private Sub afh(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᢨ.MouseLeave
-        ឤᙃ.ShowImage(ᢨ, ឤᙃ.StringImage(ឤᙃ.gifOpen))
+        ImagingVariables.ShowImage(ᢨ, ឤᙃ.StringImage(ឤᙃ.gifOpen))
     End Sub
     Private Sub afi(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᣔ.Click
         Dim current As Object = sender
@@ -89,13 +89,13 @@ Partial Public Class ᡂ
             Catch ex As Exception
             End Try
         Loop
-        ឤᙃ.ShowImage(ᣔ, ឤᙃ.StringImage(ឤᙃ.gifSave))
+        ImagingVariables.ShowImage(ᣔ, ឤᙃ.StringImage(ឤᙃ.gifSave))
     End Sub
     Private Sub afj(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᣔ.MouseEnter
-        ឤᙃ.ShowImage(ᣔ, ឤᙃ.StringImage(ឤᙃ.gifSave1))
+        ImagingVariables.ShowImage(ᣔ, ឤᙃ.StringImage(ឤᙃ.gifSave1))
     End Sub
     Private Sub ᝠᙃ(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᣔ.MouseLeave
-        ឤᙃ.ShowImage(ᣔ, ឤᙃ.StringImage(ឤᙃ.gifSave))
+        ImagingVariables.ShowImage(ᣔ, ឤᙃ.StringImage(ឤᙃ.gifSave))
     End Sub
     Private Sub ᝡᙃ(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᣈ.Click
         Dim current As Object = sender
@@ -107,13 +107,13 @@ Partial Public Class ᡂ
             Catch ex As Exception
             End Try
         Loop
-        ឤᙃ.ShowImage(ᣈ, ឤᙃ.StringImage(ឤᙃ.gifPrint))
+        ImagingVariables.ShowImage(ᣈ, ឤᙃ.StringImage(ឤᙃ.gifPrint))
     End Sub
     Private Sub ᝢᙃ(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᣈ.MouseEnter
-        ឤᙃ.ShowImage(ᣈ, ឤᙃ.StringImage(ឤᙃ.gifPrint1))
+        ImagingVariables.ShowImage(ᣈ, ឤᙃ.StringImage(ឤᙃ.gifPrint1))
     End Sub
     Private Sub ᝣᙃ(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᣈ.MouseLeave
-        ឤᙃ.ShowImage(ᣈ, ឤᙃ.StringImage(ឤᙃ.gifPrint))
+        ImagingVariables.ShowImage(ᣈ, ឤᙃ.StringImage(ឤᙃ.gifPrint))
     End Sub
     Private Sub ᝤᙃ(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᣠ.Click
         If តᙃ = 1 Then
@@ -123,7 +123,7 @@ Partial Public Class ᡂ
                 ' and the variable itself is never read.
                 Dim schemaObject As System.Xml.Schema.XmlSchemaObject = CType(ᤅᙂ.SelectedNode.Tag, System.Xml.Schema.XmlSchemaObject)
                 ᣀᙂ.PerformClick()
-                ឤᙃ.ShowImage(ᣠ, ឤᙃ.StringImage(ឤᙃ.gifCut))
+                ImagingVariables.ShowImage(ᣠ, ឤᙃ.StringImage(ឤᙃ.gifCut))
             Catch
             End Try
         End If
@@ -133,7 +133,7 @@ Partial Public Class ᡂ
         If តᙃ = 1 Then
             Try
                 Dim schemaObject As System.Xml.Schema.XmlSchemaObject = CType(ᤅᙂ.SelectedNode.Tag, System.Xml.Schema.XmlSchemaObject)
-                ឤᙃ.ShowImage(ᣠ, ឤᙃ.StringImage(ឤᙃ.gifCut1))
+                ImagingVariables.ShowImage(ᣠ, ឤᙃ.StringImage(ឤᙃ.gifCut1))
             Catch
             End Try
         End If
@@ -142,7 +142,7 @@ Partial Public Class ᡂ
         If តᙃ = 1 Then
             Try
                 Dim schemaObject As System.Xml.Schema.XmlSchemaObject = CType(ᤅᙂ.SelectedNode.Tag, System.Xml.Schema.XmlSchemaObject)
-                ឤᙃ.ShowImage(ᣠ, ឤᙃ.StringImage(ឤᙃ.gifCut))
+                ImagingVariables.ShowImage(ᣠ, ឤᙃ.StringImage(ឤᙃ.gifCut))
             Catch
             End Try
         End If
@@ -152,7 +152,7 @@ Partial Public Class ᡂ
             Try
                 Dim schemaObject As System.Xml.Schema.XmlSchemaObject = CType(ᤅᙂ.SelectedNode.Tag, System.Xml.Schema.XmlSchemaObject)
                 ᣗᙂ.PerformClick()
-                ឤᙃ.ShowImage(ᣚ, ឤᙃ.StringImage(ឤᙃ.gifCopy))
+                ImagingVariables.ShowImage(ᣚ, ឤᙃ.StringImage(ឤᙃ.gifCopy))
             Catch
             End Try
         End If
@@ -162,7 +162,7 @@ Partial Public Class ᡂ
         If តᙃ = 1 Then
             Try
                 Dim schemaObject As System.Xml.Schema.XmlSchemaObject = CType(ᤅᙂ.SelectedNode.Tag, System.Xml.Schema.XmlSchemaObject)
-                ឤᙃ.ShowImage(ᣚ, ឤᙃ.StringImage(ឤᙃ.gifCopy1))
+                ImagingVariables.ShowImage(ᣚ, ឤᙃ.StringImage(ឤᙃ.gifCopy1))
             Catch
             End Try
         End If
@@ -171,7 +171,7 @@ Partial Public Class ᡂ
         If តᙃ = 1 Then
             Try
                 Dim schemaObject As System.Xml.Schema.XmlSchemaObject = CType(ᤅᙂ.SelectedNode.Tag, System.Xml.Schema.XmlSchemaObject)
-                ឤᙃ.ShowImage(ᣚ, ឤᙃ.StringImage(ឤᙃ.gifCopy))
+                ImagingVariables.ShowImage(ᣚ, ឤᙃ.StringImage(ឤᙃ.gifCopy))
             Catch
             End Try
         End If
@@ -183,7 +183,7 @@ Partial Public Class ᡂ
             Try
                 Dim schemaObject As System.Xml.Schema.XmlSchemaObject = CType(ᤅᙂ.SelectedNode.Tag, System.Xml.Schema.XmlSchemaObject)
                 ᣚᙂ.PerformClick()
-                ឤᙃ.ShowImage(ᣦ, ឤᙃ.StringImage(ឤᙃ.gifPaste))
+                ImagingVariables.ShowImage(ᣦ, ឤᙃ.StringImage(ឤᙃ.gifPaste))
             Catch
             End Try
         End If
@@ -193,7 +193,7 @@ Partial Public Class ᡂ
         If តᙃ = 1 And ឝᙃ.Length > 0 Then
             Try
                 Dim schemaObject As System.Xml.Schema.XmlSchemaObject = CType(ᤅᙂ.SelectedNode.Tag, System.Xml.Schema.XmlSchemaObject)
-                ឤᙃ.ShowImage(ᣦ, ឤᙃ.StringImage(ឤᙃ.gifPaste1))
+                ImagingVariables.ShowImage(ᣦ, ឤᙃ.StringImage(ឤᙃ.gifPaste1))
             Catch
             End Try
         End If
@@ -204,7 +204,7 @@ Partial Public Class ᡂ
         If តᙃ = 1 Then
             Try
                 Dim schemaObject As System.Xml.Schema.XmlSchemaObject = CType(ᤅᙂ.SelectedNode.Tag, System.Xml.Schema.XmlSchemaObject)
-                ឤᙃ.ShowImage(ᣦ, ឤᙃ.StringImage(ឤᙃ.gifPaste))
+                ImagingVariables.ShowImage(ᣦ, ឤᙃ.StringImage(ឤᙃ.gifPaste))
             Catch
             End Try
         End If
@@ -225,7 +225,7 @@ Partial Public Class ᡂ
         If តᙃ = 1 Then
             Try
                 Dim schemaObject As System.Xml.Schema.XmlSchemaObject = CType(ᤅᙂ.SelectedNode.Tag, System.Xml.Schema.XmlSchemaObject)
-                ឤᙃ.ShowImage(ᣬ, ឤᙃ.StringImage(ឤᙃ.PrprtGif1))
+                ImagingVariables.ShowImage(ᣬ, ឤᙃ.StringImage(ឤᙃ.PrprtGif1))
             Catch
             End Try
         End If
@@ -234,7 +234,7 @@ Partial Public Class ᡂ
         If តᙃ = 1 Then
             Try
                 Dim schemaObject As System.Xml.Schema.XmlSchemaObject = CType(ᤅᙂ.SelectedNode.Tag, System.Xml.Schema.XmlSchemaObject)
-                ឤᙃ.ShowImage(ᣬ, ឤᙃ.StringImage(ឤᙃ.PrprtGif0))
+                ImagingVariables.ShowImage(ᣬ, ឤᙃ.StringImage(ឤᙃ.PrprtGif0))
             Catch
             End Try
         End If
@@ -246,7 +246,7 @@ Partial Public Class ᡂ
             Exit Sub
         End If
         Try
-            ឤᙃ.ShowImage(azy, ឤᙃ.StringImage(ឤᙃ.gifOpenTo))
+            ImagingVariables.ShowImage(azy, ឤᙃ.StringImage(ឤᙃ.gifOpenTo))
             Dim msg As String = "You can create valid well-formed XML documents and/or XSD Schemas by using DrareRen XMLFox editor." & vbLf & vbLf & _
                 "XMLFox is an XML/XSD editing and validation tool." & vbLf & vbLf & _
                 "Sorry, you do not have XMLFox installed on your computer. Click 'Ok' to open schemaeditor.example web site for more information."
@@ -332,12 +332,12 @@ Partial Public Class ᡂ
         If ᣡᙂ.Text = "" Then
             Exit Sub
         End If
-        ឤᙃ.ShowImage(azy, ឤᙃ.StringImage(ឤᙃ.gifOpenTo1))
+        ImagingVariables.ShowImage(azy, ឤᙃ.StringImage(ឤᙃ.gifOpenTo1))
     End Sub
     Private Sub afm(ByVal sender As Object, ByVal e As System.EventArgs) Handles azy.MouseLeave
         ' Leave always restores the normal image, which is harmless when Enter skipped the hover
         ' image.
-        ឤᙃ.ShowImage(azy, ឤᙃ.StringImage(ឤᙃ.gifOpenTo))
+        ImagingVariables.ShowImage(azy, ឤᙃ.StringImage(ឤᙃ.gifOpenTo))
     End Sub
     Private Sub afn(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᡒ.Click
         If ᣡᙂ.Text = "" Then
@@ -360,7 +360,7 @@ Partial Public Class ᡂ
             adn(s)
             ᡖᙂ(s, 0, "")
             ᤃᙂ.SelectedIndex = 1
-            ឤᙃ.ShowImage(ᡒ, ឤᙃ.StringImage(ឤᙃ.gifAssignTo))
+            ImagingVariables.ShowImage(ᡒ, ឤᙃ.StringImage(ឤᙃ.gifAssignTo))
         Catch generalEx As Exception
             MsgBox(generalEx.Message, MsgBoxStyle.Exclamation, "Assign XSD Schema")
         End Try
@@ -369,26 +369,26 @@ Partial Public Class ᡂ
         If ᣡᙂ.Text = "" Then
             Exit Sub
         End If
-        ឤᙃ.ShowImage(ᡒ, ឤᙃ.StringImage(ឤᙃ.gifAssignTo1))
+        ImagingVariables.ShowImage(ᡒ, ឤᙃ.StringImage(ឤᙃ.gifAssignTo1))
     End Sub
     Private Sub ឃᙃ(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᡒ.MouseLeave
-        ឤᙃ.ShowImage(ᡒ, ឤᙃ.StringImage(ឤᙃ.gifAssignTo))
+        ImagingVariables.ShowImage(ᡒ, ឤᙃ.StringImage(ឤᙃ.gifAssignTo))
     End Sub
     Private Sub ងᙃ(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᡘ.Click
         If ᣡᙂ.Text = "" Then
             Exit Sub
         End If
-        ឤᙃ.ShowImage(ᡘ, ឤᙃ.StringImage(ឤᙃ.gifAssignFrom))
+        ImagingVariables.ShowImage(ᡘ, ឤᙃ.StringImage(ឤᙃ.gifAssignFrom))
         ជᙃ()
     End Sub
     Private Sub ចᙃ(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᡘ.MouseEnter
         If ᣡᙂ.Text = "" Then
             Exit Sub
         End If
-        ឤᙃ.ShowImage(ᡘ, ឤᙃ.StringImage(ឤᙃ.gifAssignFrom1))
+        ImagingVariables.ShowImage(ᡘ, ឤᙃ.StringImage(ឤᙃ.gifAssignFrom1))
     End Sub
     Private Sub ឆᙃ(ByVal sender As Object, ByVal e As System.EventArgs) Handles ᡘ.MouseLeave
-        ឤᙃ.ShowImage(ᡘ, ឤᙃ.StringImage(ឤᙃ.gifAssignFrom))
+        ImagingVariables.ShowImage(ᡘ, ឤᙃ.StringImage(ឤᙃ.gifAssignFrom))
     End Sub
 
 End Class

@@ -411,24 +411,16 @@ Public Class frmDG
     End Sub
 
     Private Sub btnOK_mouseenter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOk.MouseEnter
-        Dim oldImage As Image = btnOk.Image
-        btnOk.Image = StringImage(OKGoImageString)
-        If Not oldImage Is Nothing Then oldImage.Dispose()
+        ImagingVariables.ShowImage(btnOk, StringImage(OKGoImageString))
     End Sub
     Private Sub btnOK_mouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOk.MouseLeave
-        Dim oldImage As Image = btnOk.Image
-        btnOk.Image = StringImage(OKImageString)
-        If Not oldImage Is Nothing Then oldImage.Dispose()
+        ImagingVariables.ShowImage(btnOk, StringImage(OKImageString))
     End Sub
     Private Sub btnCancel_mouseenter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.MouseEnter
-        Dim oldImage As Image = btnCancel.Image
-        btnCancel.Image = StringImage(CancelGoImageString)
-        If Not oldImage Is Nothing Then oldImage.Dispose()
+        ImagingVariables.ShowImage(btnCancel, StringImage(CancelGoImageString))
     End Sub
     Private Sub btnCancel_mouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.MouseLeave
-        Dim oldImage As Image = btnCancel.Image
-        btnCancel.Image = StringImage(CancelImageString)
-        If Not oldImage Is Nothing Then oldImage.Dispose()
+        ImagingVariables.ShowImage(btnCancel, StringImage(CancelImageString))
     End Sub
 
     ''' <summary>
