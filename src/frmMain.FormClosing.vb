@@ -117,7 +117,7 @@ Partial Public Class frmMain
             '------------------- Save Connect to DB Options ----------------------
             SaveSetting("PDFConverter", "ConnectDB", "dbType", CStr(DatabaseType))
             SaveSetting("PDFConverter", "ConnectDB", "db_UserName", LastUsername)
-            SaveSetting("PDFConverter", "ConnectDB", "db_Password", LastPassword)
+            SaveSetting("PDFConverter", "ConnectDB", "db_Password", IIf(SaveConn, LastPassword, ""))
             SaveSetting("PDFConverter", "ConnectDB", "db_ConnStr", LastConnectionString)
             SaveSetting("PDFConverter", "ConnectDB", "db_InitCtlg", LastInitialCatalog)
             SaveSetting("PDFConverter", "ConnectDB", "db_ODBCidx", CStr(LastSelectedTable))

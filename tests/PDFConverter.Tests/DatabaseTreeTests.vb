@@ -204,7 +204,11 @@ Public Class DatabaseTreeTests
         Dim connection = Function(name As String) form.GetType().Assembly.GetType("PDFConverter.gbl").GetField(name)
         Try
             OpenDatabase(1, "sa", "localhost", "Shop")
+            ' With "Save connection info" off, the password is not kept.
+            connection("LastPassword").SetValue(Nothing, "tiger")
+            connection("SaveConn").SetValue(Nothing, False)
             Run("frmMain_FormClosing", form, New FormClosingEventArgs(CloseReason.UserClosing, False))
+            Assert.Equal("", GetSetting("PDFConverter", "ConnectDB", "db_Password"))
             For Each name As String In {"LastUsername", "LastConnectionString", "LastInitialCatalog"}
                 connection(name).SetValue(Nothing, "")
             Next
