@@ -414,7 +414,7 @@ Public Class DBTreeView
                         xMLds.Tables.Add(tbltmp)
                         Dim drw As DataRow = xMLds.Tables(tbl).NewRow
                         For i As Integer = 0 To ds.Tables(tbl).Columns.Count - 1
-                            drw(i) = CStr(ds.Tables(tbl).Rows(rw)(i))
+                            drw(i) = ds.Tables(tbl).Rows(rw)(i)
                         Next
 
                         xMLds.Tables(tbl).Rows.Add(drw)
@@ -450,7 +450,7 @@ Public Class DBTreeView
                     End If
                     Dim drw As DataRow = xMLds.Tables(rows(j).Table.TableName).NewRow
                     For i As Integer = 0 To rows(j).Table.Columns.Count - 1
-                        drw(i) = CStr(rows(j)(i))
+                        drw(i) = rows(j)(i)
                     Next
                     xMLds.Tables(rows(j).Table.TableName).Rows.Add(drw)
                     CopyChildRows2(rows(j).Table, rows(j), tbltmp)
@@ -487,7 +487,7 @@ Public Class DBTreeView
                         ElseIf tbl.Columns(i).ColumnName = tbl.TableName & "_Id" Then
                             drw(i) = ds.Tables(tbl.TableName).Rows.Count
                         Else
-                            drw(i) = CStr(rows(j)(i))
+                            drw(i) = rows(j)(i)
                         End If
                     Next
 
@@ -602,7 +602,7 @@ Public Class DBTreeView
                                 ' of 5 rows gives the new row 5.
                                 drw(i) = ds.Tables(currTbl).Rows.Count
                             Else
-                                drw(i) = CStr(xMLds.Tables(currTbl).Rows(0)(i))
+                                drw(i) = xMLds.Tables(currTbl).Rows(0)(i)
                             End If
                         Next
                         ds.Tables(currTbl).Rows.InsertAt(drw, currClmn)
@@ -834,6 +834,7 @@ Public Class DBTreeView
         If e.KeyCode = Keys.Escape Then
             TreeTextBox.Visible = False
             TextBoxLabel.Visible = False
+            TreeTextBox.Modified = False
         End If
     End Sub
 

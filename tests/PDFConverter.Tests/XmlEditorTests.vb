@@ -133,6 +133,26 @@ Public Class XmlEditorTests
         Assert.Equal("XML in a Nutshell", editor.ᤇᙂ.DataSet.Tables("Book").Rows(0)("Title"))
         Assert.Equal("Ray", editor.ᤇᙂ.DataSet.Tables("Book").Rows(0)("Author"))
         Assert.Equal("Ray", author.Text)
+        ' Escape drops the typed text: the next click writes nothing.
+        Assert.True(editor.ᤇᙂ.StartNodeEdit(author))
+        editor.ᤇᙂ.TreeTextBox.Text = "Nobody"
+        editor.ᤇᙂ.TreeTextBox.Modified = True
+        Raise(editor.ᤇᙂ.TreeTextBox, "OnKeyDown", New KeyEventArgs(Keys.Escape))
+        Raise(editor.ᤇᙂ.DBtrVw, "OnClick", EventArgs.Empty)
+        Assert.Equal("Ray", editor.ᤇᙂ.DataSet.Tables("Book").Rows(0)("Author"))
+    End Sub
+
+    <Fact>
+    Public Sub ARowWithAnEmptyFieldIsCopiedAndPasted()
+        Open("books.xml", Books.Replace("    <Author>Ray</Author>" & vbLf, ""))
+        editor.ᤃᙂ.SelectedIndex = 2
+        Dim data As DBTreeView = editor.ᤇᙂ
+        data.CopyXMLNode(data.DBtrVw.Nodes(0).Nodes(1))
+        Using after As New Timer With {.Interval = 50, .Enabled = True}
+            AddHandler after.Tick, Sub() Application.OpenForms.OfType(Of frmPasteMsg)().ToList().ForEach(Sub(f) f.Button2.PerformClick())
+            data.PasteXMLNode(data.DBtrVw.Nodes(0).Nodes(2))
+        End Using
+        Assert.Equal({"Learning XML", "XML Schema", "Learning XML"}, data.DataSet.Tables("Book").Rows.Cast(Of DataRow).Select(Function(r) r("Title")).ToArray())
     End Sub
 
     <Fact>
