@@ -91,8 +91,8 @@ Public Class frmDGVOptions
         Try
 
             ' Reser Color
-            btnAltBackColor.BackColor = frmMain.StringToColor("-2894893", False)
-            chbAlter.Checked = True
+            _DataGridAltBackColor = "-2894893"
+            _AlternateColors = True
 
             ' Reset Font
             sFrmFontName = "Tahoma"

@@ -156,6 +156,13 @@ Public Class GridToolsTests
             Assert.Equal("DejaVu Serif", Grid(again).DefaultCellStyle.Font.Name)
             Assert.Equal(12, Grid(again).Font.Size)
             Assert.Equal(Color.LightGreen.ToArgb(), Grid(again).AlternatingRowsDefaultCellStyle.BackColor.ToArgb())
+            ' Reset brings back the default alternating colour.
+            WhenShown(Of PDFConverter.frmDGVOptions)(Sub(options)
+                                                         Field(options, "btnReset").PerformClick()
+                                                         Field(options, "btnOk").PerformClick()
+                                                     End Sub)
+            Run(form, "ToolStripMenuItem7_Click", form, EventArgs.Empty)
+            Assert.Equal(-2894893, Grid(form).AlternatingRowsDefaultCellStyle.BackColor.ToArgb())
         Finally
             FrmMainTests.RestoreSettings(kept)
         End Try
