@@ -30,6 +30,7 @@ Partial Public Class frmMain
 
         Dim xsltTag As String
         If DoTraverseTag Then
+            If Not filesTable Is Nothing Then icnt = filesTable.Length
             If icnt = 0 Then Return False
         Else : icnt = 1
         End If
