@@ -175,22 +175,22 @@ Dim strRet As String, strText As String
                     m = i
                     ' The outer check already excludes values under 192, so this branch covers
                     ' lead bytes 192–223.
-                    If Asc(strChar) >= 128 And Asc(strChar) < 224 Then
-                        ' A lead byte too close to the end makes Mid return an empty string, and
-                        ' Asc then raises an error.
+                    If Asc(strChar) >= 128 And Asc(strChar) < 224 And i < Len(SourceStr) Then
+                        ' A lead byte too close to the end for its sequence matches no branch
+                        ' and is copied unchanged.
                         strChar = "&#" & CStr((Asc(strChar) - 192) * 64 + (Asc(Mid(SourceStr, i + 1, 1)) - 128)) & ";"
                         ' Moving the loop variable skips the continuation bytes just consumed.
                         i = i + 1
-                    ElseIf Asc(strChar) >= 224 And Asc(strChar) < 240 Then
+                    ElseIf Asc(strChar) >= 224 And Asc(strChar) < 240 And i + 2 <= Len(SourceStr) Then
                         strChar = "&#" & CStr((Asc(strChar) - 224) * 4096 + (Asc(Mid(SourceStr, i + 1, 1)) - 128) * 64 + (Asc(Mid(SourceStr, i + 2, 1)) - 128)) & ";"
                         i = i + 2
-                    ElseIf Asc(strChar) >= 240 And Asc(strChar) < 248 Then
+                    ElseIf Asc(strChar) >= 240 And Asc(strChar) < 248 And i + 3 <= Len(SourceStr) Then
                         strChar = "&#" & CStr((Asc(strChar) - 240) * 262144 + (Asc(Mid(SourceStr, i + 1, 1)) - 128) * 4096 + (Asc(Mid(SourceStr, i + 2, 1)) - 128) * 64 + (Asc(Mid(SourceStr, i + 3, 1)) - 128)) & ";"
                         i = i + 3
-                    ElseIf Asc(strChar) >= 248 And Asc(strChar) < 252 Then
+                    ElseIf Asc(strChar) >= 248 And Asc(strChar) < 252 And i + 4 <= Len(SourceStr) Then
                         strChar = "&#" & CStr((Asc(strChar) - 248) * 16777216 + (Asc(Mid(SourceStr, i + 1, 1)) - 128) * 262144 + (Asc(Mid(SourceStr, i + 2, 1)) - 128) * 4096 + (Asc(Mid(SourceStr, i + 3, 1)) - 128) * 64 + (Asc(Mid(SourceStr, i + 4, 1)) - 128)) & ";"
                         i = i + 4
-                    ElseIf Asc(strChar) >= 252 And Asc(strChar) < 254 Then
+                    ElseIf Asc(strChar) >= 252 And Asc(strChar) < 254 And i + 5 <= Len(SourceStr) Then
                         strChar = "&#" & CStr((Asc(strChar) - 252) * 1073741824 + (Asc(Mid(SourceStr, i + 1, 1)) - 128) * 16777216 + (Asc(Mid(SourceStr, i + 2, 1)) - 128) * 262144 + (Asc(Mid(SourceStr, i + 3, 1)) - 128) * 4096 + (Asc(Mid(SourceStr, i + 4, 1)) - 128) * 64 + (Asc(Mid(SourceStr, i + 5, 1)) - 128)) & ";"
                         i = i + 5
                     End If
