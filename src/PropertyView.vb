@@ -31,6 +31,8 @@ Private Sub SelectedGridItemChanged_Handler(ByVal sender As Object, ByVal e As S
            itemLabel = "Markup" Or itemLabel = "Fields" Then
 
             commentControl.Text = "You do not have an access to the """ & itemLabel & """ Property"
+            ' Leaves the message in place when the reselection below raises this event again.
+            activeControlEnabled = False
             Try
                 ' Returns to the last allowed item. If none was stored yet, this throws and the
                 ' old selection is used instead.
@@ -38,8 +40,6 @@ Private Sub SelectedGridItemChanged_Handler(ByVal sender As Object, ByVal e As S
             Catch ex As Exception
                 e.OldSelection.Select()
             End Try
-            ' Leaves the message in place when the reselection above raises this event again.
-            activeControlEnabled = False
         Else
             activeObj = e.NewSelection
             If activeControlEnabled Then
