@@ -201,7 +201,7 @@ Partial Public Class frmMain
                                         sCritCol &= "'" & Replace(CStr(.tbl.Rows(0).Item(col)), "'", Chr(34)) & "'"
                                     Case 2
                                         Dim sDte As DateTime = CDate(.tbl.Rows(0).Item(col))
-                                        sCritCol &= sDte.Month.ToString & "/" & sDte.Day.ToString & "/" & sDte.Year.ToString
+                                        sCritCol &= "#" & sDte.Month.ToString & "/" & sDte.Day.ToString & "/" & sDte.Year.ToString & "#"
                                     Case 3
                                         sCritCol &= .tbl.Rows(0).Item(col).ToString
                                     Case Is > 5

@@ -297,7 +297,7 @@ Partial Public Class frmMain
                                 ElseIf datatype = 2 Then
                                     Dim wrkDate As Date
                                     wrkDate = CDate(.tbl.Rows(0)(col))
-                                    strRowWrk = strRowWrk & wrkDate.Month.ToString & "/" & wrkDate.Day.ToString & "/" & wrkDate.Year.ToString
+                                    strRowWrk = strRowWrk & "#" & wrkDate.Month.ToString & "/" & wrkDate.Day.ToString & "/" & wrkDate.Year.ToString & "#"
                                 ElseIf datatype = 3 Then
                                     strRowWrk = strRowWrk & .tbl.Rows(0)(col).ToString
                                 ElseIf datatype > 5 Then
