@@ -516,6 +516,7 @@ Partial Public Class frmMain
 			Me.prgrBar.Visible = False
 			Me.lblPrg.Visible = False
 		Catch ex As Exception
+			Me.tvwData.EndUpdate()
 			Me.prgrBar.Visible = False
 			Me.lblPrg.Visible = False
 			Me.lblSource.ForeColor = System.Drawing.SystemColors.ActiveCaption

@@ -342,6 +342,9 @@ Partial Public Class frmMain
             ' On any failure the progress display and label colours are reset and the message is
             ' shown. The tree keeps whatever nodes were added before the error.
             ErrorClass = Err
+            If Not rdData Is Nothing Then rdData.Close()
+            If Not cnData Is Nothing Then cnData.Close()
+            Me.tvwData.EndUpdate()
             Me.prgrBar.Visible = False
             Me.lblPrg.Visible = False
             Me.lblSource.ForeColor = System.Drawing.SystemColors.ActiveCaption
