@@ -74,7 +74,9 @@ NEXT_CONVERSION:
                 'perform replacement
                 For i = 0 To m_XlsSheets - 1
                     If InStr(SheetNames(i), " ") > 0 Then
-                        stemp = Replace(stemp, SheetNames(i), Replace(SheetNames(i), " ", "_"))
+                        ' Only the name in the sheet's own record, led by its length and a 0 flag
+                        ' byte, is changed, so cell text equal to a sheet name stays as it is.
+                        stemp = Replace(stemp, Chr(Len(SheetNames(i))) & Chr(0) & SheetNames(i), Chr(Len(SheetNames(i))) & Chr(0) & Replace(SheetNames(i), " ", "_"))
                     End If
                     ' Every sheet name is updated, not only those found in the file text, so the
                     ' "$" references built below match the rewritten copy.

@@ -137,6 +137,18 @@ Public Class OpenDataFileTests
         Assert.False(gbl.GetField("fastMode").GetValue(Nothing))
         Assert.Matches("^Columns = 3, Rows = 2: Name(_fielD_)?, Qty(_fielD_)?, When(_fielD_)?$", Table(form, "Sheet1"))
         Assert.Equal("Columns = 1, Rows = 0: only", Table(form, "My_Notes"))
+
+        ' A cell holding a sheet's name keeps it when the sheet names are rewritten: the copy's first
+        ' two texts, "apple" and "pear", become "My Notes" and "x".
+        Dim named As String = Path.Combine(folder, "named.xls")
+        Directory.CreateDirectory(folder)
+        Dim latin As Text.Encoding = Text.Encoding.GetEncoding(28591)
+        File.WriteAllBytes(named, latin.GetBytes(latin.GetString(File.ReadAllBytes(book)).Replace(ChrW(5) & ChrW(0) & ChrW(0) & "apple" & ChrW(4) & ChrW(0) & ChrW(0) & "pear",
+                                                                                                     ChrW(8) & ChrW(0) & ChrW(0) & "My Notes" & ChrW(1) & ChrW(0) & ChrW(0) & "x")))
+        Assert.Equal("", OpenFile(form, named, fast:=False))
+        Dim tree As TreeView = Member(form, "tvwData")
+        Assert.Equal("", Answered(Sub() tree.SelectedNode = tree.Nodes(0).Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Sheet1")))
+        Assert.Equal("My Notes", CType(Member(form, "objDS"), DataSet).Tables("Sheet1").Rows(0)("Name"))
     End Sub
 
     <Fact>
