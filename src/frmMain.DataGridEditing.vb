@@ -353,7 +353,7 @@ Partial Public Class frmMain
             End If
         End If
         ' Delete works only when no sort is active and there is a row to remove.
-        If e.KeyValue = Keys.Delete And DataGrid1.Tag = "" And ᙲᙃ.Tables(0).Rows.Count > 0 Then
+        If e.KeyValue = Keys.Delete And DataGrid1.Tag = "" And ᙲᙃ.Tables(0).Rows.Count > DataGrid1.CurrentRowIndex Then
             If MessageBox.Show("Would you like to delete this record?", "PDF Converter", MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = DialogResult.OK Then
                 dtRow = ᙲᙃ.Tables(0).Rows(DataGrid1.CurrentRowIndex)
                 Dim sqlText As String

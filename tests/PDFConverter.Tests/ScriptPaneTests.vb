@@ -224,6 +224,15 @@ Public Class ScriptPaneTests
         grid.CurrentCell = New DataGridCell(0, 1)
         Assert.Equal({"7900|JAMES"}, Query("ORCL", "SELECT EMPNO, ENAME FROM EMP WHERE EMPNO = 7900"))
         Assert.Equal(4, CType(grid.DataSource, DataSet).Tables("EMP").Rows.Count)
+        ' Del on the grid's empty new line has no row to delete.
+        grid.CurrentCell = New DataGridCell(4, 0)
+        rows.AddNew()
+        Assert.Equal(4, grid.CurrentRowIndex)
+        Using answer As New Dialogs(DialogResult.OK)
+            Run("DataGrid1_KeyDown", grid, New KeyEventArgs(Keys.Delete))
+            Assert.Empty(answer.Seen)
+        End Using
+        rows.CancelCurrentEdit()
         ' Delete: Del on a row selected by its header deletes it, once confirmed.
         grid.CurrentCell = New DataGridCell(3, 0)
         grid.Select(3)
