@@ -1204,8 +1204,7 @@ Public Class DBTreeView
                     Next
                     For fldIndex As Integer = 0 To row.ItemArray.Length - 1
                         If Not row.Table.Columns(fldIndex).ColumnMapping = MappingType.Hidden Then
-                            ' Child rows are matched case-sensitively whatever MatchCase says.
-                            Dim fnd As Integer = InStr(row(fldIndex).ToString, ImagingVariables.FindStr)
+                            Dim fnd As Integer = IIf(ImagingVariables.MatchCase, InStr(row(fldIndex).ToString, ImagingVariables.FindStr), InStr(LCase(row(fldIndex).ToString), LCase(ImagingVariables.FindStr)))
                             If fnd > 0 Then
                                 MainForm.FoundResult = True
                                 ReDim Preserve FindStrings(FindStrings.GetUpperBound(0) + 1)

@@ -156,6 +156,20 @@ Public Class XmlEditorTests
     End Sub
 
     <Fact>
+    Public Sub FindingInTheTreeMatchesNestedRowsInAnyCase()
+        Open("shelf.xml", "<Library><Book><Title>A</Title><Author><Name>Ray</Name></Author></Book></Library>")
+        editor.ᤃᙂ.SelectedIndex = 2
+        ImagingVariables.FindStr = "ray"
+        ImagingVariables.MatchCase = False
+        ImagingVariables.FocusFind = False
+        Using notFound As New Timer With {.Interval = 50, .Enabled = True}
+            AddHandler notFound.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+            editor.ᤇᙂ.MenuEditFindNext.PerformClick()
+        End Using
+        Assert.Equal("Ray", editor.ᤇᙂ.DBtrVw.SelectedNode.Text)
+    End Sub
+
+    <Fact>
     Public Sub AddingAnElementFromTheAddMenuWritesItIntoTheSchema()
         Open("books.xsd", BooksSchema)
         editor.ᤅᙂ.SelectedNode = SchemaNode("Sequence")
