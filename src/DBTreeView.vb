@@ -778,9 +778,8 @@ Public Class DBTreeView
                     currTbl = Mid(editNode.Tag, intPosA + 3, intPosB - intPosA - 3)
                     currRow = CInt(Mid(editNode.Tag, intPosB + 3, intPosC - intPosB - 3))
                     currFld = CInt(Mid(editNode.Tag, intPosC + 3, intPosD - intPosC - 3))
-                    ' Top-string edits rebuild only the markup in TopStringsEdit. TopStrings
-                    ' itself is unchanged, so a later rebuild of the tree regenerates the
-                    ' markup from it.
+                    ' Top-string edits rebuild the markup in TopStringsEdit and write the text
+                    ' into TopStrings, which a later rebuild of the tree regenerates it from.
                     If currTbl = "!TopStrings!" Then
                         Dim ii As Integer = InStr(TopStrings(currRow), "^1^")
                         Dim ij As Integer = InStr(TopStrings(currRow), "^2^")
@@ -794,6 +793,7 @@ Public Class DBTreeView
                             End Try
                         End While
                         editNode.Text = .Text
+                        TopStrings(currRow) = IIf(Mid(editNode.Tag, 1, intPosA - 1) = "DTD Reference", Mid(TopStrings(currRow), 1, ik + 2) & .Text, Mid(TopStrings(currRow), 1, ij + 2) & .Text & Mid(TopStrings(currRow), ik))
                         If Mid(editNode.Tag, 1, intPosA - 1) = "DTD Reference" Then
                             ' A reference edit keeps the subset stored in column 2, and a
                             ' declaration edit keeps the reference in column 1, so both edits

@@ -140,6 +140,13 @@ Public Class XmlEditorTests
         Raise(editor.ᤇᙂ.TreeTextBox, "OnKeyDown", New KeyEventArgs(Keys.Escape))
         Raise(editor.ᤇᙂ.DBtrVw, "OnClick", EventArgs.Empty)
         Assert.Equal("Ray", editor.ᤇᙂ.DataSet.Tables("Book").Rows(0)("Author"))
+        ' An edited declaration outlives the rebuild that deleting a row makes.
+        Assert.True(editor.ᤇᙂ.StartNodeEdit(editor.ᤇᙂ.DBtrVw.Nodes(0).Nodes(0)))
+        editor.ᤇᙂ.TreeTextBox.Text = "version=""1.0"" encoding=""utf-8"""
+        editor.ᤇᙂ.TreeTextBox.Modified = True
+        Raise(editor.ᤇᙂ.DBtrVw, "OnClick", EventArgs.Empty)
+        editor.ᤇᙂ.DeleteXMLNode(editor.ᤇᙂ.DBtrVw.Nodes(0).Nodes(2))
+        Assert.Equal("<?xml version=""1.0"" encoding=""utf-8""?>", editor.ᤇᙂ.TopStringsEdit(0, 0))
     End Sub
 
     <Fact>
