@@ -480,12 +480,12 @@ Public Class DBTreeView
                     Dim drw As DataRow = ds.Tables(tbl.TableName).NewRow
                     For i As Integer = 0 To tbl.Columns.Count - 1
                         ' The parent-key column takes DRow's key and the own-key column takes
-                        ' the next row count. This links the pasted subtree to the new parent
-                        ' rather than to the row it was copied from.
+                        ' one past the highest key in use. This links the pasted subtree to the
+                        ' new parent rather than to the row it was copied from.
                         If tbl.Columns(i).ColumnName = table.TableName & "_Id" Then
                             drw(i) = CStr(DRow(table.TableName & "_Id"))
                         ElseIf tbl.Columns(i).ColumnName = tbl.TableName & "_Id" Then
-                            drw(i) = ds.Tables(tbl.TableName).Rows.Count
+                            drw(i) = Val(ds.Tables(tbl.TableName).Compute("Max([" & tbl.TableName & "_Id])", "").ToString) + 1
                         Else
                             drw(i) = rows(j)(i)
                         End If
@@ -592,15 +592,13 @@ Public Class DBTreeView
                         Dim drw As DataRow = ds.Tables(currTbl).NewRow
                         For i As Integer = 0 To ds.Tables(currTbl).Columns.Count - 1
                             If ds.Tables(currTbl).Columns(i).ColumnName = currXMLTbl & "_Id" And currXMLTbl <> "" Then
-                                ' Writes the parent row's position as the foreign key. This
-                                ' treats a row's position in its table as its <Table>_Id
-                                ' value, and the two must stay equal for the new row to land
-                                ' under the intended parent.
-                                drw(i) = currXMLClmn
+                                ' Writes the key of the parent row at that position as the
+                                ' foreign key, so the new row lands under the intended parent.
+                                drw(i) = ds.Tables(currXMLTbl).Rows(currXMLClmn)(currXMLTbl & "_Id")
                             ElseIf (ds.Tables(currTbl).Columns(i).ColumnName = currTbl & "_Id") Then
-                                ' The new row's own key is the current row count, e.g. a table
-                                ' of 5 rows gives the new row 5.
-                                drw(i) = ds.Tables(currTbl).Rows.Count
+                                ' The new row's own key is one past the highest key in use,
+                                ' e.g. keys 0 and 2 give the new row 3.
+                                drw(i) = Val(ds.Tables(currTbl).Compute("Max([" & currTbl & "_Id])", "").ToString) + 1
                             Else
                                 drw(i) = xMLds.Tables(currTbl).Rows(0)(i)
                             End If
@@ -908,8 +906,8 @@ Public Class DBTreeView
     End Sub
 
     ''' <summary>
-    ''' Inserts a row before or after the selected row. Its own key is the row count, its parent
-    ''' key is the parent's position, and other columns take their DefaultValue.
+    ''' Inserts a row before or after the selected row. Its own key is one past the highest key in
+    ''' use, its parent key is the parent row's key, and other columns take their DefaultValue.
     ''' </summary>
     Private Sub MenuEditInsert2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuEditInsert2.Click
         Try
@@ -952,9 +950,9 @@ Public Class DBTreeView
                     Dim drw As DataRow = ds.Tables(currTbl).NewRow
                     For i As Integer = 0 To ds.Tables(currTbl).Columns.Count - 1
                         If ds.Tables(currTbl).Columns(i).ColumnName = currXMLTbl & "_Id" And currXMLTbl <> "" Then
-                            drw(i) = currXMLClmn
+                            drw(i) = ds.Tables(currXMLTbl).Rows(currXMLClmn)(currXMLTbl & "_Id")
                         ElseIf ds.Tables(currTbl).Columns(i).ColumnName = currTbl & "_Id" Then
-                            drw(i) = ds.Tables(currTbl).Rows.Count
+                            drw(i) = Val(ds.Tables(currTbl).Compute("Max([" & currTbl & "_Id])", "").ToString) + 1
                         Else
                             drw(i) = ds.Tables(currTbl).Columns(i).DefaultValue
                         End If

@@ -163,6 +163,38 @@ Public Class XmlEditorTests
     End Sub
 
     <Fact>
+    Public Sub RowsInsertedOrPastedAfterADeleteGetAFreeKeyAndTheirOwnParent()
+        Open("shelf.xml", "<Library><Book><Title>A</Title><Author><Name>X</Name><Mail><At>x</At></Mail></Author><Author><Name>Y</Name><Mail><At>y</At></Mail></Author></Book>" &
+             "<Book><Title>B</Title></Book><Book><Title>C</Title></Book></Library>")
+        editor.ᤃᙂ.SelectedIndex = 2
+        Dim data As DBTreeView = editor.ᤇᙂ
+        Dim row As Func(Of String, Integer, TreeNode) = Function(table, index)
+                                                            Dim node As TreeNode = data.DBtrVw.Nodes(0)
+                                                            Do Until node.Tag = "^TABLE!" & table & "^ROW!" & index
+                                                                node = node.NextVisibleNode
+                                                            Loop
+                                                            Return node
+                                                        End Function
+        Dim authors As Func(Of Integer, String()) = Function(book) data.DataSet.Tables("Book").Rows(book).GetChildRows(data.DataSet.Tables("Book").ChildRelations(0)).Select(Function(r) r("Name").ToString).ToArray()
+        Using after As New Timer With {.Interval = 50, .Enabled = True}
+            AddHandler after.Tick, Sub() Application.OpenForms.OfType(Of frmPasteMsg)().ToList().ForEach(Sub(f) f.Button2.PerformClick())
+            data.DeleteXMLNode(row("Book", 1))
+            data.DeleteXMLNode(row("Author", 0))
+            data.DBtrVw.SelectedNode = row("Book", 0)
+            data.MenuEditInsert2.PerformClick()
+            data.CopyXMLNode(row("Author", 0))
+            data.PasteXMLNode(row("Book", 1))
+            data.DBtrVw.SelectedNode = row("Author", 0)
+            data.MenuEditInsert2.PerformClick()
+            data.CopyXMLNode(row("Book", 0))
+            data.PasteXMLNode(row("Book", 2))
+        End Using
+        Assert.Equal({"A", "", "C", "A"}, data.DataSet.Tables("Book").Rows.Cast(Of DataRow).Select(Function(r) r("Title").ToString).ToArray())
+        Assert.Equal({"Y", ""}, authors(1))
+        Assert.Equal({"Y"}, authors(3))
+    End Sub
+
+    <Fact>
     Public Sub FindingInTheTreeMatchesNestedRowsInAnyCase()
         Open("shelf.xml", "<Library><Book><Title>A</Title><Author><Name>Ray</Name></Author></Book></Library>")
         editor.ᤃᙂ.SelectedIndex = 2
