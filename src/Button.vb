@@ -474,7 +474,7 @@ End Property
         AlphaButtonRoca()
         ' The whole face is repainted because every edge and gradient position depends on Width
         ' and Height.
-        Invalidate(Bounds)
+        Invalidate()
         MyBase.OnResize(e)
     End Sub
 

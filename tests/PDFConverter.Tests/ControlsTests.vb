@@ -139,6 +139,16 @@ Public Class ButtonTests
         ' The outer border is drawn one pixel in.
         Assert.Equal(Color.FromArgb(201, 199, 186).ToArgb, bmp.GetPixel(30, 1).ToArgb)
         Assert.False(b.IsDisposed)
+        ' A resized button away from its parent's corner repaints its whole face.
+        Dim f As New Form
+        Dim moved As New PDFConverter.Button With {.Left = 100, .Top = 50}
+        Dim repainted As New List(Of Rectangle)
+        f.Controls.Add(moved)
+        f.Show()
+        AddHandler moved.Invalidated, Sub(sender, e) repainted.Add(e.InvalidRect)
+        moved.Width = 60
+        Assert.Contains(repainted, Function(r) r.Contains(moved.ClientRectangle))
+        f.Dispose()
     End Sub
 
     <Fact>
